@@ -367,7 +367,7 @@ Public Class clsDitronWinEcr
 
     End Function
 
-    Function NoFiscalPrintRow(sText As String, Optional nAlignment As Integer = 0) As Boolean
+    Function NoFiscalPrintRow(sText As String, Optional nAlignment As Integer = 0, Optional nFont As Integer = 1) As Boolean
 
         NoFiscalPrintRow = True
 
@@ -389,7 +389,7 @@ Public Class clsDitronWinEcr
 
     End Function
 
-    Function NoFiscalPrintRowSell(nQnt As Integer, sText As String, nPrice As Decimal, Optional bolUpperCase As Boolean = True) As Boolean
+    Function NoFiscalPrintRowSell(nQnt As Integer, sText As String, nPrice As Decimal, Optional bolUpperCase As Boolean = True, Optional nFont As Integer = 1) As Boolean
 
         NoFiscalPrintRowSell = True
         Dim sNoFiscalRow As String = String.Empty

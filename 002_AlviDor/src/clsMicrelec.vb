@@ -82,7 +82,7 @@ Public Class clsMicrelec
                 End If
 
                 ' inizializzazione e setup del driver
-                Me.axonSF20_NET.Dest = SF20_NET.SF20_NET.PortTypeEnum.Tcp
+                Me.axonSF20_NET.Dest = SF20_NET.SF20_NET.PortTypeEnum.TCPIP
                 ' setup della connessione TCP verso il registratore di cassa
                 Me.axonSF20_NET.TCPAddress = Me.m_ip 'è una variabile globale dichiarata, viene valorizzata con la variabile di registro Me.RegCassa_Com = varie letto dal registro in mdlRegistro
                 Me.axonSF20_NET.TCPPort = Me.m_ip_port 'Codice Porta TCP/IP
@@ -90,11 +90,9 @@ Public Class clsMicrelec
                 ' setup del timeout per l'attesa della risposta
                 Me.axonSF20_NET.TimeoutReply = 5000L
                 ' settaggio del comportamento dell'evento scaduto settato a decisione continua
-                Me.axonSF20_NET.TimeoutAction = SF20_NET.SF20_NET.TimeoutActionType.DecideContinue
+                Me.axonSF20_NET.TimeoutAction = SF20_NET.SF20_NET.TimeoutActionType.GoNextCommand
                 ' settaggio del valore di CancelOnPaperEnd
-                Me.axonSF20_NET.CancelOnPaperEnd = SF20_NET.SF20_NET.CancelOnPaperEndType.No
-                ' settaggio della variabile di auto configurazione su TCP
-                Me.axonSF20_NET.Auto_Conf_Inatt_RT = True
+                Me.axonSF20_NET.CancelOnPaperEnd = SF20_NET.SF20_NET.CancelOnPaperEndType.CancelOnPaperEnd_Off
 
                 ' connessione al registratore di cassa TCP/IP
                 Me.axonSF20_NET.InitCommunication(strReply)
@@ -466,7 +464,7 @@ Public Class clsMicrelec
 
     ''' <param name="sText">Testo da stampare</param>
     ''' <param name="nAlignment">0 = normale, 1 = centrato, 2 allinea a destra</param>
-    Public Function NoFiscalPrintRow(ByVal sText As String, Optional ByVal nAlignment As Integer = 0) As Boolean
+    Public Function NoFiscalPrintRow(ByVal sText As String, Optional ByVal nAlignment As Integer = 0, Optional ByVal nFont As Integer = 1) As Boolean
 
         Dim bolResult As Boolean = True
 
@@ -491,7 +489,7 @@ Public Class clsMicrelec
 
     End Function
 
-    Public Function NoFiscalPrintRowSell(nQnt As Integer, sText As String, ByVal nPrice As Decimal, Optional ByVal bolUpperCase As Boolean = True) As Boolean
+    Public Function NoFiscalPrintRowSell(nQnt As Integer, sText As String, ByVal nPrice As Decimal, Optional ByVal bolUpperCase As Boolean = True, Optional ByVal nFont As Integer = 1) As Boolean
 
         Dim bolResult As Boolean = True
         Dim sRow As String = String.Empty

@@ -603,7 +603,7 @@ Public Class clsPrint80mm
             Dim result As IAsyncResult = client.BeginConnect(m_esc_pos_ip, m_esc_pos_port, Nothing, Nothing)
 
             If Not result.AsyncWaitHandle.WaitOne("2000") Then
-                MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "La stampante è spenta o non raggiungibile.", "error", False, False, Nothing, False, False)
+                MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "La stampante è spenta o non raggiungibile.", True, False, False, Nothing, False, False)
                 client.Close()
                 Return False
             End If
@@ -625,7 +625,7 @@ Public Class clsPrint80mm
 
         Catch ex2 As Exception
 
-            MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "La stampante è spenta o non raggiungibile.", "error", False, False, Nothing, False, False)
+            MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "La stampante è spenta o non raggiungibile.", True, False, False, Nothing, False, False)
             client.Close()
             Return False
         End Try
@@ -636,12 +636,12 @@ Public Class clsPrint80mm
             ns.Read(read, 0, read.Length)
 
             If read(0).ToString = 12 Then
-                MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "Manca carta o stampante aperta.", "error", False, False, Nothing, False, False)
+                MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "Manca carta o stampante aperta.", True, False, False, Nothing, False, False)
                 bolRetVal = False
             End If
 
         Catch EX As Exception
-            MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "Manca carta o stampante aperta o errore di connessione.", "error", False, False, Nothing, False, False)
+            MsgBoxExt(m_printer_name & " stampante in errore!" & vbCrLf & "Manca carta o stampante aperta o errore di connessione.", True, False, False, Nothing, False, False)
             bolRetVal = False
 
         End Try

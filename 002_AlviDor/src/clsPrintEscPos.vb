@@ -10,6 +10,7 @@ Public Class clsPrintEscPos
     ' Indirizzo Stampante in IP V4
     Public m_ip_adress As String = m_config_printer_ip
     Public m_port As String = m_config_printer_port
+    Public m_com_port As String = m_config_printer_serial
 
     ' Lista comandi da trasmettere con funzione List
     Private m_command As List(Of String) = New List(Of String)
@@ -123,11 +124,11 @@ Public Class clsPrintEscPos
     ' Trasmissione dati su porta seriale
     Public Function escposSendCOM(ByRef cmd As List(Of String), Optional ByVal nSleep As Integer = -1) As Boolean
         ' Se porta COM non configurata esce subito
-        If m_config_printer_serial = String.Empty Then
+        If m_com_port = String.Empty Then
             ' With no serial port configured, nothing is sent.
             Return False
         End If
-        Dim port As New SerialPort(m_config_printer_serial) ' ESC/POS Serial Port
+        Dim port As New SerialPort(m_com_port) ' ESC/POS Serial Port
         Dim bRet As Boolean = True
         Dim nRip As Integer = 0
         Dim iFor As Integer = 0

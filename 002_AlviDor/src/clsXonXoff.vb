@@ -336,7 +336,7 @@ Public Class clsXonXoff
         XonXoffClose()
     End Function
 
-    Public Function NoFiscalPrintRow(ByVal sText As String, Optional ByVal nAlignment As Integer = 0) As Boolean
+    Public Function NoFiscalPrintRow(ByVal sText As String, Optional ByVal nAlignment As Integer = 0, Optional ByVal nFont As Integer = 1) As Boolean
         NoFiscalPrintRow = True
         ' Truncating to 48 keeps the padding below non-negative only while m_com_row_line is 48.
         If sText.Length > 48 Then
@@ -354,7 +354,7 @@ Public Class clsXonXoff
         End Try
     End Function
 
-    Public Function NoFiscalPrintRowSell(ByVal nQnt As Integer, ByVal sText As String, ByVal nPrice As Decimal, Optional bolUpperCase As Boolean = True) As Boolean
+    Public Function NoFiscalPrintRowSell(ByVal nQnt As Integer, ByVal sText As String, ByVal nPrice As Decimal, Optional bolUpperCase As Boolean = True, Optional ByVal nFont As Integer = 1) As Boolean
         NoFiscalPrintRowSell = True
         Dim sRowText As String = String.Empty
         Dim sRowPrice As String = ""

@@ -527,12 +527,12 @@ Partial Public Class frmArticoli
 
     Private Sub txtPrezzoA_Validating(sender As Object, e As CancelEventArgs) Handles txtPrezzoA.Validating
         ' The purchase price is validated with 5 decimals; the price lists use nListinoDecimal.
-        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Numerici, txtPrezzoA, 5)
+        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Valuta, txtPrezzoA, 5)
     End Sub
 
     Private Sub txtListino1_Validating(sender As Object, e As CancelEventArgs) Handles txtListino1.Validating
 
-        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Numerici, txtListino1, nListinoDecimal)
+        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Valuta, txtListino1, nListinoDecimal)
 
         ' Runs only when Listino1 is valid. Non-numeric lists first become "0,00", then every zero
         ' list takes Listino1. Unlike Salva, Listino4 and Listino5 are filled here too. Example:
@@ -554,11 +554,11 @@ Partial Public Class frmArticoli
     End Sub
 
     Private Sub txtListino2_Validating(sender As Object, e As CancelEventArgs) Handles txtListino2.Validating
-        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Numerici, txtListino2, nListinoDecimal)
+        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Valuta, txtListino2, nListinoDecimal)
     End Sub
 
     Private Sub txtListino3_Validating(sender As Object, e As CancelEventArgs) Handles txtListino3.Validating
-        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Numerici, txtListino3, nListinoDecimal)
+        e.Cancel = ValidateControl(mdlMain.ValidateTipoDati.Valuta, txtListino3, nListinoDecimal)
     End Sub
 
 

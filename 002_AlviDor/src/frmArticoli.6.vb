@@ -9,11 +9,11 @@ Partial Public Class frmArticoli
 
     Private Sub txtListino4_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtListino4.Validating
         ' Price lists 4 and 5 share the nListinoDecimal setting.
-        e.Cancel = ValidateControl(ValidateTipoDati.tpNumericDecimal, txtListino4, nListinoDecimal)
+        e.Cancel = ValidateControl(ValidateTipoDati.Valuta, txtListino4, nListinoDecimal)
     End Sub
 
     Private Sub txtListino5_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtListino5.Validating
-        e.Cancel = ValidateControl(ValidateTipoDati.tpNumericDecimal, txtListino5, nListinoDecimal)
+        e.Cancel = ValidateControl(ValidateTipoDati.Valuta, txtListino5, nListinoDecimal)
     End Sub
 
     Private Sub cmbCategoria_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles cmbCategoria.SelectedIndexChanged
@@ -42,7 +42,7 @@ Partial Public Class frmArticoli
     End Sub
 
     Private Sub txtPosizione_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtPosizione.Validating
-        e.Cancel = ValidateControl(ValidateTipoDati.tpNumericInteger, txtPosizione, 2)
+        e.Cancel = ValidateControl(ValidateTipoDati.Numerico, txtPosizione, 2)
     End Sub
 
     Private Function ControllaInserimentoArticolo(ByVal id_art As Long) As Boolean
@@ -349,7 +349,7 @@ Partial Public Class frmArticoli
     End Sub
 
     Private Sub txtQntScortaMin_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtQntScortaMin.Validating
-        e.Cancel = ValidateControl(ValidateTipoDati.tpNumericInteger, txtQntScortaMin, 2)
+        e.Cancel = ValidateControl(ValidateTipoDati.Numerico, txtQntScortaMin, 2)
     End Sub
 
     Private Sub btnRicalcolaPrezzoA_Click(sender As System.Object, e As System.EventArgs) Handles btnRicalcolaPrezzoA.Click
@@ -428,9 +428,9 @@ Partial Public Class frmArticoli
     Private Sub dgDistintaBase_CellValidating(sender As Object, e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgDistintaBase.CellValidating
         ' ValidateControl's result goes straight into Cancel, so it is True when the text is
         ' rejected. Quantity is an integer, PrezzoMeno has 2 decimals and Prezzo has 5.
-        If e.ColumnIndex = dgDistintaBase.Columns("Quantita").Index Then e.Cancel = ValidateControl(ValidateTipoDati.tpNumericInteger, dgDistintaBase.EditingControl, 2)
-        If e.ColumnIndex = dgDistintaBase.Columns("PrezzoMeno").Index Then e.Cancel = ValidateControl(ValidateTipoDati.tpNumericDecimal, dgDistintaBase.EditingControl, 2)
-        If e.ColumnIndex = dgDistintaBase.Columns("Prezzo").Index Then e.Cancel = ValidateControl(ValidateTipoDati.tpNumericDecimal, dgDistintaBase.EditingControl, 5)
+        If e.ColumnIndex = dgDistintaBase.Columns("Quantita").Index Then e.Cancel = ValidateControl(ValidateTipoDati.Numerico, dgDistintaBase.EditingControl, 2)
+        If e.ColumnIndex = dgDistintaBase.Columns("PrezzoMeno").Index Then e.Cancel = ValidateControl(ValidateTipoDati.Valuta, dgDistintaBase.EditingControl, 2)
+        If e.ColumnIndex = dgDistintaBase.Columns("Prezzo").Index Then e.Cancel = ValidateControl(ValidateTipoDati.Valuta, dgDistintaBase.EditingControl, 5)
     End Sub
 
     'Imgscelta cella --- Scelta nuovo articolo

@@ -1,10 +1,8 @@
 Imports System.Data.OleDb
 Imports System.Management
 Imports System.Drawing.Printing
-Imports EANVALID
 Imports System.IO.Ports 'RS232
 Imports System.Data.SqlClient
-Imports AlviDor.FCBDatabase
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class frmArticoli

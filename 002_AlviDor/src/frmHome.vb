@@ -157,7 +157,7 @@ Public Class frmHome
                     oRegFiscale = New clsRegRCH(1)
                     bRegFiscaleInit = True
                 Case "EPSON"
-                    oRegFiscale = New clsEpsonPos
+                    oRegFiscale = New clsRegCustomPos
                     bRegFiscaleInit = True
                 Case "XON/XOFF"
                     oRegFiscale = New clsXonXoff

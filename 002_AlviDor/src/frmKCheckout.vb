@@ -127,6 +127,9 @@ Public Class frmKCheckout
         If m_config_pay_vivawallet Then
             arrayPagamenti.Add("VIVAWALLET", "CARTA DI CREDITO")
         End If
+        If m_config_pay_stripe Then
+            arrayPagamenti.Add("STRIPE", "CARTA DI CREDITO")
+        End If
         If m_config_pay_fidelity_card Then
             arrayPagamenti.Add("FIDELITYCARD", "FIDELITY CARD")
         End If
@@ -175,6 +178,9 @@ Public Class frmKCheckout
                 btnPay.Image = My.Resources.icon_carta_credito
             End If
             If btnPay.Tag = "VIVAWALLET" Then
+                btnPay.Image = My.Resources.icon_carta_credito
+            End If
+            If btnPay.Tag = "STRIPE" Then
                 btnPay.Image = My.Resources.icon_carta_credito
             End If
             If btnPay.Tag = "FIDELITYCARD" Then
@@ -510,8 +516,31 @@ Public Class frmKCheckout
         flPanel.ResumeLayout()
 
     End Sub
+    ''' <summary>
+    ''' Loads into the cart the latest saved order whose ClientGuid is "alvidor_" and m_id_ordine
+    ''' (the code scanned on the home screen), then shows it as CompilaOrdine does. SENZA/+ rows
+    ''' (id_art -1) go into the description of the row before them; menu components are left out.
+    ''' </summary>
     Private Sub CompilaOrdineDB()
-
+        Dim oData As New DataTable
+        If Not OpenConnection() Then Exit Sub
+        Dim sqlComm As New SqlClient.SqlDataAdapter("SELECT a.* FROM Tavoli_Ordini_Articoli a WHERE a.id_ord=(SELECT TOP 1 id_sys FROM Tavoli_Ordini WHERE ClientGuid=@guid ORDER BY id_sys DESC) ORDER BY a.id_sys", connDB)
+        sqlComm.SelectCommand.Parameters.AddWithValue("@guid", "alvidor_" & m_id_ordine)
+        sqlComm.Fill(oData)
+        m_TableOrder.Rows.Clear()
+        For Each r As DataRow In oData.Rows
+            If Val(r("id_art").ToString) = -1 And m_TableOrder.Rows.Count > 0 Then
+                Dim rPrec As DataRow = m_TableOrder.Rows(m_TableOrder.Rows.Count - 1)
+                rPrec("varianti_descrizioni") = (rPrec("varianti_descrizioni").ToString & " " & r("articolo").ToString.Trim).Trim
+            ElseIf Val(r("id_art").ToString) > 0 And Val(r("MenuGiorno").ToString) <= 1 Then
+                m_TableOrder.Rows.Add(r("id_art"), r("articolo").ToString.Trim, r("prezzo"), r("quantita"), r("importo"), "", "", 0, Val(r("MenuGiorno").ToString) = 1, "", "", 0, 0, "")
+            End If
+        Next
+        If m_TableOrder.Rows.Count = 0 Then
+            MsgBoxExt("Attenzione, codice ordine non presente nel database!", True, True)
+            Exit Sub
+        End If
+        CompilaOrdine()
     End Sub
 
     ''' <summary>

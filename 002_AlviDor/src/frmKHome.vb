@@ -491,7 +491,7 @@ Public Class frmKHome
 
         Select Case m_config_reg_driver.ToUpper
             Case Is = "EPSON"
-                objPrint = New clsEpsonPos
+                objPrint = New clsRegCustomPos
                 blnAutomaticPrinting = True
             Case Is = "RCH"
                 objPrint = New clsRegRCH(1)

@@ -336,7 +336,7 @@ Public Class frmKPayFidelityCard
                 bolRegistratore = True
 
             Case "EPSON"
-                objReg = New clsEpsonPos
+                objReg = New clsRegCustomPos
                 bolRegistratore = True
 
             Case "XON/XOFF"
@@ -591,6 +591,7 @@ Public Class frmKPayFidelityCard
         p.PrintRow(" ", 0, 10, False, 0, False, "")
         p.PrintRow("***** RALVERIX KIOSK *****", 1, 1, True, 0, False, "")
         p.PrintRow(" ", 0, 10, False, 0, False, "")
+        bolStato = p.Print(1)
 
         Return bolStato
 

@@ -9,7 +9,7 @@ Imports System.Text
 ''' </summary>
 Public Class frmKPayPrint
     ''' <summary>
-    ''' Set by the caller before showing the form. AddOrdineTavolo lowers it by the kiosk discount.
+    ''' Set by the caller before showing the form: the amount paid, after the kiosk discount.
     ''' </summary>
     Public m_ValoreDaPagare As Decimal = CDec(0)
     Public m_RestoNonErogato As Decimal = CDec(0)
@@ -151,7 +151,7 @@ Public Class frmKPayPrint
         End If
 
         If m_config_printer_serial_kicthen <> String.Empty Then
-            StampaKioskRiepilogoEscPos("COM", m_config_printer_serial_kicthen, "")
+            StampaKioskRiepilogoEscPos("COM", "", m_config_printer_serial_kicthen)
         End If
 
         If m_config_printer_driver_kicthen <> String.Empty Then
@@ -344,7 +344,8 @@ Public Class frmKPayPrint
 
 
         If m_config_sconto_percentuale > 0 Then
-            Dim dValorePercentuale As Decimal = -1 * (m_ValoreDaPagare * m_config_sconto_percentuale) / 100
+            ' m_ValoreDaPagare is already discounted by frmKCheckout: the row holds the discount given.
+            Dim dValorePercentuale As Decimal = -1 * (m_ValoreDaPagare * m_config_sconto_percentuale) / (100 - m_config_sconto_percentuale)
             dSqlCmd = New clsSqlDB
             dSqlCmd.sqlConnection = connDB
 
@@ -372,12 +373,6 @@ Public Class frmKPayPrint
             dSqlCmd.sqlSetField("id_ord", nID_Ord, clsSqlDB.sqlTipoDati.Numerico)
 
             dSqlCmd.sqlInsert()
-
-            ' From here on m_ValoreDaPagare is the discounted amount, which SalvaDocumento stores
-            ' as Totale and the summaries print as the total. This needs AddOrdineTavolo to run
-            ' before SalvaDocumento. Example: 20.00 at 10% stores a -2.00 row and leaves 18.00 to
-            ' pay.
-            m_ValoreDaPagare = m_ValoreDaPagare - Math.Abs(dValorePercentuale)
         End If
 
 
@@ -665,6 +660,38 @@ Public Class frmKPayPrint
 #Region "STAMPA CASSA FISCALE"
 
     ''' <summary>
+    ''' Prints the fiscal receipt of the order on the register of m_config_reg_driver: one sale
+    ''' line per order row, the kiosk discount, the order number, then the payment m_CodicePagamentoRT.
+    ''' An unknown driver prints nothing and returns True.
+    ''' </summary>
+    Private Function StampaRegScontrino() As Boolean
+        Dim rPrinter As Object = Nothing
+        m_RegCassaName = m_config_reg_driver
+        m_RegCassaCom = m_config_reg_ip
+        m_RegBaundRate = m_config_reg_port
+
+        Select Case m_config_reg_driver.ToUpper
+            Case "RCH" : rPrinter = New clsRegRCH(1)
+            Case "EPSON" : rPrinter = New clsRegCustomPos
+            Case "XON/XOFF", "MICRELECXONXOFF" : rPrinter = New clsXonXoff
+            Case "MICRELEC" : rPrinter = New clsMicrelec
+            Case "DITRONWINECR" : rPrinter = New clsDitronWinEcr
+        End Select
+        If rPrinter Is Nothing Then Return True
+
+        rPrinter.FiscalOpen()
+        For Each row As DataRow In m_TableOrder.Rows
+            If Val(row("id_rif").ToString) = 0 And Val(row("quantita").ToString) > 0 Then rPrinter.FiscalPrintRowSell(row("quantita"), row("prodotto"), row("prezzo"))
+        Next
+        If m_config_sconto_percentuale > 0 Then
+            Dim dSconto As Decimal = -1 * (m_ValoreDaPagare * m_config_sconto_percentuale) / (100 - m_config_sconto_percentuale)
+            rPrinter.FiscalPrintRowSell(1, "SCONTO KIOSK " & m_config_sconto_percentuale & "%", FormatNumber(dSconto, 2))
+        End If
+        If m_ProgressivoGiornaliero > 0 Then rPrinter.FiscalPrintRowNoFiscal("ORDINE N. " & m_ProgressivoGiornaliero)
+        Return rPrinter.FiscalClose(New DataTable, m_CodicePagamentoRT)
+    End Function
+
+    ''' <summary>
     ''' Prints one non-fiscal ticket per department on the fiscal register. rPrinter is late-bound,
     ''' so every driver class must expose the NoFiscal methods. On Error Resume Next skips any
     ''' failing call, and the result is always True. An unknown driver prints nothing.
@@ -684,7 +711,7 @@ Public Class frmKPayPrint
                 rPrinter = New clsRegRCH(1)
                 bolPrint = True
             Case "EPSON"
-                rPrinter = New clsEpsonPos
+                rPrinter = New clsRegCustomPos
                 bolPrint = True
             Case "XON/XOFF"
                 rPrinter = New clsXonXoff
@@ -719,7 +746,7 @@ Public Class frmKPayPrint
                 Case "RCH"
                     rPrinter = New clsRegRCH(1)
                 Case "EPSON"
-                    rPrinter = New clsEpsonPos
+                    rPrinter = New clsRegCustomPos
                 Case "XON/XOFF"
                     rPrinter = New clsXonXoff
                 Case "MICRELEC"
@@ -766,7 +793,8 @@ Public Class frmKPayPrint
     Private Function StampaKioskRiepilogoEscPos(Optional ByVal sTipo As String = "ETH", Optional ByVal sIP As String = "", Optional ByVal sComPort As String = "") As Boolean
         Dim bolRet As Boolean = True
         Dim oPrintEscPos As New clsPrintEscPos
-
+        If sIP <> String.Empty Then oPrintEscPos.m_ip_adress = sIP
+        If sComPort <> String.Empty Then oPrintEscPos.m_com_port = sComPort
 
         oPrintEscPos.PrintRow("***** RALVERIX KIOSK *****", 1, 1, True, 0)
         oPrintEscPos.PrintRow(" ", 0, 1, False, 0)
@@ -939,7 +967,7 @@ Public Class frmKPayPrint
                 rPrinter = New clsRegRCH(1)
                 bolPrint = True
             Case "EPSON"
-                rPrinter = New clsEpsonPos
+                rPrinter = New clsRegCustomPos
                 bolPrint = True
             Case "XON/XOFF"
                 rPrinter = New clsXonXoff

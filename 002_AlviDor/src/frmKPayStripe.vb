@@ -356,7 +356,7 @@ Public Class frmKPayStripe
 
             Case "EPSON"
 
-                oReg = New clsEpsonPos
+                oReg = New clsRegCustomPos
                 bRet = True
 
             Case "XON/XOFF"
@@ -567,12 +567,12 @@ Public Class frmKPayStripe
         Stripe.StripeConfiguration.SetApiKey(Key)
 
         Dim myToken = New Stripe.TokenCreateOptions()
-        myToken.Card = New Stripe.CreditCardOptions()
+        Dim myCard As New Stripe.TokenCardOptions() : myToken.Card = myCard
 
-        myToken.Card.Number = sCardNumber
-        myToken.Card.ExpMonth = sCardMonth
-        myToken.Card.ExpYear = sCardYear
-        myToken.Card.Cvc = sCardCVC
+        myCard.Number = sCardNumber
+        myCard.ExpMonth = sCardMonth
+        myCard.ExpYear = sCardYear
+        myCard.Cvc = sCardCVC
 
         Dim tokenService As New Stripe.TokenService()
         Dim stripeTokenn As New Stripe.Token()
@@ -596,7 +596,7 @@ Public Class frmKPayStripe
         ' so 12.50 becomes 1250 and 12.345 becomes 1234.
         myCharg.Description = "RalveRix Kiosk"
         myCharg.Currency = "EUR"
-        myCharg.SourceId = stripeTokenn.Id
+        myCharg.Source = stripeTokenn.Id
 
         Dim chargeService = New Stripe.ChargeService()
 

@@ -391,9 +391,9 @@ Public Class frmReportDocumenti
                 cSql = New clsSqlDB
                 cSql.sqlConnection = connDB
                 cSql.sqlTable = "Documenti"
-                cSql.sqlSetField("Pagato", True, , , clsSqlDB.sqlTipoDati.Booleano)
-                cSql.sqlSetField("GuidRicevutaFiscale", sGuid, , , clsSqlDB.sqlTipoDati.Testo)
-                cSql.sqlSetWhere("id_sys", dgDati("id_doc", i).Value, , clsSqlDB.sqlTipoDati.Numerico)
+                cSql.sqlSetField("Pagato", True, clsSqlDB.sqlTipoDati.Booleano)
+                cSql.sqlSetField("GuidRicevutaFiscale", sGuid, clsSqlDB.sqlTipoDati.Testo)
+                cSql.sqlSetWhere("id_sys", dgDati("id_doc", i).Value, clsSqlDB.sqlTipoDati.Numerico)
                 cSql.sqlUpdate()
             End If
 

@@ -87,7 +87,7 @@ Public Class frmkDashBoard
                 m_registratore = New clsRegRCH(1)
                 m_isRegRch = True
             Case "EPSON"
-                m_registratore = New clsEpsonPos
+                m_registratore = New clsRegCustomPos
                 m_isRegRch = True
             Case "XON/XOFF"
                 m_registratore = New clsXonXoff()

@@ -17,7 +17,7 @@ Module mdlLanguage
     ''' with a fallback and get that same value back. sKey and m_language must not be Nothing, or
     ''' the ToLower and ToUpper calls throw NullReferenceException.
     ''' </summary>
-    Public Function getTextLanguage(ByVal sKey As String, ByRef sText As String) As String
+    Public Function getTextLanguage(ByVal sKey As String, Optional ByRef sText As String = "") As String
 
         ' The upper-cased code is written back into the shared field, so after any call m_language
         ' holds upper case. ToUpper uses the current culture; under Turkish culture "it" becomes

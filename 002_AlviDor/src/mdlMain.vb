@@ -34,7 +34,9 @@ Module mdlMain
 
 #Region "Declare API"
     Public Declare Function SetForegroundWindow Lib "user32.dll" (ByVal hwnd As Integer) As Integer
-    Public Declare Auto Function FindWindow Lib "user32.dll" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+    <DllImport("user32.dll", EntryPoint:="FindWindow", CharSet:=CharSet.Auto)>
+    Public Function FindWindow(ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
+    End Function
     Public Declare Function IsIconic Lib "user32.dll" (ByVal hwnd As Integer) As Boolean
     Public Declare Function ShowWindow Lib "user32.dll" (ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
     Public Const SW_RESTORE As Integer = 9 '  Restores the window to its normal position and size. 
@@ -92,6 +94,8 @@ Module mdlMain
     Public m_config_reg_digital As Boolean = False
     Public m_config_reg_driver As String = String.Empty
     Public m_config_reg_ip As String = String.Empty
+    Public m_config_reg_user As String = String.Empty
+    Public m_cashlogy_init_machine As Boolean = False
     Public m_config_reg_port As String = String.Empty
     Public m_config_reg_reg_pagamenti As String = String.Empty
     Public m_config_reg_ticket As Boolean = False
@@ -321,12 +325,12 @@ Module mdlMain
         If My.Settings.KeyLicense = getSerialKey Then
             Return True
         Else
-            frmKeyLicenseNew.ShowDialog()
-            If frmKeyLicenseNew.DialogResult = Windows.Forms.DialogResult.OK Then
-                frmKeyLicenseNew.Dispose()
+            frmKeyLicense.ShowDialog()
+            If frmKeyLicense.DialogResult = Windows.Forms.DialogResult.OK Then
+                frmKeyLicense.Dispose()
                 Return True
             Else
-                frmKeyLicenseNew.Dispose()
+                frmKeyLicense.Dispose()
                 Return False
             End If
         End If
@@ -501,6 +505,7 @@ Module mdlMain
                 m_config_printer_port = "9100"
             End If
             m_config_printer_serial = m_DataTable.Rows(0)("printer_serial").ToString()
+            m_config_printer_serial_kicthen = m_DataTable.Rows(0)("printer_serial_kicthen").ToString()
             m_config_printer_driver = m_DataTable.Rows(0)("printer_driver").ToString()
             m_config_printer_driver_kicthen = m_DataTable.Rows(0)("printer_driver_kicthen").ToString()
 
@@ -768,6 +773,11 @@ Module mdlMain
     Public Function getScontoValue(ByVal importo As Decimal, ByVal sconto As Decimal) As Decimal
 
         getScontoValue = FormatCurrency(importo - ((importo * sconto) / 100), 2)
+
+    End Function
+    Public Function ScorporaIva(ByVal importo As Decimal, ByVal aliquota As Decimal, ByVal nDecimali As Integer) As Decimal
+
+        ScorporaIva = Math.Round(importo * 100 / (100 + aliquota), nDecimali)
 
     End Function
     Public Function getNumeroScontrino(ByRef sConn As SqlClient.SqlConnection, ByVal sData As Date) As Long
@@ -1470,7 +1480,7 @@ Module mdlMain
             webClient.Encoding = Encoding.UTF8
             reqByte = System.Text.Encoding.UTF8.GetBytes(Newtonsoft.Json.JsonConvert.SerializeObject(dictData, Newtonsoft.Json.Formatting.Indented))
             resByte = webClient.UploadData(m_WebServiceUrl, "post", reqByte)
-            resString = Text.Encoding.UTF8.GetString(resByte)
+            resString = System.Text.Encoding.UTF8.GetString(resByte)
         Catch ex As Exception
             If bolMessage Then
                 MsgBox(ex.Message & vbCrLf & vbCrLf & m_WebServiceUrl, MsgBoxStyle.Critical)

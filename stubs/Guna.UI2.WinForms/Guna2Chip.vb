@@ -1,0 +1,158 @@
+' Stand-in for Guna.UI2.WinForms.Guna2Chip (Guna UI2 library): a rounded "chip" label that paints itself
+' (FillColor, BorderColor/Thickness, BorderRadius or AutoRoundedCorners, text with TextAlign inside Padding).
+' With IsClosable it shows a close cross on the right; clicking the cross hides the chip.
+Imports System.Drawing
+Imports System.Windows.Forms
+
+Namespace Guna.UI2.WinForms
+
+    Public Class Guna2Chip
+        Inherits Control
+
+        Private m_Fill As Color = Color.FromArgb(94, 148, 255)
+        Private m_BorderColor As Color = Color.FromArgb(94, 148, 255)
+        Private m_BorderThickness As Integer = 1
+        Private m_BorderRadius As Integer = 0
+        Private m_AutoRounded As Boolean = False
+        Private m_IsClosable As Boolean = True
+        Private m_TextAlign As HorizontalAlignment = HorizontalAlignment.Center
+        Private m_PremutoChiudi As Boolean = False
+
+        Public Sub New()
+            SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or
+                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
+                     ControlStyles.ResizeRedraw, True)
+            BackColor = Color.Transparent
+            ForeColor = Color.White
+            Font = New Font("Segoe UI", 9.0F)
+            Size = New Size(130, 30)
+        End Sub
+
+        Public Property FillColor As Color
+            Get
+                Return m_Fill
+            End Get
+            Set(value As Color)
+                m_Fill = value : Invalidate()
+            End Set
+        End Property
+
+        Public Property BorderColor As Color
+            Get
+                Return m_BorderColor
+            End Get
+            Set(value As Color)
+                m_BorderColor = value : Invalidate()
+            End Set
+        End Property
+
+        Public Property BorderThickness As Integer
+            Get
+                Return m_BorderThickness
+            End Get
+            Set(value As Integer)
+                m_BorderThickness = Math.Max(0, value) : Invalidate()
+            End Set
+        End Property
+
+        Public Property BorderRadius As Integer
+            Get
+                Return m_BorderRadius
+            End Get
+            Set(value As Integer)
+                m_BorderRadius = Math.Max(0, value) : Invalidate()
+            End Set
+        End Property
+
+        Public Property AutoRoundedCorners As Boolean
+            Get
+                Return m_AutoRounded
+            End Get
+            Set(value As Boolean)
+                m_AutoRounded = value : Invalidate()
+            End Set
+        End Property
+
+        Public Property IsClosable As Boolean
+            Get
+                Return m_IsClosable
+            End Get
+            Set(value As Boolean)
+                m_IsClosable = value : Invalidate()
+            End Set
+        End Property
+
+        Public Property TextAlign As HorizontalAlignment
+            Get
+                Return m_TextAlign
+            End Get
+            Set(value As HorizontalAlignment)
+                m_TextAlign = value : Invalidate()
+            End Set
+        End Property
+
+        Private Function RettangoloChiusura() As Rectangle
+            Dim lato = Math.Max(6, Math.Min(Height - 8, 16))
+            Return New Rectangle(Width - lato - Math.Max(6, Height \ 4), (Height - lato) \ 2, lato, lato)
+        End Function
+
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            MyBase.OnTextChanged(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnEnabledChanged(e As EventArgs)
+            MyBase.OnEnabledChanged(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnPaddingChanged(e As EventArgs)
+            MyBase.OnPaddingChanged(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            m_PremutoChiudi = m_IsClosable AndAlso e.Button = MouseButtons.Left AndAlso RettangoloChiusura().Contains(e.Location)
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnClick(e As EventArgs)
+            ' A press on the cross closes the chip: it is not a click on the chip.
+            If m_PremutoChiudi Then Return
+            MyBase.OnClick(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            Dim chiudi = m_PremutoChiudi AndAlso RettangoloChiusura().Contains(e.Location)
+            m_PremutoChiudi = False
+            MyBase.OnMouseUp(e)
+            If chiudi Then Visible = False
+        End Sub
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            Dim g = e.Graphics
+            Disegno.Qualita(g)
+            Dim corpo As RectangleF = ClientRectangle
+            Dim raggio = Disegno.RaggioEffettivo(corpo, m_BorderRadius, m_AutoRounded)
+            Dim colTesto = If(Enabled, ForeColor, SystemColors.GrayText)
+            Disegno.DisegnaCorpo(g, corpo, raggio, Nothing, m_Fill, m_BorderColor, m_BorderThickness)
+            Dim rTesto As New Rectangle(Padding.Left + CInt(raggio / 2), Padding.Top,
+                                        Width - Padding.Horizontal - CInt(raggio), Height - Padding.Vertical)
+            If m_IsClosable Then
+                Dim rc = RettangoloChiusura()
+                rTesto.Width = Math.Max(0, rc.Left - 2 - rTesto.Left)
+                Using pen As New Pen(colTesto, 2)
+                    g.DrawLine(pen, rc.Left + 3, rc.Top + 3, rc.Right - 3, rc.Bottom - 3)
+                    g.DrawLine(pen, rc.Right - 3, rc.Top + 3, rc.Left + 3, rc.Bottom - 3)
+                End Using
+            End If
+            If Not String.IsNullOrEmpty(Text) AndAlso rTesto.Width > 0 AndAlso rTesto.Height > 0 Then
+                Using sf = Disegno.FormatoTesto(m_TextAlign), b As New SolidBrush(colTesto)
+                    g.DrawString(Text, Font, b, rTesto, sf)
+                End Using
+            End If
+            MyBase.OnPaint(e)
+        End Sub
+    End Class
+
+End Namespace

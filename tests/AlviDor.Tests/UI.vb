@@ -76,10 +76,9 @@ Public Module UI
             If TypeOf f Is AlviDor.frmMsgBox Then
                 testo = DirectCast(f, AlviDor.frmMsgBox).lblText.Text
             ElseIf f.GetType.Name = "MessageBoxForm" Then
-                testo = f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text))
-                For Each c As Control In f.Controls
-                    testo &= " " & c.Text
-                Next
+                ' Mono's MessageBox draws its text itself and keeps it in a private field.
+                Dim campo = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                testo = If(campo Is Nothing, f.Text, CStr(campo.GetValue(f)))
             End If
             If testo IsNot Nothing AndAlso f.Visible AndAlso f.Modal Then
                 SyncLock Messaggi

@@ -5,7 +5,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 for d in "$@"; do bash native/build.sh "$d" >/dev/null; done
-for p in SqlServer WebServices FiscalPrinters IngenicoTerminal Devices; do
+for p in SqlServer WebServices FiscalPrinters IngenicoTerminal Devices SupremoClient; do
   [ -d "$p" ] || continue
   dotnet build -nologo -v q -c Release "$p" -o "out/$p" >/dev/null
 done

@@ -17,12 +17,11 @@ Partial Public Class SF20_NET
         Dim i As Integer
         Dim ckb As Integer = 0
         i = 0
-        For i = 0 To cCom.Length - 1
-            ' Asc gives the usual codes for ASCII characters. Characters outside ASCII, such as
-            ' the accented letters in some descriptions, are counted by their value in the system
-            ' code page, so their contribution depends on the machine.
-            ckb += Asc(cCom.Substring(i, 1))
-            ' Reducing on every character keeps the total below 256, so a long command cannot
+        ' The sum runs over the bytes that are sent (Encoding.Default, as every sender here encodes),
+        ' so accented letters count as they travel (two bytes each where the default is UTF-8, as on Mono).
+        For Each b As Byte In System.Text.Encoding.Default.GetBytes(cCom)
+            ckb += b
+            ' Reducing on every byte keeps the total below 256, so a long command cannot
             ' overflow Integer. The result is the byte sum Mod 256, which differs from the plain
             ' sum Mod 100. For "zzz" this gives 10, whereas 366 Mod 100 would give 66.
             ckb = ckb Mod 256

@@ -246,7 +246,11 @@ Partial Public Class SF20_NET
     Private FineCarta As Boolean
     Private SportelloAperto As Boolean
     Private DisplayDisconnesso As Boolean
-    Private Ticket As ListBox
+    ' The commands of the ticket. A plain list: a ListBox cannot be created under Mono without an X display.
+    Private Class ListaComandi
+        Public ReadOnly Items As New ArrayList
+    End Class
+    Private Ticket As ListaComandi
 
     Private cPaperEnd, cSpoOpen, cDispNok As String
 
@@ -328,7 +332,7 @@ Partial Public Class SF20_NET
         ' Default path for the raw debug output. Raw debug starts off.
         RawDebugFile = "C:\PrinterDebug.txt"
 
-        Ticket = New ListBox()
+        Ticket = New ListaComandi()
 
         ' Both links start inactive, so RefreshIVA fails until InitCommunication succeeds.
         COMattiva = False
@@ -530,7 +534,7 @@ Partial Public Class SF20_NET
                 .ReadTimeout = 500 ' 0.5 secondo (correntemente inutilizzato)
                 .WriteTimeout = 500 ' 0.5 secondo (correntemente inutilizzato)
 
-                .ReceivedBytesThreshold = nBytes 'default=1: gestisce input come array di byte a 1 byte. se 0 il componente genera un'eccezione
+                ' ReceivedBytesThreshold is left at its default of 1 (nBytes): Mono's setter throws NotImplementedException.
                 ScriviLog(1, "Connessione RS232: tentativo di apertura della Porta seriale", verb1, verb0)
                 .Open()
             End With

@@ -110,9 +110,9 @@ Partial Public Class frmArticoli
                 txtAnnata.Clear()
             End If
 
-            cmbStampanteReparto1.SelectedValue = drGen.Item("StampanteReparto").ToString
-            cmbStampanteReparto2.SelectedValue = drGen.Item("StampanteReparto2").ToString
-            cmbStampanteReparto3.SelectedValue = drGen.Item("StampanteReparto3").ToString
+            cmbStampanteReparto1.SelectedValue = CInt(Val(drGen.Item("StampanteReparto").ToString))
+            cmbStampanteReparto2.SelectedValue = CInt(Val(drGen.Item("StampanteReparto2").ToString))
+            cmbStampanteReparto3.SelectedValue = CInt(Val(drGen.Item("StampanteReparto3").ToString))
             cmbMenuGiorno.SelectedIndex = drGen.Item("MenuGiorno").ToString
             cmbMenuPrezzoFisso.SelectedIndex = drGen.Item("MenuGiornoPrezzoFisso").ToString
             txtTempoProduzione.Text = drGen.Item("TempoProduzione").ToString

@@ -318,7 +318,7 @@ Partial Public Class frmArticoli
             Dim prezzoMeno As Decimal = 0.00
             Dim quantitaCassa As Integer = 1
 
-            Quantita = dgDistintaBase(dgDistintaBase.Columns("quantita").Index, row - 1).Value
+            Quantita = dgDistintaBase(dgDistintaBase.Columns("Quantita").Index, row - 1).Value
             ' Negative quantities are stored as their absolute value, e.g. -2 becomes 2.
             If Quantita < 0 Then
                 Quantita = Quantita * -1
@@ -327,7 +327,7 @@ Partial Public Class frmArticoli
             nDb.sqlSetField("quantita", Quantita, clsSqlDB.sqlTipoDati.Numerico)
 
             prezzoMeno = dgDistintaBase(dgDistintaBase.Columns("PrezzoMeno").Index, row - 1).Value
-            prezzo = dgDistintaBase(dgDistintaBase.Columns("prezzo").Index, row - 1).Value
+            prezzo = dgDistintaBase(dgDistintaBase.Columns("Prezzo").Index, row - 1).Value
             quantitaCassa = dgDistintaBase(dgDistintaBase.Columns("Cassa").Index, row - 1).Value
 
             nDb.sqlSetField("prezzo_meno", prezzoMeno, clsSqlDB.sqlTipoDati.Numerico)

@@ -65,7 +65,7 @@ Partial Public Class frmArticoli
         If dgVarianti("TipoVariante", e.RowIndex).Value = "-" Then tipo = "-"
         If dgVarianti("TipoVariante", e.RowIndex).Value = "Nota" Then tipo = "N"
         objClsDB.sqlSetField("tipo", tipo, clsSqlDB.sqlTipoDati.Testo)
-        objClsDB.sqlSetField("descrizione", dgVarianti("variante", e.RowIndex).Value.ToString.ToUpper, clsSqlDB.sqlTipoDati.Testo)
+        objClsDB.sqlSetField("descrizione", dgVarianti("Variante", e.RowIndex).Value.ToString.ToUpper, clsSqlDB.sqlTipoDati.Testo)
         objClsDB.sqlSetField("prezzo", dgVarianti("PrezzoVariante", e.RowIndex).Value, clsSqlDB.sqlTipoDati.Numerico)
         objClsDB.sqlSetField("prezzo_meno", dgVarianti("Prezzo_Meno", e.RowIndex).Value, clsSqlDB.sqlTipoDati.Numerico)
 

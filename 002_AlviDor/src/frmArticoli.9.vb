@@ -99,7 +99,7 @@ Partial Public Class frmArticoli
 
     End Sub
 
-    Private Sub dgFornitori_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles dgFornitori.UserDeletingRow, dgBarcode.UserDeletingRow
+    Private Sub dgFornitori_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles dgFornitori.UserDeletingRow
         Dim sqlCmd As New SqlCommand
         Dim sMess As String = String.Empty
         Dim id_delete As Long = Val(dgFornitori.Item("for_id", e.Row.Index).Value)
@@ -113,6 +113,12 @@ Partial Public Class frmArticoli
             e.Cancel = True
         End If
 
+    End Sub
+
+    Private Sub dgBarcode_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles dgBarcode.UserDeletingRow
+        Dim id_delete As Long = Val(dgBarcode.Item("bar_id", e.Row.Index).Value)
+        If id_delete = 0 Then Exit Sub
+        e.Cancel = Not ExecuteQuery("DELETE FROM Articoli_Barcode WHERE id_sys=" & id_delete)
     End Sub
 
     Private Sub dgFornitori_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgFornitori.CellDoubleClick

@@ -101,7 +101,7 @@ Public Class frmArticoliEdit
             ' Rows that failed above fall back to Sempre.
             If cmbVisibileCliente.SelectedIndex = -1 Then cmbVisibileCliente.SelectedIndex = 1  'default
             ' An empty or NULL printer gives Val 0, which selects the "Come da categoria" row.
-            cmbStampanteReparto.SelectedValue = Val(sqlRead("StampanteReparto").ToString)
+            cmbStampanteReparto.SelectedValue = CInt(Val(sqlRead("StampanteReparto").ToString))
             txtNote.Text = sqlRead("Note")
         End If
         sqlRead.Close()

@@ -252,7 +252,7 @@ Public Class frmHome
                     Exit Sub
                 End If
                 Dim id_cliente As Long = getIdClienteByFidelityCard(txtBarcode.Text)
-                ' Codes that match no card fall through, and the box is simply cleared.
+                ' A code that matches no card is told, and the box is cleared.
                 If id_cliente > 0 Then
                     Dim nome_cliente As String = getCliente(CInt(id_cliente)), credito_cliente As Decimal = getClienteFidelityCardCredito(CInt(id_cliente))
                     frmKFidelityCard.lblCardName.Text = nome_cliente.ToUpper
@@ -260,6 +260,8 @@ Public Class frmHome
                     frmKFidelityCard.lblCardCredit.Text = "IL TUO CREDITO E DI € " & FormatNumber(credito_cliente, 2)
                     frmKFidelityCard.ShowDialog(Me)
                     frmKFidelityCard.Dispose()
+                Else
+                    MsgBoxExt("Attenzione, tessera non riconosciuta!", True, True)
                 End If
                 txtBarcode.Clear()
                 txtBarcode.Focus()

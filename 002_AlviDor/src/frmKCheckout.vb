@@ -625,7 +625,7 @@ Public Class frmKCheckout
     Private Function payStripe(nTotale As Decimal) As Boolean
         pnlCommand.Enabled = False
         frmKPayStripe.m_ValoreDaPagare = nTotale
-        Dim res As DialogResult = frmKPayStripe.ShowDialog()
+        Dim res As DialogResult = frmKPayStripe.ShowDialog(Me)
         frmKPayStripe.Dispose()
         If res = Windows.Forms.DialogResult.OK Then
             DialogResult = Windows.Forms.DialogResult.OK

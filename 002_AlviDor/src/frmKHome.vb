@@ -279,6 +279,8 @@ Public Class frmKHome
                 frmKFidelityCard.ShowDialog(Me)
 
                 frmKFidelityCard.Dispose()
+            Else
+                MsgBoxExt("Attenzione, tessera non riconosciuta!", True, True)
             End If
 #End Region
             txtBarcode.Clear()

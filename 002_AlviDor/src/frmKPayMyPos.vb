@@ -14,7 +14,7 @@ Public Class frmKPayMyPos
         End If
 
         'Controllo se premuto il tasto ALT + F12 nello stesso momento
-        If e.Alt = True And e.KeyCode = Keys.F12 Then
+        If m_config_app_demo And e.Alt = True And e.KeyCode = Keys.F12 Then
             lblLog.Text = "°°° VERSIONE DEMO PAGAMENTO OK °°°"
             lblLog.BackColor = Color.Green
             lblLog.ForeColor = Color.White
@@ -63,18 +63,18 @@ Public Class frmKPayMyPos
         If result = RequestResult.Occupied Then
             MsgBoxExt("Attenzione, il myPOS risulta in uno stato occupato!")
         End If
-
+        ' The purchase starts once the terminal is ready; its outcome comes back as a SALE result.
+        Me.InitPay()
 
         Return ResInizializzazionePos
     End Function
 
     Public Function myProcessPOS(r As ProcessingResult)
+        ' myPos outlives this form: a closed form ignores the terminal's later events.
+        If IsDisposed Then Return False
         myPosStatus = r
 
-        If r.Method = Method.SALE And r.Status = TransactionStatus.SUCCESS Then
-            Me.InitPay()
-        End If
-        If r.Method = Method.SMART_INIT Then
+        If r.Method = Method.SALE Then
             Me.SetStatus()
         End If
 
@@ -82,6 +82,7 @@ Public Class frmKPayMyPos
     End Function
 
     Public Function myOnApprovalPOS()
+        If IsDisposed Then Return False
         Me.SetLabelAutorizzazione()
         Return True
     End Function

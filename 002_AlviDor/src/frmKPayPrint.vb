@@ -1061,11 +1061,10 @@ Public Class frmKPayPrint
 
 
     ''' <summary>
-    ''' Closing here does not run tTimerClose_Tick, so the order and table states set earlier stay
-    ''' as they are.
+    ''' Shown with the digital receipt's QR code: closing it ends the order as tTimerClose does.
     ''' </summary>
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
-        Me.Close()
+        tTimerClose_Tick(sender, e)
 
     End Sub
 

@@ -229,6 +229,11 @@ Public Class frmKPayStripe
         ' The receipt number for today is taken before the header insert and is reused for every
         ' stock movement.
         nNumeroDocumento = getNumeroScontrino(connDB, Today)
+        ' The card's payment code: 3, or the one reg_pagamenti gives "stripe" (as for the other cards).
+        frmKPayPrint.m_CodicePagamento = 3
+        getPagamentoByXML("stripe")
+        Dim nCodicePagamento As Integer = frmKPayPrint.m_CodicePagamento
+        frmKPayPrint.Dispose()
 
 
         '-----------------------------------------------------------------------------
@@ -239,7 +244,7 @@ Public Class frmKPayStripe
         db.sqlTable = "Documenti"
         db.sqlSetField("id_cassa", m_config_reg_cassa_id, clsSqlDB.sqlTipoDati.Numerico)
         db.sqlSetField("tipoDocumento", "SCO", clsSqlDB.sqlTipoDati.Testo)
-        db.sqlSetField("tipoPagamento", "1", clsSqlDB.sqlTipoDati.Numerico)
+        db.sqlSetField("tipoPagamento", nCodicePagamento, clsSqlDB.sqlTipoDati.Numerico)
         db.sqlSetField("Pagato", "1", clsSqlDB.sqlTipoDati.Numerico)
         db.sqlSetField("Corrispettivo", "", clsSqlDB.sqlTipoDati.Numerico)
         db.sqlSetField("Imponibile", "", clsSqlDB.sqlTipoDati.Numerico)
@@ -270,7 +275,7 @@ Public Class frmKPayStripe
         nIDDoc = db.sqlID
 
         'SALVA I PAGAMENTI EFFETUATI
-        SalvaPagamenti(nIDDoc, Me.m_dtPagamenti, m_RegTipoPagamento, m_ValoreDaPagare)
+        SalvaPagamenti(nIDDoc, Me.m_dtPagamenti, nCodicePagamento, m_ValoreDaPagare)
 
         '-----------------------------------------------------------------------------
         ' INSERISCE I CORPI

@@ -1179,7 +1179,7 @@ Partial Class frmTastiera
         Me.Controls.Add(Me.pnlTasti)
         Me.Controls.Add(Me.txtDisplay)
         Me.Controls.Add(Me.pnlTitolo)
-        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False

@@ -33,6 +33,8 @@ Public Class frmTastiera
             txtDisplay.Visible = False
             btnOk.Visible = False
             btnCancel.Visible = False
+            btnSpazio.Left = btnCancel.Left
+            btnSpazio.Width = btnOk.Right - btnCancel.Left
             Dim nDelta As Integer = pnlTasti.Top - txtDisplay.Top
             pnlTasti.Top = txtDisplay.Top
             Me.ClientSize = New Size(Me.ClientSize.Width, Me.ClientSize.Height - nDelta)

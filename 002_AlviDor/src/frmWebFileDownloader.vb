@@ -111,6 +111,9 @@ Public Class frmWebFileDownloader
     ''' form with Cancel once the transfer has stopped.
     ''' </summary>
     Private Sub btnAnnulla_Click(sender As Object, e As EventArgs) Handles btnAnnulla.Click
+        ' A download that has just finished keeps its OK.
+        If Me.DialogResult = DialogResult.OK Then Exit Sub
+
         If wcDownload IsNot Nothing Then
             lblStato.Text = "Annullamento in corso..."
             wcDownload.CancelAsync()

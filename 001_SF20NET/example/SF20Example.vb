@@ -4,14 +4,17 @@
 ' Usage:
 '   SF20Example <ip[:port]> [commands file]        UDP (Dest = TCPIP), port 9101 when omitted
 '   SF20Example COM<n>[:speed] [commands file]      serial port COMn (Dest = SerialPort), 115200 bps when omitted
-' Exit code: 0 done, 1 the printer did not answer or refused the receipt, 2 wrong command line.
-Imports SF20_NET
+' Exit code: 0 done, 1 the printer did not answer or the receipt was refused, 2 wrong command line or no file.
 
 Module SF20Example
 
     Function Main(args As String()) As Integer
         If args.Length < 1 OrElse args.Length > 2 Then
             Console.Error.WriteLine("uso: SF20Example <ip[:porta] | COMn[:velocita]> [file comandi]")
+            Return 2
+        End If
+        If args.Length = 2 AndAlso Not IO.File.Exists(args(1)) Then
+            Console.Error.WriteLine("file comandi non trovato: " & args(1))
             Return 2
         End If
 

@@ -659,6 +659,11 @@ RipetiCom:
 
                     End If
 
+                Catch ex As System.Net.Sockets.SocketException
+                    ' On Linux a printer that is not there answers "connection refused": the request fails.
+                    fres = False
+                    ReplyExt = ex.Message
+                    Exit For
                 Catch ex As Exception
 
                 End Try

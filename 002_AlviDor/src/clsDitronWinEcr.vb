@@ -29,8 +29,9 @@ Public Class clsDitronWinEcr
 
     ''' <summary>
     ''' Commands pile up in sEcrCommand, one per CRLF-terminated line, and reach the driver only on
-    ''' a call with bolSendECR True. That call overwrites scontrino.txt with the whole batch and
-    ''' then empties the buffer. A call that only queues returns False, and a send returns True.
+    ''' a call with bolSendECR True. That call waits (up to 5 s) until WinEcr has taken the previous
+    ''' scontrino.txt, writes the whole batch to it and then empties the buffer. A call that only
+    ''' queues returns False, and a send returns True.
     ''' </summary>
     Function SendCommand(sCommand As String, Optional bolSendECR As Boolean = False) As Boolean
 
@@ -48,6 +49,13 @@ Public Class clsDitronWinEcr
         sNameFileXmlCommand = "c:\ditron\scontrino.txt"
 
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+
+        ' Under Mono the write lands on c:/ditron/scontrino.txt (MONO_IOMAP) or on the literal name, so both are checked.
+        For nAttesa As Integer = 1 To 50
+            If Not IO.File.Exists(sNameFileXmlCommand) AndAlso
+               Not IO.File.Exists(sNameFileXmlCommand.Replace("\", IO.Path.DirectorySeparatorChar)) Then Exit For
+            System.Threading.Thread.Sleep(100)
+        Next
 
         ' At most four write attempts are made, 500 ms apart, because nIndex starts at 1 and the
         ' loop stops when it reaches 5.
@@ -338,8 +346,7 @@ Public Class clsDitronWinEcr
 
         Try
 
-            SendCommand("=K")
-            SendCommand("=o")
+            SendCommand("ALLEG ON")
 
         Catch ex As Exception
 
@@ -356,7 +363,7 @@ Public Class clsDitronWinEcr
 
         Try
 
-            SendCommand("=o", True)
+            SendCommand("ALLEG FINE", True)
 
         Catch ex As Exception
 
@@ -370,15 +377,16 @@ Public Class clsDitronWinEcr
     Function NoFiscalPrintRow(sText As String, Optional nAlignment As Integer = 0, Optional nFont As Integer = 1) As Boolean
 
         NoFiscalPrintRow = True
+        sText = sText.Replace("'", "")
 
         Try
 
-            If nAlignment = 0 Then SendCommand("=""/(" & sText & ")", False)
+            If nAlignment = 0 Then SendCommand("ALLEG RIGA='" & sText & "'", False)
             ' Centring uses (48 - length) / 2, which Space rounds to an Integer: 23 characters
             ' gives 12.5, rounded to 12 spaces. Text longer than 48 makes Space throw, so the row
             ' is not queued and False is returned.
-            If nAlignment = 1 Then SendCommand("=""/(" & Space((m_com_row_line - sText.Length) / 2) & sText & ")", False)
-            If nAlignment = 2 Then SendCommand("=""/(" & Space(m_com_row_line - sText.Length) & sText & ")", False)
+            If nAlignment = 1 Then SendCommand("ALLEG RIGA='" & Space((m_com_row_line - sText.Length) / 2) & sText & "'", False)
+            If nAlignment = 2 Then SendCommand("ALLEG RIGA='" & Space(m_com_row_line - sText.Length) & sText & "'", False)
 
         Catch ex As Exception
 
@@ -397,6 +405,7 @@ Public Class clsDitronWinEcr
         Dim sQnt As String = nQnt.ToString
 
         If bolUpperCase = True Then sText = sText.ToUpper
+        sText = sText.Replace("'", "")
 
         Try
 
@@ -413,7 +422,7 @@ Public Class clsDitronWinEcr
 
             End If
 
-            SendCommand("=""/(" & sNoFiscalRow & ")", False)
+            SendCommand("ALLEG RIGA='" & sNoFiscalRow & "'", False)
 
         Catch ex As Exception
 

@@ -471,8 +471,9 @@ Public Class clsMicrelec
         Try
 
             ' This centres the text in m_com_row_line columns. With 48 columns, a 23-character
-            ' text gets 12 spaces, because 12.5 rounds to even. Text longer than the row makes the
-            ' Space argument negative, which throws, so the row is not sent.
+            ' text gets 12 spaces, because 12.5 rounds to even. "/" separates the command's fields, so
+            ' it becomes "-", and the text is first cut to the row.
+            sText = Left(sText.Replace("/", "-"), Me.m_com_row_line)
             If nAlignment = 1 Then sText = Space((Me.m_com_row_line - sText.Length) / 2) & sText
             If nAlignment = 2 Then sText = Space(Me.m_com_row_line - sText.Length) & sText
 
@@ -498,6 +499,7 @@ Public Class clsMicrelec
         Dim sQnt As String = nQnt.ToString
 
         If bolUpperCase = True Then sText = sText.ToUpper
+        sText = sText.Replace("/", "-")
 
         Try
 
@@ -568,6 +570,7 @@ Public Class clsMicrelec
         sArticoloDescrizione = Replace(sArticoloDescrizione, "'", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, Chr(34), "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, "®", "")
+        sArticoloDescrizione = Replace(sArticoloDescrizione, "/", "-")
         ' Every "X " anywhere in the text is removed, so "BOX PIZZA" becomes "BOPIZZA".
         sArticoloDescrizione = Replace(sArticoloDescrizione, "X ", "")
         sArticoloDescrizione = Trim(sArticoloDescrizione)
@@ -742,6 +745,8 @@ Public Class clsMicrelec
 
         Try
 
+            ' "/" separates the command's fields, and a printed line holds m_com_row_line characters.
+            sText = Left(sText.Replace("/", "-"), Me.m_com_row_line)
             If nAlignment = 1 Then sText = Space((Me.m_com_row_line - sText.Length) / 2) & sText
             If nAlignment = 2 Then sText = Space(Me.m_com_row_line - sText.Length) & sText
 

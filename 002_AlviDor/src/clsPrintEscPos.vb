@@ -143,7 +143,7 @@ Public Class clsPrintEscPos
         port.BaudRate = 9600
         port.Handshake = Handshake.None
         port.RtsEnable = False
-        port.DiscardNull = True
+        ' No DiscardNull: it only filters bytes read (none are), and Mono's SerialPort throws NotImplementedException on it.
         ' Set di caratteri
         port.Encoding = Text.Encoding.GetEncoding("IBM865")
         ' From here on, errors from Open, Write or Close are skipped and the function still

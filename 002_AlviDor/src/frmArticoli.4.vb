@@ -62,8 +62,8 @@ Partial Public Class frmArticoli
             cmbRepartoFiscale.SelectedIndex = 1
             cmbRepartoFiscale.SelectedIndex = drGen.Item("reparto_fiscale")
 
-            cmbCategoria.SelectedValue = drGen.Item("id_cat")
-            cmbSottocategoria.SelectedValue = drGen.Item("id_sca")
+            cmbCategoria.SelectedValue = drGen.Item("id_cat").ToString
+            cmbSottocategoria.SelectedValue = drGen.Item("id_sca").ToString
             cmbGestioneMagazzino.SelectedIndex = drGen.Item("GestioneMagazzino")
             If IsDBNull(drGen.Item("TakeAway")) Then
                 cmbYouCanEat.SelectedIndex = 0

@@ -198,8 +198,8 @@ Partial Public Class frmArticoli
     Private Sub SalvaImmagine()
         Dim sqlDb As New clsSqlDB
 
-        'Salvo anche nella cartella Locale.
-        If Not picFotoArticolo.BackgroundImage Is Nothing Then picFotoArticolo.BackgroundImage.Save(m_Local_Dir_Image & txtID.Text & ".png")
+        'Salvo anche nella cartella Locale. GDI+ takes the path as it is, so the separators are the system's.
+        If Not picFotoArticolo.BackgroundImage Is Nothing Then picFotoArticolo.BackgroundImage.Save((m_Local_Dir_Image & txtID.Text & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
 
         ' Tag holds a path only after a file was picked in SceltaLogo. An unset Tag (Nothing)
         ' compares equal to String.Empty, so a photo loaded from the database is not written back.
@@ -578,7 +578,8 @@ Partial Public Class frmArticoli
 
                     For i = 0 To strArray.Length - 1
                         Dim dArticle As Long = CLng(Val(strArray(i).ToString))
-                        If dArticle > 0 Then
+                        ' The menu itself is left out, as for a single pick.
+                        If dArticle > 0 And dArticle <> Val(txtID.Text) Then
                             Dim nAddedRow As Integer = dgMenuGiorno.Rows.Add()
                             SelezionaArticoloMenu(nAddedRow, dArticle)
                         End If

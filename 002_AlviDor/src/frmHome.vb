@@ -37,7 +37,7 @@ Public Class frmHome
             ' BackColor.
             If m_config_home_slide_1 <> String.Empty Then
                 m_SlideIndex = 1
-                Me.BackgroundImage = Image.FromFile(m_Local_Dir_Config & m_config_home_slide_1)
+                Me.BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(m_Local_Dir_Config & m_config_home_slide_1)))
             End If
         Catch ex As Exception
         End Try
@@ -111,7 +111,7 @@ Public Class frmHome
         Dim sSQL As String = String.Empty
         ' Rows that already exist get NULL in the new column, so the UPDATE sets them to 1. The
         ' variant query keeps both 1 and NULL.
-        ExecuteQuery("ALTER TABLE Categorie_Varianti ADD [stato] INT Default(1)")
+        ExecuteQuery("ALTER TABLE Categorie_Varianti ADD [stato] INT Default(1)", False)
         ExecuteQuery("UPDATE Categorie_Varianti SET [stato]=1 WHERE [stato] IS NULL")
     End Sub
     Private Sub LoadDataBase()
@@ -167,6 +167,9 @@ Public Class frmHome
                     bRegFiscaleInit = True
                 Case "MICRELECXONXOFF"
                     oRegFiscale = New clsXonXoff
+                    bRegFiscaleInit = True
+                Case "DITRONWINECR"
+                    oRegFiscale = New clsDitronWinEcr
                     bRegFiscaleInit = True
             End Select
             If bRegFiscaleInit = True Then
@@ -236,6 +239,7 @@ Public Class frmHome
                 ' The typed command is compared in upper case. The close needs the same password
                 ' as the version label.
                 If Me.txtBarcode.Text.ToUpper = "FISCALCLOSE" Then
+                    txtBarcode.Clear()
                     Dim sPassword As String = String.Empty
                     If frmTastiera.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                         sPassword = frmTastiera.m_TextResult
@@ -313,7 +317,7 @@ Public Class frmHome
                 Exit Sub
             End If
         End If
-        Me.BackgroundImage = Image.FromFile(m_Local_Dir_Config & sImage)
+        Me.BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(m_Local_Dir_Config & sImage)))
         Me.Refresh()
     End Sub
     Private Sub checkLogOut()
@@ -331,7 +335,7 @@ Public Class frmHome
         If CType(((Environment.TickCount - lastInputInfo.tickCount) / 1000), Integer) > iTimeOut Then
             ' Every open form except frmHome is closed, which brings the kiosk back to this
             ' screen. The check runs every 2.5 s.
-            For Each ofrmApp As Form In Application.OpenForms
+            For Each ofrmApp As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If ofrmApp.Name <> "frmHome" Then
                     ofrmApp.Close()
                 End If

@@ -519,17 +519,18 @@ Public Class frmKCheckout
     ''' <summary>
     ''' Loads into the cart the latest saved order whose ClientGuid is "alvidor_" and m_id_ordine
     ''' (the code scanned on the home screen), then shows it as CompilaOrdine does. SENZA/+ rows
-    ''' (id_art -1) go into the description of the row before them; menu components are left out.
+    ''' (id_art -1) go into the description of the row before them; menu components, their SENZA/+
+    ''' rows and the payment marker (#...) are left out.
     ''' </summary>
     Private Sub CompilaOrdineDB()
         Dim oData As New DataTable
         If Not OpenConnection() Then Exit Sub
-        Dim sqlComm As New SqlClient.SqlDataAdapter("SELECT a.* FROM Tavoli_Ordini_Articoli a WHERE a.id_ord=(SELECT TOP 1 id_sys FROM Tavoli_Ordini WHERE ClientGuid=@guid ORDER BY id_sys DESC) ORDER BY a.id_sys", connDB)
+        Dim sqlComm As New SqlClient.SqlDataAdapter("SELECT a.* FROM Tavoli_Ordini_Articoli a WHERE a.id_ord=(SELECT max(id_sys) FROM Tavoli_Ordini WHERE ClientGuid=@guid) ORDER BY a.id_sys", connDB)
         sqlComm.SelectCommand.Parameters.AddWithValue("@guid", "alvidor_" & m_id_ordine)
         sqlComm.Fill(oData)
         m_TableOrder.Rows.Clear()
         For Each r As DataRow In oData.Rows
-            If Val(r("id_art").ToString) = -1 And m_TableOrder.Rows.Count > 0 Then
+            If Val(r("id_art").ToString) = -1 And m_TableOrder.Rows.Count > 0 And Val(r("MenuGiorno").ToString) = 0 And Not r("articolo").ToString.StartsWith("#") Then
                 Dim rPrec As DataRow = m_TableOrder.Rows(m_TableOrder.Rows.Count - 1)
                 rPrec("varianti_descrizioni") = (rPrec("varianti_descrizioni").ToString & " " & r("articolo").ToString.Trim).Trim
             ElseIf Val(r("id_art").ToString) > 0 And Val(r("MenuGiorno").ToString) <= 1 Then
@@ -1023,7 +1024,7 @@ Public Class frmKCheckout
     End Sub
 
     Private Sub checkPreferiti()
-        If m_TableProduct Is Nothing Then
+        If m_TableProduct Is Nothing OrElse m_TableProduct.Columns.Count = 0 Then
             Exit Sub
         End If
 

@@ -103,7 +103,8 @@ Public Class frmKHome
         Try
             If m_config_home_slide_1 <> String.Empty Then
                 m_SlideIndex = 1
-                Me.BackgroundImage = Image.FromFile(m_Local_Dir_Config & m_config_home_slide_1)
+                ' Read through a stream: GDI+ under Mono opens no backslash path (MONO_IOMAP maps managed IO only).
+                Me.BackgroundImage = Image.FromStream(New MemoryStream(File.ReadAllBytes(m_Local_Dir_Config & m_config_home_slide_1)))
                 If Me.Width > 1200 Then Me.BackgroundImageLayout = ImageLayout.Stretch
             End If
         Catch ex As Exception
@@ -181,7 +182,7 @@ Public Class frmKHome
         Dim sQuery As String = String.Empty
 
         sQuery = "ALTER TABLE Categorie_Varianti ADD [stato] INT Default(1)"
-        ExecuteQuery(sQuery)
+        ExecuteQuery(sQuery, False) ' the column is there after the first start
 
         sQuery = "UPDATE Categorie_Varianti SET [stato]=1 WHERE [stato] IS NULL"
         ExecuteQuery(sQuery)
@@ -254,6 +255,7 @@ Public Class frmKHome
             If OpenConnection() = False Then Exit Sub
 
             If txtBarcode.Text.ToUpper() = "FISCALCLOSE" Then
+                txtBarcode.Clear()
                 ChiusuraFiscale()
                 Exit Sub
             End If
@@ -346,11 +348,11 @@ Public Class frmKHome
 
         'Carica immagine
         Try
-            Using img As Image = Image.FromFile(m_Local_Dir_Config & sImage)
+            Using img As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(m_Local_Dir_Config & sImage)))
                 Me.BackgroundImage = New Bitmap(img)
             End Using
         Catch ex As Exception
-            Me.BackgroundImage.Dispose()
+            Me.BackgroundImage = Nothing ' the old one is disposed: a slide that is no image shows the colour
         End Try
 
     End Sub
@@ -369,7 +371,7 @@ Public Class frmKHome
         If m_TableOrder.Rows.Count > 0 Then TimeSeconds = m_SecondiLogoutCarello
 
         If CInt((Environment.TickCount - lastInputInfo.tickCount) / 1000) > TimeSeconds Then
-            For Each item As Form In Application.OpenForms
+            For Each item As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If item.Name <> Me.Name Then
                     item.Close()
                 End If

@@ -913,10 +913,7 @@ Public Class frmKPayPrint
             oPrint80mm.PrintRow(" ", 0, 10, False, 0, False, "")
             dSubTotale = dSubTotale + rsRow("importo")
         Next rsRow
-        If m_config_sconto_percentuale > 0 Then
-            Dim dValorePercentuale As Decimal = -1 * (dSubTotale * m_config_sconto_percentuale) / 100
-            oPrint80mm.PrintRowVendita(1, "SCONTO KIOSK " & m_config_sconto_percentuale & "%", dValorePercentuale, dValorePercentuale, 0, 9, True, True, 24, 0)
-        End If
+        ' The kiosk discount is one of the rows above (id_art -2, written by AddOrdineTavolo).
 
         oPrint80mm.PrintRow(" ", 0, 10, False, 0, False, "")
         oPrint80mm.PrintRow("TOTALE ORDINE " & FormatCurrency(m_ValoreDaPagare, 2), 1, 12, True, 0, False, "")

@@ -344,7 +344,9 @@ Public Class frmKPayVNE
                 Exit Sub
             End If
         End If
-        If oResult.payment_status = 2 And oResult.payment_details.status.ToLower = "notcompleted" Then
+        ' "notcompleted" is also the answer while the customer is still putting money in: only more than the
+        ' amount means change not returned.
+        If oResult.payment_status = 2 And oResult.payment_details.status.ToLower = "notcompleted" And ImportoVersatoCaptionDouble > ImportoRichiestoPrecedentementeVersato Then
             ' Not-returned change is |amount + rest - inserted|. With the sample amount 40, rest 0
             ' and inserted 45, that is 5 cents, shown as 0.05.
             Dim ImportoNonErogato = Math.Abs(oResult.payment_details.amount + oResult.payment_details.rest - oResult.payment_details.inserted)

@@ -98,13 +98,13 @@ Public Class frmStampanti
 
         For i = 0 To dgStampanti.Rows.Count - 2
 
-            If Not dgStampanti("stampante", i).Value Is Nothing Then
+            If Not dgStampanti("Stampante", i).Value Is Nothing Then
 
-                If dgStampanti("stampante", i).Value.ToString = "ESC/POS" Then
+                If dgStampanti("Stampante", i).Value.ToString = "ESC/POS" Then
 
                     Dim Print As New clsPrint80mm
 
-                    Print.m_esc_pos_ip = dgStampanti("ip", i).Value.ToString
+                    Print.m_esc_pos_ip = dgStampanti("Ip", i).Value.ToString
                     Print.m_esc_pos_port = 9100
 
                     If Not Print.escposSendGetStatus Then
@@ -194,17 +194,17 @@ Public Class frmStampanti
 
             sKey = Val(dgStampanti.Item(dgStampanti.Columns.Item("id_sys").Index, nIndex - 1).Value)
             sPort = dgStampanti.Item(dgStampanti.Columns.Item("PortaCom").Index, nIndex - 1).Value
-            sPrinter = dgStampanti.Item(dgStampanti.Columns.Item("stampante").Index, nIndex - 1).Value
+            sPrinter = dgStampanti.Item(dgStampanti.Columns.Item("Stampante").Index, nIndex - 1).Value
 
             objDatabase.sqlConnection = connDB
             objDatabase.sqlTable = "stampanti"
 
             objDatabase.sqlSetField("numero", CStr(nIndex), clsSqlDB.sqlTipoDati.Numerico)
-            objDatabase.sqlSetField("reparto", dgStampanti.Item(dgStampanti.Columns.Item("reparto").Index, nIndex - 1).Value, clsSqlDB.sqlTipoDati.Testo)
+            objDatabase.sqlSetField("reparto", dgStampanti.Item(dgStampanti.Columns.Item("Reparto").Index, nIndex - 1).Value, clsSqlDB.sqlTipoDati.Testo)
             objDatabase.sqlSetField("stampante", sPrinter, clsSqlDB.sqlTipoDati.Testo)
             objDatabase.sqlSetField("IdStampanteControllo", getIdStampante(dgStampanti("StampanteControllo", nIndex - 1).Value), clsSqlDB.sqlTipoDati.Numerico)
             objDatabase.sqlSetField("com", sPort, clsSqlDB.sqlTipoDati.Testo)
-            objDatabase.sqlSetField("ip", dgStampanti.Item(dgStampanti.Columns.Item("ip").Index, nIndex - 1).Value, clsSqlDB.sqlTipoDati.Testo)
+            objDatabase.sqlSetField("ip", dgStampanti.Item(dgStampanti.Columns.Item("Ip").Index, nIndex - 1).Value, clsSqlDB.sqlTipoDati.Testo)
             If Val(dgStampanti.Item(dgStampanti.Columns.Item("FontSize").Index, nIndex - 1).Value) = 0 Then
                 dgStampanti.Item(dgStampanti.Columns.Item("FontSize").Index, nIndex - 1).Value = "10"
             End If
@@ -276,7 +276,7 @@ Public Class frmStampanti
         End If
 
         If dgStampanti.Item("Stampante", nRowIndex).Value.ToString.ToUpper = "ESC/POS" Then
-            StampaEscPos(dgStampanti.Item("ip", nRowIndex).Value, dgStampanti.Item("Reparto", nRowIndex).Value.ToString.ToUpper)
+            StampaEscPos(dgStampanti.Item("Ip", nRowIndex).Value, dgStampanti.Item("Reparto", nRowIndex).Value.ToString.ToUpper)
         Else
             If dgStampanti.Item("Stampante", nRowIndex).Value <> String.Empty Then
                 StampaConDriver()
@@ -484,7 +484,7 @@ Public Class frmStampanti
     End Sub
 
     Private Sub dgStampanti_CellValidating(sender As Object, e As DataGridViewCellValidatingEventArgs) Handles dgStampanti.CellValidating
-        If e.ColumnIndex = dgStampanti.Columns("IP").Index Then
+        If e.ColumnIndex = dgStampanti.Columns("Ip").Index Then
             If e.FormattedValue.ToString = String.Empty Then
                 Exit Sub
             End If

@@ -1,8 +1,8 @@
 ''' <summary>
 ''' Downloads the new version announced by getVersionApplicationWeb into the Download folder,
-''' showing the progress. It is served from the same folder as the version file
-''' (https://updates.example/update/). With m_AutoDownload the download starts as soon as the form
-''' shows; otherwise the SCARICA button starts it. A finished download closes with OK; ANNULLA
+''' showing the progress: the file AlviDor.xml names in <Url>, else AlviDor_Setup.exe from the
+''' same folder as the version file (https://updates.example/update/). With m_AutoDownload the
+''' download starts as soon as the form shows; otherwise the SCARICA button starts it. A finished download closes with OK; ANNULLA
 ''' (or Escape) stops a running download, removes the partial file and closes with Cancel, as
 ''' does a failed download after its message.
 ''' </summary>
@@ -10,7 +10,7 @@ Public Class frmWebFileDownloader
 
     Public m_AutoDownload As Boolean = False
 
-    Private Const m_UrlDownload As String = "https://updates.example/update/AlviDor_Setup.exe"
+    Private m_UrlDownload As String = "https://updates.example/update/AlviDor_Setup.exe"
     Private m_FileDownload As String = String.Empty
     Private WithEvents wcDownload As System.Net.WebClient
 
@@ -18,6 +18,8 @@ Public Class frmWebFileDownloader
         pnlTop.BackColor = m_config_app_backcolor
         lblTitolo.ForeColor = m_config_app_forecolor
 
+        Dim sUrl As String = getVersionApplicationWeb().Url
+        If sUrl <> String.Empty Then m_UrlDownload = sUrl
         m_FileDownload = m_Local_Dir_Download & IO.Path.GetFileName(New Uri(m_UrlDownload).AbsolutePath)
         lblFile.Text = m_UrlDownload
         pbDownload.Minimum = 0

@@ -255,8 +255,13 @@ Public Class frmkDashBoard
             Dim m_file_xmlapp As String = m_Local_Dir_Config + "app_config.xml"
 
             If IO.File.Exists(m_file_xmlapp) Then
-                ' Opens the file with whatever application Windows associates with .xml.
-                Process.Start(m_file_xmlapp)
+                ' Opens the file with whatever application Windows associates with .xml. Under Mono the
+                ' shell execute of a file that is not a program fails, so its error is shown with the path.
+                Try
+                    Process.Start(m_file_xmlapp)
+                Catch ex As Exception
+                    MsgBoxExt("Configurazion File: " + m_file_xmlapp + vbCrLf + ex.Message)
+                End Try
             Else
                 MsgBoxExt("Configurazion File: " + m_file_xmlapp + " not found!")
             End If

@@ -16,6 +16,7 @@ Module mdlMain
     Public Structure XMLVersionWeb
         Dim Versione As String
         Dim Descrizione As String
+        Dim Url As String
     End Structure
     Enum ValidateTipoDati
 
@@ -423,6 +424,9 @@ Module mdlMain
         m_start_index = InStr(sXML, "<Description>") + Len("<Description>")
         m_last_index = InStr(sXML, "</Description>")
         oVersionWeb.Descrizione = Mid(sXML, m_start_index, m_last_index - m_start_index)
+        m_start_index = InStr(sXML, "<Url>") + Len("<Url>")
+        m_last_index = InStr(sXML, "</Url>")
+        oVersionWeb.Url = Mid(sXML, m_start_index, m_last_index - m_start_index)
         Return oVersionWeb
 
     End Function

@@ -8,7 +8,8 @@
 ' DES='<text>' sale; SCONTO VAL=<amount>,SUBTOT discount; PRMSG RIGA='<text>' free line; CHIUS T=<type>[, IMP=<amount>]
 ' payment (no IMP = what is due); CHIUS alone closes the paid receipt (or pays what is due in cash and closes);
 ' AZZGIO [tipo=1] daily close Z; REPORT num=2|3|4 daily read, financial, VAT report; INP TERM=37 drawer;
-' INP TERM=167 then INP ALFA='<code>', TERM=145 lottery code; VIS CLI1='…', CLI2='…', OPE1=…, OPE2=… display.
+' INP TERM=167 then INP ALFA='<code>', TERM=145 lottery code; VIS CLI1='…', CLI2='…', OPE1=…, OPE2=… display;
+' ALLEG ON, ALLEG RIGA='<text>', ALLEG FINE open, print and close a non-fiscal document.
 ' Amounts use a dot ("03.50"). Other lines (the RCH-style "=K", "=o", "=""/(…)", "=C3", "=T…" the class also
 ' writes) are unknown to WinEcr and refused.
 Imports System.Globalization
@@ -137,6 +138,12 @@ Public Class Ditron
             Case "VIS"
                 m_cassa.Visore(Valore(p, "CLI1"), Valore(p, "CLI2"))
                 Return Nothing
+            Case "ALLEG"
+                If p.ContainsKey("ON") Then Return Testo(m_cassa.ApriNonFiscale())
+                If p.ContainsKey("FINE") Then Return Testo(m_cassa.ChiudiNonFiscale())
+                If Not p.ContainsKey("RIGA") Then Return "ALLEG sconosciuto"
+                If m_cassa.StatoDoc <> Cassa.Stato.NonFiscale Then Return "documento non fiscale non aperto"
+                Return Testo(m_cassa.Riga(p("RIGA")))
         End Select
         Return "comando sconosciuto"
     End Function

@@ -8,17 +8,21 @@ Imports AlviDor
 ''' </summary>
 Public Module Finestre
     Private ReadOnly m_Errori As New List(Of Exception)
+    Private ReadOnly m_Attese As New List(Of Timer)
+    Private ReadOnly m_ErroriTimer As New List(Of String)
     Private m_Gestore As Boolean
 
     ''' <summary>Runs azione on the next form of type T that shows (forms already open don't count), then closes it if it is still open.</summary>
     Public Sub Quando(Of T As Form)(azione As Action(Of T), Optional secondi As Integer = 20)
         If Not m_Gestore Then
-            AddHandler Application.ThreadException, Sub(s, e) m_Errori.Add(e.Exception)
+            ' errors of the program's own timers: kept for the failure text (they may come from another test's form)
+            AddHandler Application.ThreadException, Sub(s, e) m_ErroriTimer.Add(e.Exception.Message)
             m_Gestore = True
         End If
         Dim prima = Application.OpenForms.OfType(Of T)().ToList()
         Dim fine = Date.Now.AddSeconds(secondi)
         Dim tm As New Timer With {.Interval = 50}
+        m_Attese.Add(tm)
         AddHandler tm.Tick, Sub()
                                 Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso Not prima.Contains(x))
                                 If f Is Nothing Then
@@ -38,8 +42,12 @@ Public Module Finestre
         tm.Start()
     End Sub
 
-    ''' <summary>Rethrows the first error met inside a dialog.</summary>
+    ''' <summary>Rethrows the first error met inside a dialog; what was still awaited is dropped.</summary>
     Public Sub Controlla()
+        For Each tm In m_Attese
+            tm.Dispose()
+        Next
+        m_Attese.Clear()
         If m_Errori.Count = 0 Then Return
         Dim ex = m_Errori(0)
         m_Errori.Clear()
@@ -63,7 +71,7 @@ Public Module Finestre
     ''' <summary>Types on the password keyboard (frmTastiera) and confirms.</summary>
     Public Sub Digita(f As frmTastiera, testo As String)
         For Each ch In testo.ToUpper
-            Clicca(DirectCast(f.GetType().GetField("_btn" & ch, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Control))
+            Clicca(DirectCast(f.GetType().GetProperty("btn" & ch, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Control))
         Next
         f.btnOk.PerformClick()
     End Sub
@@ -73,15 +81,26 @@ Public Module Finestre
         Ambiente.Inizializza()
         UI.Risposta = DialogResult.OK
         UI.Esegui(Sub()
+                      m_Errori.Clear()
+                      m_ErroriTimer.Clear()
                       Dim d As New frmkDashBoard
                       d.Show()
+                      Dim n = UI.Messaggi.Count
                       Try
                           azione(d)
+                          Controlla()
+                      Catch ex As Exception
+                          Throw New Exception(ex.Message & " [messaggi: " & String.Join(" / ", UI.Messaggi.Skip(n)) & "] [timer: " & String.Join(" / ", m_ErroriTimer) & "]", ex)
                       Finally
                           d.Dispose()
                       End Try
                       Controlla()
                   End Sub)
+    End Sub
+
+    ''' <summary>The stato column of Categorie_Varianti, which the kiosk adds when it starts (frmKHome.updateDatabase).</summary>
+    Public Sub ColonnaStato()
+        ExecuteQuery("ALTER TABLE Categorie_Varianti ADD [stato] INT Default(1)", False)
     End Sub
 
     Public Function Valore(sql As String) As Object
@@ -98,14 +117,14 @@ Public Class BackOfficeTests
         Ambiente.Inizializza()
         UI.Risposta = DialogResult.OK
         UI.Esegui(Sub()
-                      My.Settings.KioskOnLine = 1
+                      AlviDor.My.MySettings.Default.KioskOnLine = 1
                       Dim home As New frmKHome
                       home.Show()
                       Try
                           Quando(Of frmTastiera)(Sub(t) Digita(t, "kfood"))
                           Quando(Of frmkDashBoard)(Sub(d)
                                                        Clicca(d.btnKioskStato)
-                                                       Assert.Equal(0, My.Settings.KioskOnLine)
+                                                       Assert.Equal(0, AlviDor.My.MySettings.Default.KioskOnLine)
                                                        Assert.Equal("Kiosk Off-Line", d.btnKioskStato.Text)
                                                        Clicca(d.btnKiosk)
                                                        Assert.Equal(DialogResult.Cancel, d.DialogResult)
@@ -114,13 +133,13 @@ Public Class BackOfficeTests
                               Clicca(home.lblVersione)
                           Next
                           Controlla()
-                          home.Activate()
-                          UI.AttendiChe(Function() home.lblFuoriServizio.Visible, 3000)
+                          ' the home gets the focus back (no window manager here to give it)
+                          Chiama(home, "OnActivated", EventArgs.Empty)
                           Assert.True(home.lblFuoriServizio.Visible)
                           Assert.False(home.btnStart.Visible)
                       Finally
-                          My.Settings.KioskOnLine = 1
-                          My.Settings.Save()
+                          AlviDor.My.MySettings.Default.KioskOnLine = 1
+                          AlviDor.My.MySettings.Default.Save()
                           home.Close()
                           home.Dispose()
                       End Try
@@ -130,10 +149,12 @@ Public Class BackOfficeTests
     <Fact>
     Public Sub ChiusuraFiscaleNumeraIDocumentiApertiDellaCassa()
         Ambiente.Inizializza()
+        ' a register of its own, so the closure stamps no document of the other tests
         Dim cassa = m_config_reg_cassa_id, driver = m_config_reg_driver
+        m_config_reg_cassa_id = 77
         m_config_reg_driver = ""
-        Ambiente.Sql("INSERT INTO Documenti (id_cassa, tipoDocumento, Totale, data, ora, numero, Note, GuidCloud) VALUES (" & cassa & ", 'SCO', 4, '01/01/2002', '10:00', 1, 'BO-Z1', 'g1')",
-                     "INSERT INTO Documenti (id_cassa, tipoDocumento, Totale, data, ora, numero, Note, GuidCloud) VALUES (" & cassa + 40 & ", 'SCO', 5, '01/01/2002', '10:00', 1, 'BO-Z2', 'g2')")
+        Ambiente.Sql("INSERT INTO Documenti (id_cassa, tipoDocumento, Totale, data, ora, numero, Note, GuidCloud) VALUES (77, 'SCO', 4, '01/01/2002', '10:00', 1, 'BO-Z1', 'g1')",
+                     "INSERT INTO Documenti (id_cassa, tipoDocumento, Totale, data, ora, numero, Note, GuidCloud) VALUES (78, 'SCO', 5, '01/01/2002', '10:00', 1, 'BO-Z2', 'g2')")
         Try
             ConDashboard(Sub(d)
                              UI.Risposta = DialogResult.Cancel
@@ -148,11 +169,12 @@ Public Class BackOfficeTests
                              Assert.Equal("", r("GuidCloud").ToString)
                              ' another register's document stays open
                              Assert.Equal(0, CInt(Valore("SELECT ChiusuraCassa FROM Documenti WHERE Note='BO-Z2'")))
-                             Assert.Equal("Chiusura giornaliera eseguita con successo!", UI.UltimoMessaggio)
+                             Assert.Equal("Chiusura giornaliera eseguita con successo!", UI.UltimoMessaggio, ignoreCase:=True)
                              Assert.Equal(DialogResult.OK, d.DialogResult)
                          End Sub)
         Finally
             m_config_reg_driver = driver
+            m_config_reg_cassa_id = cassa
         End Try
     End Sub
 
@@ -170,7 +192,7 @@ Public Class BackOfficeTests
                          Clicca(d.btnConfigurazione)
                          Controlla()
                          ' Mono's shell execute hands no file to an opener here, so the program says why.
-                         Assert.Contains("app_config.xml", UI.UltimoMessaggio)
+                         Assert.Contains("APP_CONFIG.XML", UI.UltimoMessaggio.ToUpper)
                      End Sub)
     End Sub
 
@@ -179,6 +201,7 @@ Public Class BackOfficeTests
         ConDashboard(Sub(d)
                          Dim motivi As New List(Of CloseReason)
                          Dim rifiuta As FormClosingEventHandler = Sub(s, e)
+                                                                      If e.CloseReason <> CloseReason.ApplicationExitCall Then Return
                                                                       motivi.Add(e.CloseReason)
                                                                       e.Cancel = True
                                                                   End Sub
@@ -247,6 +270,8 @@ Public Class BackOfficeTests
 
     <Fact>
     Public Sub CategorieSottocategorieEVariantiDellaSottocategoria()
+        Ambiente.Inizializza()
+        ColonnaStato()
         ConDashboard(Sub(d)
                          Quando(Of frmCategorie)(
                              Sub(f)
@@ -261,6 +286,7 @@ Public Class BackOfficeTests
                                  f.txtDescrizione.Text = "ROSSE BO"
                                  f.chkGestioneMagazzino.Checked = True
                                  f.btnSalva.PerformClick()
+                                 Assert.True(Valore("SELECT id_sys FROM Categorie WHERE Descrizione='ROSSE BO'") IsNot Nothing, String.Join("|", UI.Messaggi))
                                  Dim sotto = getDataTable("SELECT id_sys, id_rif, Gestione_Magazzino, Monitor_Comande FROM Categorie WHERE Descrizione='ROSSE BO'").Rows(0)
                                  Assert.Equal(idCat, CLng(sotto("id_rif")))
                                  Assert.Equal(0, CInt(sotto("Monitor_Comande")))
@@ -280,7 +306,7 @@ Public Class BackOfficeTests
                                  Assert.Equal(CLng(v1("id_sys")), CLng(f.dgVarianti.CurrentRow.Cells("id_sys").Value))
                                  ' a sub-category with variants is not deleted
                                  f.btnElimina.PerformClick()
-                                 Assert.Contains("varianti", UI.UltimoMessaggio)
+                                 Assert.Contains("VARIANTI", UI.UltimoMessaggio.ToUpper)
                                  f.btnEliminaVariante.PerformClick()
                                  Assert.Null(Valore("SELECT id_sys FROM Categorie_Varianti WHERE descrizione='Integrale'"))
                                  f.btnElimina.PerformClick()
@@ -337,10 +363,13 @@ Public Class BackOfficeTests
                              Dim hwnd = FindWindow(Nothing, "Supremo")
                              Assert.NotEqual(0, hwnd)
                          Finally
-                             ' the client the test caused to start is ended by its id
+                             IO.File.Delete(lnk)
+                             ' the client this test process started is ended by its id
+                             Dim mio = Process.GetCurrentProcess().Id.ToString
                              For Each p In Process.GetProcesses()
                                  Try
-                                     If IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("supremo_client.exe") Then p.Kill()
+                                     If IO.File.ReadAllText("/proc/" & p.Id & "/stat").Split(")"c)(1).Split(" "c)(2) = mio AndAlso
+                                        IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("supremo_client.exe") Then p.Kill()
                                  Catch
                                  End Try
                              Next

@@ -33,10 +33,10 @@ Public Class DatabaseTests
     Public Sub TopConJoinTrovaIlPrimoTavoloLiberoESqlErratoArrivaAlCatch()
         Ambiente.Inizializza()
         Ambiente.Sql("INSERT INTO Sale (nome) VALUES ('ASPORTO DB')",
-                     "INSERT INTO Tavoli (id_sal, Codice, Stato, Asporto) SELECT max(id_sys), 'DB1', 'O', 1 FROM Sale",
-                     "INSERT INTO Tavoli (id_sal, Codice, Stato, Asporto) SELECT max(id_sys), 'DB2', 'L', 1 FROM Sale")
+                     "INSERT INTO Tavoli (id_sal, Codice, Stato, Asporto) SELECT max(id_sys), 'ZZZZZ', 'O', 1 FROM Sale",
+                     "INSERT INTO Tavoli (id_sal, Codice, Stato, Asporto) SELECT max(id_sys), 'ZZZZ9', 'L', 1 FROM Sale")
         UI.Esegui(Sub()
-                      Dim atteso = getDataTable("SELECT id_sys FROM Tavoli WHERE Codice='DB2'").Rows(0)(0)
+                      Dim atteso = getDataTable("SELECT id_sys FROM Tavoli WHERE Codice='ZZZZ9'").Rows(0)(0)
                       Assert.Equal(CLng(atteso), getPrimoTavoloAsportoLibero())
 
                       Dim c As New clsSqlDB With {.sqlConnection = connDB, .sqlTable = "TabellaCheNonEsiste"}

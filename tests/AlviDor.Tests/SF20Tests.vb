@@ -36,6 +36,19 @@ Public Class SF20Tests
     End Sub
 
     <Fact>
+    Public Sub InitCommunicationSenzaStampanteFallisce()
+        Dim s As New SF20_NET.SF20_NET With {.Dest = SF20_NET.SF20_NET.PortTypeEnum.TCPIP, .TCPAddress = "127.0.0.9", .TimeoutReply = 500}
+        Dim r As String = ""
+        Try
+            Assert.False(s.InitCommunication(r))
+            Assert.StartsWith("Inizializzazione TCPIP fallita!", r)
+            Assert.Equal("", s.Model_Info)
+        Finally
+            s.CloseCommunication()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PrintSingleCMDRestituisceIlCorpoDellaRisposta()
         Dim s = Collega()
         Try

@@ -75,7 +75,7 @@ Public Class frmStampanti
                 strStampaRiepilogativa = StampaRiepilogativa.Items.Item(CInt(Val(dr("StampaRiepilogativa").ToString))).ToString
             End If
 
-            Dim idx As Integer = dgStampanti.Rows.Add(dr("id_sys").ToString, dr("reparto").ToString, dr("com").ToString, dr("stampante"), getNomeStampante(CLng(dr("IdStampanteControllo").ToString)).ToString, dr("fontSize").ToString, strStampaRiepilogativa, dr("note").ToString, dr("ip").ToString)
+            Dim idx As Integer = dgStampanti.Rows.Add(dr("id_sys").ToString, dr("reparto").ToString, dr("com").ToString, dr("stampante"), getNomeStampante(CLng(Val(dr("IdStampanteControllo").ToString))).ToString, dr("fontSize").ToString, strStampaRiepilogativa, dr("note").ToString, dr("ip").ToString)
 
             If Val(dr("IdDeviazione").ToString) > 0 Then
                 dgStampanti.Rows(idx).Cells("id_sys").Style.BackColor = Color.Yellow

@@ -249,19 +249,20 @@ Module mdlMain
         End If
         '<<<< Gestione attivazione
 
-        m_Local_Dir_Application = My.Application.Info.DirectoryPath & "\"
+        ' The system separator, so that GDI+ (Image.FromFile), which Mono's path mapping does not reach, finds the files.
+        m_Local_Dir_Application = My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar
 
-        m_Local_Dir_Temp = My.Application.Info.DirectoryPath & "\" & "Temp\"
+        m_Local_Dir_Temp = My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "Temp" & IO.Path.DirectorySeparatorChar
         My.Computer.FileSystem.CreateDirectory(m_Local_Dir_Temp)
-        m_Local_Dir_Config = My.Application.Info.DirectoryPath & "\" & "Config\"
+        m_Local_Dir_Config = My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "Config" & IO.Path.DirectorySeparatorChar
         My.Computer.FileSystem.CreateDirectory(m_Local_Dir_Config)
-        m_Local_Dir_RegCassa = My.Application.Info.DirectoryPath & "\" & "Reg\"
+        m_Local_Dir_RegCassa = My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "Reg" & IO.Path.DirectorySeparatorChar
         My.Computer.FileSystem.CreateDirectory(m_Local_Dir_RegCassa)
-        m_Local_Dir_Image = My.Application.Info.DirectoryPath & "\" & "Image\"
+        m_Local_Dir_Image = My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "Image" & IO.Path.DirectorySeparatorChar
         My.Computer.FileSystem.CreateDirectory(m_Local_Dir_Image)
-        m_Local_Dir_Backup = My.Application.Info.DirectoryPath & "\" & "Backup\"
+        m_Local_Dir_Backup = My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "Backup" & IO.Path.DirectorySeparatorChar
         My.Computer.FileSystem.CreateDirectory(m_Local_Dir_Backup)
-        m_Local_Dir_Download = My.Application.Info.DirectoryPath & "\" & "Download\"
+        m_Local_Dir_Download = My.Application.Info.DirectoryPath & IO.Path.DirectorySeparatorChar & "Download" & IO.Path.DirectorySeparatorChar
         My.Computer.FileSystem.CreateDirectory(m_Local_Dir_Download)
 
         getXMLConnection()

@@ -8,14 +8,15 @@ Public Module Ambiente
 
     Public Sub Inizializza()
         If m_Pronto Then Return
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "\"
+        Dim sep As Char = IO.Path.DirectorySeparatorChar
+        Dim d As String = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(sep) & sep
         m_Local_Dir_Application = d
-        m_Local_Dir_Temp = d & "Temp\"
-        m_Local_Dir_Config = d & "Config\"
-        m_Local_Dir_RegCassa = d & "Reg\"
-        m_Local_Dir_Image = d & "Image\"
-        m_Local_Dir_Backup = d & "Backup\"
-        m_Local_Dir_Download = d & "Download\"
+        m_Local_Dir_Temp = d & "Temp" & sep
+        m_Local_Dir_Config = d & "Config" & sep
+        m_Local_Dir_RegCassa = d & "Reg" & sep
+        m_Local_Dir_Image = d & "Image" & sep
+        m_Local_Dir_Backup = d & "Backup" & sep
+        m_Local_Dir_Download = d & "Download" & sep
         For Each s In {m_Local_Dir_Temp, m_Local_Dir_Config, m_Local_Dir_RegCassa, m_Local_Dir_Image, m_Local_Dir_Backup, m_Local_Dir_Download}
             IO.Directory.CreateDirectory(s)
         Next

@@ -197,6 +197,23 @@ Public Class PagamentiTests
         End Try
     End Sub
 
+    <Theory>
+    <InlineData("MYPOS", "frmKPayMyPos")>
+    <InlineData("RALVERIX", "frmKPayRalveRix")>
+    Public Sub AltF12NonApprovaFuoriDallaDemo(metodo As String, modulo As String)
+        Try
+            Prepara(metodo, "BIBITA F12 " & metodo, 2D, 1)
+            Dim documenti = Ultimo("Documenti")
+            Decidi(metodo, False)
+            If metodo = "RALVERIX" Then Smartphone("cancel")
+            Assert.NotEqual(DialogResult.OK, Paga(Sub() Quando(Of Form)(Function(f) f.Name = modulo,
+                                                                        Sub(f) GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F12 Or Keys.Alt)}))))
+            Assert.Equal(documenti, Ultimo("Documenti"))
+        Finally
+            Ripristina()
+        End Try
+    End Sub
+
     ''' <summary>The card scanned into the form, then Enter as the scanner sends it.</summary>
     Private Shared Sub Tessera(codice As String)
         Quando(Of frmKPayFidelityCard)(Function(f) True,

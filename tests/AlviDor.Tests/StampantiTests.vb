@@ -177,7 +177,8 @@ Public Class StampantiTests
         Try
             Ambiente.Inizializza()
             Assert.True(OpenConnection())
-            Stampante("BAR ELENCO", "ESC/POS", "", "127.0.0.1")
+            ' a printer stored without a mirror printer (IdStampanteControllo NULL)
+            Ambiente.Sql("INSERT INTO Stampanti (numero, reparto, stampante, ip) VALUES (0, 'BAR ELENCO', 'ESC/POS', '127.0.0.1')")
             Stampanti(Sub(f)
                           Assert.Equal("127.0.0.1", Riga(f, "BAR ELENCO").Cells("Ip").Value)
                           ' a new printer typed in the last row, then saved

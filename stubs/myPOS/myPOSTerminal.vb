@@ -2,7 +2,7 @@
 ' port; used by mdlMain (instance at start-up) and frmKPayMyPos. No terminal is attached: the stand-in keeps the
 ' terminal state (offline until Initialize, ready, busy during a purchase), checks the parameters, and answers a
 ' purchase on a background thread like the SDK. Every purchase is DECLINED unless a test (or a person) has set
-' myPOSTerminal.StandInApprova = True.
+' myPOSTerminal.StandInApprova = True (a person trying the kiosk: start it with MYPOS_STANDIN_APPROVA=1).
 Imports System.Text.RegularExpressions
 Imports System.Threading
 
@@ -72,8 +72,8 @@ Namespace myPOS
 
     Public Class myPOSTerminal
 
-        ''' <summary>Test switch: when True the (absent) card holder's bank approves purchases. Default False: declined.</summary>
-        Public Shared Property StandInApprova As Boolean = False
+        ''' <summary>When True the (absent) card holder's bank approves purchases. Default declined, unless the process was started with MYPOS_STANDIN_APPROVA=1.</summary>
+        Public Shared Property StandInApprova As Boolean = Environment.GetEnvironmentVariable("MYPOS_STANDIN_APPROVA") = "1"
 
         ''' <summary>Milliseconds the simulated card holder takes before the terminal answers a purchase.</summary>
         Public Shared Property StandInRitardoMs As Integer = 1500

@@ -63,7 +63,7 @@ Public Class ArticoliTests
     <Fact>
     Public Sub CercaEApreUnArticoloConLaSuaCategoriaEStampante()
         Dim c = Categoria("AR1")
-        Ambiente.Sql("INSERT INTO Stampanti (numero, reparto, stampante) VALUES (1, 'CUCINA AR1', 'ESC/POS')")
+        Ambiente.Sql("INSERT INTO Stampanti (numero, reparto, stampante, ip) VALUES (1, 'CUCINA AR1', 'ESC/POS', '127.0.0.1')")
         Dim stampante = CInt(Valore("SELECT max(id_sys) FROM Stampanti"))
         Dim id = Articolo("MARGHERITA AR1", c, 1.2D, 7.5D)
         Ambiente.Sql("UPDATE Articoli SET StampanteReparto=" & stampante & " WHERE id_sys=" & id)

@@ -13,6 +13,7 @@ Public Class PagamentiTests
     ' Text of the QR code on the receipt screen the test closed last (Nothing when none was shown).
     Private Shared m_QR As String
     Private Shared ReadOnly m_Timer As New List(Of Timer)
+    Private Shared m_Errore As Exception
 
 #Region "helpers"
     Private Shared Function Controllo(percorso As String, Optional leggi As Boolean = False) As String
@@ -42,7 +43,11 @@ Public Class PagamentiTests
                                 Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso cond(x))
                                 If f Is Nothing Then Return
                                 tm.Stop()
-                                azione(f)
+                                Try
+                                    azione(f)
+                                Catch ex As Exception
+                                    m_Errore = If(m_Errore, ex)   ' the program may swallow it (e.g. EndPay around the receipt screen)
+                                End Try
                             End Sub
         tm.Start()
         m_Timer.Add(tm)
@@ -93,6 +98,7 @@ Public Class PagamentiTests
         getXMLConnection()
         m_config_reg_digital = False
         Global.myPOS.myPOSTerminal.StandInApprova = False
+        Global.myPOS.myPOSTerminal.StandInRitardoMs = 1500
         m_TableOrder.Rows.Clear()
     End Sub
 
@@ -104,6 +110,7 @@ Public Class PagamentiTests
     Private Shared Function Paga(Optional durante As Action = Nothing) As DialogResult
         Dim esito As DialogResult
         m_QR = Nothing
+        m_Errore = Nothing
         UI.Esegui(Sub()
                       Dim f = AlviDor.My.MyProject.Forms.frmKCheckout
                       Try
@@ -125,6 +132,7 @@ Public Class PagamentiTests
                           m_Timer.Clear()
                       End Try
                   End Sub)
+        If m_Errore IsNot Nothing Then Throw New Exception("on the payment forms: " & m_Errore.Message, m_Errore)
         Return esito
     End Function
 
@@ -206,6 +214,8 @@ Public Class PagamentiTests
             Dim documenti = Ultimo("Documenti")
             Decidi(metodo, False)
             If metodo = "RALVERIX" Then Smartphone("cancel")
+            ' the card holder takes longer than the key press and its 2 s message
+            Global.myPOS.myPOSTerminal.StandInRitardoMs = 4000
             Assert.NotEqual(DialogResult.OK, Paga(Sub() Quando(Of Form)(Function(f) f.Name = modulo,
                                                                         Sub(f) GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F12 Or Keys.Alt)}))))
             Assert.Equal(documenti, Ultimo("Documenti"))

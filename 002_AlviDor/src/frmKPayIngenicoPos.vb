@@ -301,13 +301,10 @@ Public Class frmKPayIngenicoPos
         End Try
         m_PayResult = bolResult
 
-        ' EndPay updates controls and sets DialogResult, so a call from the driver thread is
-        ' posted to the UI thread.
-        If InvokeRequired Then
-            BeginInvoke(New Action(Sub() EndPay()))
-        Else
-            EndPay()
-        End If
+        ' EndPay updates controls and sets DialogResult, so it is posted from the driver thread to the
+        ' UI thread (always: under Mono InvokeRequired may answer False here, and EndPay on this thread
+        ' would end in Closing aborting this very thread, leaving the form open).
+        BeginInvoke(New Action(Sub() EndPay()))
         Return bolResult
     End Function
 

@@ -56,11 +56,7 @@ Public Class DitronCassa
                 Esito(ctx, 400, "invalid json") : Return
             End Try
         End If
-        Dim v = Function(k As String) As String
-                    Dim e As JsonElement
-                    If dati Is Nothing OrElse Not dati.TryGetValue(k, e) OrElse e.ValueKind <> JsonValueKind.String Then Return Nothing
-                    Return e.GetString()
-                End Function
+        Dim v = Function(k As String) Stringa(dati, k)
 
         SyncLock m_cassa
             Select Case metodo & " " & percorso
@@ -75,7 +71,7 @@ Public Class DitronCassa
                         m_descrizione = If(v("description"), "")
                         m_cassa.Dovuto = importo : m_cassa.Inserito = 0 : m_cassa.Erogato = 0 : m_cassa.NonErogato = 0
                         m_stato = "CREATED"
-                        Json(ctx, 200, New Dictionary(Of String, Object) From {{"token", m_token}, {"transactionStatus", m_stato}, {"resCode", 0}, {"resDescription", "SUCCESS"}})
+                        Accettato(ctx)
                     End If
                 Case "POST /beginPayment"
                     If v("token") <> m_token OrElse m_stato <> "CREATED" Then
@@ -83,7 +79,7 @@ Public Class DitronCassa
                     Else
                         m_cassa.Inizia(m_cassa.Dovuto)
                         m_stato = "RUNNING"
-                        Json(ctx, 200, New Dictionary(Of String, Object) From {{"token", m_token}, {"transactionStatus", m_stato}, {"resCode", 0}, {"resDescription", "SUCCESS"}})
+                        Accettato(ctx)
                     End If
                 Case "GET /pay"
                     If ctx.Request.QueryString("token") <> m_token OrElse m_token = "" Then
@@ -105,7 +101,7 @@ Public Class DitronCassa
                         ' a payment already aborted on the machine is answered as it is
                         If m_stato = "RUNNING" Then m_cassa.Annulla() Else If m_stato = "CREATED" Then Console.WriteLine("annullato prima dell'inizio")
                         m_stato = "ABORTED"
-                        Json(ctx, 200, New Dictionary(Of String, Object) From {{"token", m_token}, {"transactionStatus", m_stato}, {"resCode", 0}, {"resDescription", "SUCCESS"}})
+                        Accettato(ctx)
                     End If
                 Case Else
                     Esito(ctx, 404, "not found")
@@ -116,6 +112,11 @@ Public Class DitronCassa
     ' Called under the lock after money is put in: once paid, the payment is over.
     Private Sub DopoInserimento()
         If m_cassa.Stato = "pagato" Then m_stato = "TERMINATED"
+    End Sub
+
+    ' The answer to an accepted request: the token and the payment's state.
+    Private Sub Accettato(ctx As HttpListenerContext)
+        Json(ctx, 200, New Dictionary(Of String, Object) From {{"token", m_token}, {"transactionStatus", m_stato}, {"resCode", 0}, {"resDescription", "SUCCESS"}})
     End Sub
 
     Private Sub Esito(ctx As HttpListenerContext, codice As Integer, testo As String)

@@ -10,27 +10,19 @@
 ' Only loopback addresses (127.x.x.x) are accepted.
 Imports System.Net
 Imports System.Text
+Imports System.Text.Json
 Imports System.Threading
 
 Module Program
 
     Sub Main(args As String())
         Encoding.RegisterProvider(CodePagesEncodingProvider.Instance)
-        If args.Length < 1 Then Uso()
-        Dim opzioni As New Dictionary(Of String, String)
-        For i = 1 To args.Length - 1 Step 2
-            If i + 1 >= args.Length OrElse Not args(i).StartsWith("--") Then Uso()
-            opzioni(args(i).Substring(2)) = args(i + 1)
-        Next
-        Dim ascolto As String = Nothing, controllo As String = Nothing, pty As String = Nothing
-        Dim uscita As String = Nothing, cartella As String = Nothing
-        opzioni.TryGetValue("listen", ascolto)
-        opzioni.TryGetValue("control", controllo)
-        opzioni.TryGetValue("pty-link", pty)
-        opzioni.TryGetValue("out", uscita)
-        opzioni.TryGetValue("folder", cartella)
-        If ascolto IsNot Nothing Then Controlla(ascolto)
-        If controllo IsNot Nothing Then Controlla(controllo)
+        Dim opzioni = LeggiOpzioni(args)
+        If opzioni Is Nothing Then Uso()
+        Dim ascolto = Opzione(opzioni, "listen"), controllo = Opzione(opzioni, "control"), pty = Opzione(opzioni, "pty-link")
+        Dim uscita = Opzione(opzioni, "out"), cartella = Opzione(opzioni, "folder")
+        If ascolto IsNot Nothing Then ControllaLoopback(ascolto, "--listen/--control")
+        If controllo IsNot Nothing Then ControllaLoopback(controllo, "--listen/--control")
 
         Select Case args(0).ToLower
             Case "escpos"
@@ -51,15 +43,6 @@ Module Program
                 Uso()
         End Select
         Thread.Sleep(Timeout.Infinite)
-    End Sub
-
-    Private Sub Controlla(indirizzo As String)
-        Dim i = indirizzo.LastIndexOf(":"c)
-        Dim ip As IPAddress = Nothing
-        If i < 0 OrElse Not IPAddress.TryParse(indirizzo.Substring(0, i), ip) OrElse ip.GetAddressBytes()(0) <> 127 Then
-            Console.Error.WriteLine("--listen/--control must be a loopback address 127.x.x.x:port")
-            Environment.Exit(2)
-        End If
     End Sub
 
     Private Sub Uso()
@@ -105,6 +88,13 @@ Module Program
         Using r As New IO.StreamReader(ctx.Request.InputStream, Encoding.UTF8)
             Return r.ReadToEnd()
         End Using
+    End Function
+
+    ''' <summary>The string value of a field of a JSON request; Nothing when missing or not a string.</summary>
+    Public Function Stringa(dati As Dictionary(Of String, JsonElement), nome As String) As String
+        Dim e As JsonElement
+        If dati Is Nothing OrElse Not dati.TryGetValue(nome, e) OrElse e.ValueKind <> JsonValueKind.String Then Return Nothing
+        Return e.GetString()
     End Function
 
 End Module

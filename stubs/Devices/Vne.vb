@@ -36,11 +36,7 @@ Public Class Vne
             Json(ctx, Errore(0, "invalid json"))
             Return
         End Try
-        Dim v = Function(k As String) As String
-                    Dim e As JsonElement
-                    If richiesta Is Nothing OrElse Not richiesta.TryGetValue(k, e) OrElse e.ValueKind <> JsonValueKind.String Then Return Nothing
-                    Return e.GetString()
-                End Function
+        Dim v = Function(k As String) Stringa(richiesta, k)
         Dim tipo As Integer
         If Not Integer.TryParse(v("tipo"), tipo) Then
             Json(ctx, Errore(0, "tipo missing (a string)"))

@@ -12,7 +12,6 @@
 ' ALLEG ON, ALLEG RIGA='<text>', ALLEG FINE open, print and close a non-fiscal document.
 ' Amounts use a dot ("03.50"). Other lines (the RCH-style "=K", "=o", "=""/(…)", "=C3", "=T…" the class also
 ' writes) are unknown to WinEcr and refused.
-Imports System.Globalization
 Imports System.IO
 Imports System.Text
 Imports System.Threading
@@ -190,23 +189,6 @@ Public Class Ditron
         Dim v As String = Nothing
         If p.TryGetValue(nome, v) Then Return v
         Return ""
-    End Function
-
-    Private Shared Function Testo(e As Cassa.Esito) As String
-        If e = Cassa.Esito.Ok Then Return Nothing
-        Return e.ToString()
-    End Function
-
-    Private Shared Function Numero(s As String) As Decimal
-        Dim v As Decimal
-        If s <> "" AndAlso s.All(Function(c) Char.IsDigit(c) OrElse c = "."c) AndAlso
-           Decimal.TryParse(s, NumberStyles.AllowDecimalPoint, CultureInfo.InvariantCulture, v) Then Return v
-        Return -1
-    End Function
-
-    Private Shared Function Intero(s As String) As Integer
-        If s = "" OrElse s.Length > 9 OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
-        Return CInt(s)
     End Function
 
 End Class

@@ -14,8 +14,6 @@
 ' layout FiscalPrintMatricolaRT slices), 4020 (AGE link test), 8006 (journal read, data ddMMyyddMMyy), 1132/1133
 ' (digital copy settings, accepted). Amounts must be whole cents written with digits only.
 Imports System.Globalization
-Imports System.IO
-Imports System.Net
 Imports System.Security
 Imports System.Text
 Imports System.Xml
@@ -29,40 +27,7 @@ Public Class Epson
     End Sub
 
     Public Sub Avvia(indirizzo As String)
-        Dim server As New HttpListener()
-        server.Prefixes.Add("http://" & indirizzo & "/")
-        If indirizzo.StartsWith("127.0.0.1:") Then server.Prefixes.Add("http://localhost:" & indirizzo.Substring(10) & "/")
-        server.Start()
-        m_cassa.Log("XML in ascolto su http://" & indirizzo & "/xml/printer.htm")
-        Do
-            Dim ctx = server.GetContext()
-            Dim risposta As String
-            Dim stato = 200
-            If ctx.Request.HttpMethod <> "POST" OrElse ctx.Request.Url.AbsolutePath <> "/xml/printer.htm" Then
-                stato = 404
-                risposta = "not found"
-            Else
-                Dim corpo As String = ""
-                Try
-                    Using r As New StreamReader(ctx.Request.InputStream, Encoding.UTF8)
-                        corpo = r.ReadToEnd()
-                    End Using
-                Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is IOException
-                    m_cassa.Log("richiesta interrotta: " & ex.Message)
-                End Try
-                risposta = Servi(corpo)
-            End If
-            Dim dati = Encoding.UTF8.GetBytes(risposta)
-            Try
-                ctx.Response.StatusCode = stato
-                ctx.Response.ContentType = "text/xml; charset=utf-8"
-                ctx.Response.ContentLength64 = dati.Length
-                ctx.Response.OutputStream.Write(dati, 0, dati.Length)
-                ctx.Response.Close()
-            Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is IOException
-                m_cassa.Log("risposta non consegnata: " & ex.Message)
-            End Try
-        Loop
+        ServiHttp(m_cassa, "XML", indirizzo, "/xml/printer.htm", AddressOf Servi)
     End Sub
 
     Public Function Servi(corpo As String) As String
@@ -233,20 +198,10 @@ Public Class Epson
         Return "directIO " & el.GetAttribute("command") & " non previsto"
     End Function
 
-    Private Shared Function Testo(e As Cassa.Esito) As String
-        If e = Cassa.Esito.Ok Then Return Nothing
-        Return e.ToString()
-    End Function
-
     ' Whole cents, digits only: "350" is 3,50. -1 otherwise ("110,00000000000001" included).
     Private Shared Function Centesimi(s As String) As Decimal
         If s = "" OrElse s.Length > 12 OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
         Return Decimal.Parse(s, CultureInfo.InvariantCulture) / 100D
-    End Function
-
-    Private Shared Function Intero(s As String) As Integer
-        If s = "" OrElse s.Length > 9 OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
-        Return CInt(s)
     End Function
 
 End Class

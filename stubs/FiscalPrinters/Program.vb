@@ -10,26 +10,22 @@
 '                           (SF20 protocol over UDP, reg_ip 127.0.0.2, reg_port 9101; or over serial)
 '   FiscalPrinters ditron   --watch <app working dir> --out <dir>    (file drop c:\ditron\scontrino.txt)
 ' Only loopback addresses (127.x.x.x) are accepted for --listen.
+Imports System.Globalization
 Imports System.IO
 Imports System.Net
+Imports System.Text
 Imports System.Threading
 
 Module Program
 
     Sub Main(args As String())
-        If args.Length < 1 Then Uso()
-        Dim opzioni As New Dictionary(Of String, String)
-        For i = 1 To args.Length - 1 Step 2
-            If i + 1 >= args.Length OrElse Not args(i).StartsWith("--") Then Uso()
-            opzioni(args(i).Substring(2)) = args(i + 1)
-        Next
-        Dim uscita As String = Nothing
-        If Not opzioni.TryGetValue("out", uscita) Then Uso()
-        Dim ascolto As String = Nothing
-        opzioni.TryGetValue("listen", ascolto)
-        If ascolto IsNot Nothing Then Controlla(ascolto)
-        Dim pty As String = Nothing
-        opzioni.TryGetValue("pty-link", pty)
+        Dim opzioni = LeggiOpzioni(args)
+        If opzioni Is Nothing Then Uso()
+        Dim uscita = Opzione(opzioni, "out")
+        If uscita Is Nothing Then Uso()
+        Dim ascolto = Opzione(opzioni, "listen")
+        If ascolto IsNot Nothing Then ControllaLoopback(ascolto, "--listen")
+        Dim pty = Opzione(opzioni, "pty-link")
 
         Select Case args(0).ToLower
             Case "rch"
@@ -40,10 +36,7 @@ Module Program
                 Call New Epson(New Cassa("epson", uscita, "EY")).Avvia(ascolto)
             Case "xonxoff"
                 If ascolto Is Nothing AndAlso pty Is Nothing Then Uso()
-                Dim dialetto As String = Nothing
-                If Not opzioni.TryGetValue("dialect", dialetto) Then
-                    dialetto = If(ascolto IsNot Nothing AndAlso ascolto.EndsWith(":1471"), "1471", "std")
-                End If
+                Dim dialetto = If(Opzione(opzioni, "dialect"), If(ascolto IsNot Nothing AndAlso ascolto.EndsWith(":1471"), "1471", "std"))
                 Dim x As New XonXoff(New Cassa("xonxoff", uscita, "XO"), dialetto = "1471")
                 If pty IsNot Nothing Then x.AvviaSeriale(pty)
                 If ascolto IsNot Nothing Then x.Avvia(ascolto)
@@ -55,21 +48,12 @@ Module Program
                 If ascolto IsNot Nothing Then s.Avvia(ascolto)
                 Thread.Sleep(Timeout.Infinite)
             Case "ditron"
-                Dim cartella As String = Nothing
-                If Not opzioni.TryGetValue("watch", cartella) Then Uso()
+                Dim cartella = Opzione(opzioni, "watch")
+                If cartella Is Nothing Then Uso()
                 Call New Ditron(New Cassa("ditron", uscita, "DT")).Avvia(cartella)
             Case Else
                 Uso()
         End Select
-    End Sub
-
-    Private Sub Controlla(indirizzo As String)
-        Dim i = indirizzo.LastIndexOf(":"c)
-        Dim ip As IPAddress = Nothing
-        If i < 0 OrElse Not IPAddress.TryParse(indirizzo.Substring(0, i), ip) OrElse ip.GetAddressBytes()(0) <> 127 Then
-            Console.Error.WriteLine("--listen must be a loopback address 127.x.x.x:port")
-            Environment.Exit(2)
-        End If
     End Sub
 
     Private Sub Uso()
@@ -79,5 +63,66 @@ Module Program
                                 "       FiscalPrinters ditron --watch <dir> --out <dir>")
         Environment.Exit(2)
     End Sub
+
+    ' --- shared by the printer families ---
+
+    ''' <summary>Serves POST http://indirizzo/percorso (also as localhost) one request at a time, for ever: servi gets
+    ''' the body and gives the XML reply; anything else is 404. A dropped connection is logged.</summary>
+    Public Sub ServiHttp(cassa As Cassa, nome As String, indirizzo As String, percorso As String, servi As Func(Of String, String))
+        Dim server As New HttpListener()
+        server.Prefixes.Add("http://" & indirizzo & "/")
+        If indirizzo.StartsWith("127.0.0.1:") Then server.Prefixes.Add("http://localhost:" & indirizzo.Substring(10) & "/")
+        server.Start()
+        cassa.Log(nome & " in ascolto su http://" & indirizzo & percorso)
+        Do
+            Dim ctx = server.GetContext()
+            Dim risposta As String
+            Dim stato = 200
+            If ctx.Request.HttpMethod <> "POST" OrElse ctx.Request.Url.AbsolutePath <> percorso Then
+                stato = 404
+                risposta = "not found"
+            Else
+                Dim corpo As String = ""
+                Try
+                    Using r As New StreamReader(ctx.Request.InputStream, Encoding.UTF8)
+                        corpo = r.ReadToEnd()
+                    End Using
+                Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is IOException
+                    cassa.Log("richiesta interrotta: " & ex.Message)
+                End Try
+                risposta = servi(corpo)
+            End If
+            Dim dati = Encoding.UTF8.GetBytes(risposta)
+            Try
+                ctx.Response.StatusCode = stato
+                ctx.Response.ContentType = "text/xml; charset=utf-8"
+                ctx.Response.ContentLength64 = dati.Length
+                ctx.Response.OutputStream.Write(dati, 0, dati.Length)
+                ctx.Response.Close()
+            Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is IOException
+                cassa.Log("risposta non consegnata: " & ex.Message)
+            End Try
+        Loop
+    End Sub
+
+    ''' <summary>Nothing when the printer accepted, otherwise the name of the refusal.</summary>
+    Public Function Testo(e As Cassa.Esito) As String
+        If e = Cassa.Esito.Ok Then Return Nothing
+        Return e.ToString()
+    End Function
+
+    ''' <summary>A whole number of at most 9 digits; -1 otherwise.</summary>
+    Public Function Intero(s As String) As Integer
+        If s = "" OrElse s.Length > 9 OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
+        Return CInt(s)
+    End Function
+
+    ''' <summary>Digits with an optional decimal point ("03.50"); -1 otherwise.</summary>
+    Public Function Numero(s As String) As Decimal
+        Dim v As Decimal
+        If s <> "" AndAlso s.All(Function(c) Char.IsDigit(c) OrElse c = "."c) AndAlso
+           Decimal.TryParse(s, NumberStyles.AllowDecimalPoint, CultureInfo.InvariantCulture, v) Then Return v
+        Return -1
+    End Function
 
 End Module

@@ -6,6 +6,7 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Text
+Imports System.Threading
 
 Public Class Pty
 
@@ -68,6 +69,22 @@ Public Class Pty
 
     Public Sub Scrivi(dati As Byte())
         write(m_master, dati, New IntPtr(dati.Length))
+    End Sub
+
+    ' Hands what arrives to ricevi, for ever, on a thread of its own.
+    Public Sub Ascolta(ricevi As Action(Of Byte()))
+        Dim t As New Thread(
+            Sub()
+                Do
+                    Dim dati = Leggi()
+                    If dati.Length = 0 Then
+                        Thread.Sleep(50)
+                    Else
+                        ricevi(dati)
+                    End If
+                Loop
+            End Sub)
+        t.Start()
     End Sub
 
 End Class

@@ -14,9 +14,6 @@
 ' (unknown command, amount not in cents digits, department, payment type, discount). 17 and 3 are this
 ' stand-in's own choice; the driver treats every code but 20, 93 and 99 alike.
 Imports System.Globalization
-Imports System.IO
-Imports System.Net
-Imports System.Text
 Imports System.Xml
 
 Public Class Rch
@@ -40,40 +37,7 @@ Public Class Rch
     End Sub
 
     Public Sub Avvia(indirizzo As String)
-        Dim server As New HttpListener()
-        server.Prefixes.Add("http://" & indirizzo & "/")
-        If indirizzo.StartsWith("127.0.0.1:") Then server.Prefixes.Add("http://localhost:" & indirizzo.Substring(10) & "/")
-        server.Start()
-        m_cassa.Log("RCH in ascolto su http://" & indirizzo & "/service.cgi")
-        Do
-            Dim ctx = server.GetContext()
-            Dim risposta As String
-            Dim stato = 200
-            If ctx.Request.HttpMethod <> "POST" OrElse ctx.Request.Url.AbsolutePath <> "/service.cgi" Then
-                stato = 404
-                risposta = "not found"
-            Else
-                Dim corpo As String = ""
-                Try
-                    Using r As New StreamReader(ctx.Request.InputStream, Encoding.UTF8)
-                        corpo = r.ReadToEnd()
-                    End Using
-                Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is IOException
-                    m_cassa.Log("richiesta interrotta: " & ex.Message)
-                End Try
-                risposta = Servi(corpo)
-            End If
-            Dim dati = Encoding.UTF8.GetBytes(risposta)
-            Try
-                ctx.Response.StatusCode = stato
-                ctx.Response.ContentType = "text/xml; charset=utf-8"
-                ctx.Response.ContentLength64 = dati.Length
-                ctx.Response.OutputStream.Write(dati, 0, dati.Length)
-                ctx.Response.Close()
-            Catch ex As Exception When TypeOf ex Is HttpListenerException OrElse TypeOf ex Is IOException
-                m_cassa.Log("risposta non consegnata: " & ex.Message)
-            End Try
-        Loop
+        ServiHttp(m_cassa, "RCH", indirizzo, "/service.cgi", AddressOf Servi)
     End Sub
 
     Public Function Servi(corpo As String) As String
@@ -307,11 +271,6 @@ Public Class Rch
     Private Shared Function Centesimi(s As String) As Decimal
         If s = "" OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
         Return Decimal.Parse(s, CultureInfo.InvariantCulture) / 100D
-    End Function
-
-    Private Shared Function Intero(s As String) As Integer
-        If s = "" OrElse s.Length > 9 OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
-        Return CInt(s)
     End Function
 
     Private Shared Function Data6(s As String) As Date?

@@ -68,18 +68,7 @@ Public Class Sf20
         Dim p As New Pty(collegamento)
         m_cassa.Log("SF20 su seriale " & collegamento & " -> " & p.Percorso)
         Dim l As New Linea With {.Invia = AddressOf p.Scrivi}
-        Dim t As New Thread(
-            Sub()
-                Do
-                    Dim dati = p.Leggi()
-                    If dati.Length = 0 Then
-                        Thread.Sleep(50)
-                    Else
-                        Ricevi(l, dati, dati.Length)
-                    End If
-                Loop
-            End Sub)
-        t.Start()
+        p.Ascolta(Sub(dati) Ricevi(l, dati, dati.Length))
     End Sub
 
     Private Sub Ricevi(l As Linea, dati As Byte(), n As Integer)
@@ -256,18 +245,6 @@ Public Class Sf20
 
     Private Shared Function Campi(barre As Integer, attese As Integer) As String
         Return If(barre < attese, "01", "02")
-    End Function
-
-    Private Shared Function Numero(s As String) As Decimal
-        Dim v As Decimal
-        If s <> "" AndAlso s.All(Function(c) Char.IsDigit(c) OrElse c = "."c) AndAlso
-           Decimal.TryParse(s, NumberStyles.AllowDecimalPoint, CultureInfo.InvariantCulture, v) Then Return v
-        Return -1
-    End Function
-
-    Private Shared Function Intero(s As String) As Integer
-        If s = "" OrElse s.Length > 9 OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
-        Return CInt(s)
     End Function
 
 End Class

@@ -72,18 +72,7 @@ Public Class XonXoff
         Dim p As New Pty(collegamento)
         m_cassa.Log("XON/XOFF su seriale " & collegamento & " -> " & p.Percorso)
         Dim l As New Lettore
-        Dim t As New Thread(
-            Sub()
-                Do
-                    Dim dati = p.Leggi()
-                    If dati.Length = 0 Then
-                        Thread.Sleep(50)
-                    Else
-                        Ricevi(l, dati, dati.Length)
-                    End If
-                Loop
-            End Sub)
-        t.Start()
+        p.Ascolta(Sub(dati) Ricevi(l, dati, dati.Length))
     End Sub
 
     Private Sub Ricevi(l As Lettore, dati As Byte(), n As Integer)
@@ -237,11 +226,6 @@ Public Class XonXoff
         Return "tasto '" & ch & "' sconosciuto"
     End Function
 
-    Private Shared Function Testo(e As Cassa.Esito) As String
-        If e = Cassa.Esito.Ok Then Return Nothing
-        Return e.ToString()
-    End Function
-
     ' Standard dialect: cents, digits only. Dialect 1471: a decimal number with a dot. -1 when not valid.
     Private Function Valore(s As String) As Decimal
         If s Is Nothing OrElse s = "" Then Return -1
@@ -258,11 +242,6 @@ Public Class XonXoff
         Dim v As Decimal
         If Decimal.TryParse(s, NumberStyles.AllowDecimalPoint, CultureInfo.InvariantCulture, v) Then Return v
         Return -1
-    End Function
-
-    Private Shared Function Intero(s As String) As Integer
-        If s = "" OrElse s.Length > 9 OrElse Not s.All(AddressOf Char.IsDigit) Then Return -1
-        Return CInt(s)
     End Function
 
 End Class

@@ -1,6 +1,6 @@
 ' Stand-in for the Guna.UI2.WinForms control library (Guna.UI2.dll): shared pieces used by the stand-in controls
 ' (rounded-rectangle drawing, the CustomizableEdges / DisabledState / ShadowDecoration sub-objects the designers
-' set, the ThumbStyle enum). Only the members the AlviDor forms use.
+' set, the ThumbStyle enum, the base classes of the self-painted controls). Only the members the AlviDor forms use.
 Imports System.ComponentModel
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
@@ -16,23 +16,22 @@ End Namespace
 
 Namespace Guna.UI2.WinForms
 
+    ''' <summary>Base of the sub-objects the designers set (CustomizableEdges, DisabledState, ShadowDecoration):
+    ''' every change calls Cambio, the owning control's Invalidate.</summary>
+    Public MustInherit Class Impostazioni
+        Friend Cambio As Action
+
+        Protected Sub Cambiato()
+            If Cambio IsNot Nothing Then Cambio()
+        End Sub
+    End Class
+
     ''' <summary>Which corners a BorderRadius rounds (all by default).</summary>
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class CustomizableEdges
-        Private ReadOnly m_Cambio As Action
+        Inherits Impostazioni
+
         Private m_TL As Boolean = True, m_TR As Boolean = True, m_BL As Boolean = True, m_BR As Boolean = True
-
-        Public Sub New()
-            Me.New(Nothing)
-        End Sub
-
-        Friend Sub New(cambio As Action)
-            m_Cambio = cambio
-        End Sub
-
-        Private Sub Cambiato()
-            If m_Cambio IsNot Nothing Then m_Cambio()
-        End Sub
 
         Public Property TopLeft As Boolean
             Get
@@ -71,21 +70,10 @@ Namespace Guna.UI2.WinForms
     ''' <summary>Colours a control uses while Enabled = False (Color.Empty = keep the normal one).</summary>
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class ButtonState
-        Private ReadOnly m_Cambio As Action
+        Inherits Impostazioni
+
         Private m_Fore As Color = Color.Empty, m_Fill As Color = Color.Empty
         Private m_Border As Color = Color.Empty, m_CustomBorder As Color = Color.Empty
-
-        Public Sub New()
-            Me.New(Nothing)
-        End Sub
-
-        Friend Sub New(cambio As Action)
-            m_Cambio = cambio
-        End Sub
-
-        Private Sub Cambiato()
-            If m_Cambio IsNot Nothing Then m_Cambio()
-        End Sub
 
         Public Property ForeColor As Color
             Get
@@ -125,21 +113,10 @@ Namespace Guna.UI2.WinForms
     ''' Depth its opacity (0-255).</summary>
     <TypeConverter(GetType(ExpandableObjectConverter))>
     Public Class ShadowDecoration
-        Private ReadOnly m_Cambio As Action
+        Inherits Impostazioni
+
         Private m_Enabled As Boolean = False, m_Color As Color = Color.Black
         Private m_Depth As Integer = 100, m_Shadow As Padding = New Padding(0, 0, 5, 5), m_Radius As Integer = 0
-
-        Public Sub New()
-            Me.New(Nothing)
-        End Sub
-
-        Friend Sub New(cambio As Action)
-            m_Cambio = cambio
-        End Sub
-
-        Private Sub Cambiato()
-            If m_Cambio IsNot Nothing Then m_Cambio()
-        End Sub
 
         Public Property Enabled As Boolean
             Get
@@ -183,8 +160,117 @@ Namespace Guna.UI2.WinForms
         End Property
     End Class
 
+    ''' <summary>Base of the controls that paint a rounded body on a transparent background (Guna2VScrollBar and,
+    ''' through ControlloConTesto, Guna2Button and Guna2Chip): FillColor, BorderRadius, AutoRoundedCorners.</summary>
+    Public MustInherit Class ControlloArrotondato
+        Inherits Control
+
+        Private m_Fill As Color = Color.FromArgb(94, 148, 255)
+        Private m_BorderRadius As Integer = 0
+        Private m_AutoRounded As Boolean = False
+
+        Protected Sub New()
+            SetStyle(Disegno.Stili, True)
+            BackColor = Color.Transparent
+        End Sub
+
+        Public Property FillColor As Color
+            Get
+                Return m_Fill
+            End Get
+            Set(value As Color)
+                m_Fill = value : Invalidate()
+            End Set
+        End Property
+
+        Public Property BorderRadius As Integer
+            Get
+                Return m_BorderRadius
+            End Get
+            Set(value As Integer)
+                m_BorderRadius = Math.Max(0, value) : Invalidate()
+            End Set
+        End Property
+
+        Public Property AutoRoundedCorners As Boolean
+            Get
+                Return m_AutoRounded
+            End Get
+            Set(value As Boolean)
+                m_AutoRounded = value : Invalidate()
+            End Set
+        End Property
+
+        ''' <summary>The radius used for r: BorderRadius, or half the short side (less 1) with AutoRoundedCorners.</summary>
+        Protected Function RaggioPer(r As RectangleF) As Single
+            If m_AutoRounded Then Return Math.Max(0.0F, Math.Min(r.Width, r.Height) / 2.0F - 1.0F)
+            Return m_BorderRadius
+        End Function
+    End Class
+
+    ''' <summary>Base of Guna2Button and Guna2Chip: a rounded body with a border (BorderColor, BorderThickness) and a
+    ''' white text (TextAlign, inside Padding); text, Enabled and Padding changes redraw.</summary>
+    Public MustInherit Class ControlloConTesto
+        Inherits ControlloArrotondato
+
+        Private m_BorderColor As Color = Color.DarkGray
+        Private m_BorderThickness As Integer = 0
+        Private m_TextAlign As HorizontalAlignment = HorizontalAlignment.Center
+
+        Protected Sub New()
+            ForeColor = Color.White
+            Font = New Font("Segoe UI", 9.0F)
+        End Sub
+
+        Public Property BorderColor As Color
+            Get
+                Return m_BorderColor
+            End Get
+            Set(value As Color)
+                m_BorderColor = value : Invalidate()
+            End Set
+        End Property
+
+        Public Property BorderThickness As Integer
+            Get
+                Return m_BorderThickness
+            End Get
+            Set(value As Integer)
+                m_BorderThickness = Math.Max(0, value) : Invalidate()
+            End Set
+        End Property
+
+        Public Property TextAlign As HorizontalAlignment
+            Get
+                Return m_TextAlign
+            End Get
+            Set(value As HorizontalAlignment)
+                m_TextAlign = value : Invalidate()
+            End Set
+        End Property
+
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            MyBase.OnTextChanged(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnEnabledChanged(e As EventArgs)
+            MyBase.OnEnabledChanged(e)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnPaddingChanged(e As EventArgs)
+            MyBase.OnPaddingChanged(e)
+            Invalidate()
+        End Sub
+    End Class
+
     ''' <summary>Drawing helpers shared by the stand-in controls.</summary>
     Friend Module Disegno
+
+        ''' <summary>The styles of the controls that paint themselves on a transparent background.</summary>
+        Public Const Stili As ControlStyles = ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or
+            ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw
 
         ''' <summary>Rounded rectangle; corners whose flag is False (edges may be Nothing = all) stay square.</summary>
         Public Function PercorsoArrotondato(r As RectangleF, raggio As Single, edges As CustomizableEdges) As GraphicsPath
@@ -206,12 +292,6 @@ Namespace Guna.UI2.WinForms
             If bl Then p.AddArc(r.Left, r.Bottom - d, d, d, 90, 90) Else p.AddLine(r.Left, r.Bottom, r.Left, r.Bottom)
             p.CloseFigure()
             Return p
-        End Function
-
-        ''' <summary>The radius actually used: half the short side with AutoRoundedCorners.</summary>
-        Public Function RaggioEffettivo(r As RectangleF, raggio As Integer, auto As Boolean) As Single
-            If auto Then Return Math.Max(0.0F, Math.Min(r.Width, r.Height) / 2.0F - 1.0F)
-            Return raggio
         End Function
 
         Public Function Scegli(normale As Color, disabilitato As Color, abilitato As Boolean) As Color
@@ -241,17 +321,21 @@ Namespace Guna.UI2.WinForms
             End If
         End Sub
 
-        Public Function FormatoTesto(allineamento As HorizontalAlignment) As StringFormat
-            Dim sf As New StringFormat()
-            sf.LineAlignment = StringAlignment.Center
-            Select Case allineamento
-                Case HorizontalAlignment.Left : sf.Alignment = StringAlignment.Near
-                Case HorizontalAlignment.Right : sf.Alignment = StringAlignment.Far
-                Case Else : sf.Alignment = StringAlignment.Center
-            End Select
-            sf.Trimming = StringTrimming.EllipsisCharacter
-            Return sf
-        End Function
+        ''' <summary>Text centred vertically in r, placed by allineamento, cut with an ellipsis (nothing when empty).</summary>
+        Public Sub DisegnaTesto(g As Graphics, r As Rectangle, testo As String, font As Font, colore As Color,
+                                allineamento As HorizontalAlignment)
+            If String.IsNullOrEmpty(testo) OrElse r.Width <= 0 OrElse r.Height <= 0 Then Return
+            Using sf As New StringFormat(), b As New SolidBrush(colore)
+                sf.LineAlignment = StringAlignment.Center
+                Select Case allineamento
+                    Case HorizontalAlignment.Left : sf.Alignment = StringAlignment.Near
+                    Case HorizontalAlignment.Right : sf.Alignment = StringAlignment.Far
+                    Case Else : sf.Alignment = StringAlignment.Center
+                End Select
+                sf.Trimming = StringTrimming.EllipsisCharacter
+                g.DrawString(testo, font, b, r, sf)
+            End Using
+        End Sub
 
         Public Sub Qualita(g As Graphics)
             g.SmoothingMode = SmoothingMode.AntiAlias

@@ -8,83 +8,22 @@ Imports System.Windows.Forms
 Namespace Guna.UI2.WinForms
 
     Public Class Guna2Button
-        Inherits Control
+        Inherits ControlloConTesto
 
-        Private m_Fill As Color = Color.FromArgb(94, 148, 255)
-        Private m_BorderColor As Color = Color.DarkGray
-        Private m_BorderThickness As Integer = 0
-        Private m_BorderRadius As Integer = 0
-        Private m_AutoRounded As Boolean = False
         Private m_Image As Image = Nothing
         Private m_ImageSize As Size = New Size(20, 20)
         Private m_ImageOffset As Point = Point.Empty
         Private m_ImageAlign As HorizontalAlignment = HorizontalAlignment.Center
-        Private m_TextAlign As HorizontalAlignment = HorizontalAlignment.Center
         Private ReadOnly m_Disabled As ButtonState
         Private ReadOnly m_Edges As CustomizableEdges
         Private ReadOnly m_Shadow As ShadowDecoration
 
         Public Sub New()
-            m_Disabled = New ButtonState(AddressOf Invalidate)
-            m_Edges = New CustomizableEdges(AddressOf Invalidate)
-            m_Shadow = New ShadowDecoration(AddressOf Invalidate)
-            SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or
-                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                     ControlStyles.ResizeRedraw, True)
-            BackColor = Color.Transparent
-            ForeColor = Color.White
-            Font = New Font("Segoe UI", 9.0F)
+            m_Disabled = New ButtonState With {.Cambio = AddressOf Invalidate}
+            m_Edges = New CustomizableEdges With {.Cambio = AddressOf Invalidate}
+            m_Shadow = New ShadowDecoration With {.Cambio = AddressOf Invalidate}
             Size = New Size(180, 45)
         End Sub
-
-        Private Sub Ridisegna()
-            Invalidate()
-        End Sub
-
-        Public Property FillColor As Color
-            Get
-                Return m_Fill
-            End Get
-            Set(value As Color)
-                m_Fill = value : Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderColor As Color
-            Get
-                Return m_BorderColor
-            End Get
-            Set(value As Color)
-                m_BorderColor = value : Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderThickness As Integer
-            Get
-                Return m_BorderThickness
-            End Get
-            Set(value As Integer)
-                m_BorderThickness = Math.Max(0, value) : Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderRadius As Integer
-            Get
-                Return m_BorderRadius
-            End Get
-            Set(value As Integer)
-                m_BorderRadius = Math.Max(0, value) : Invalidate()
-            End Set
-        End Property
-
-        Public Property AutoRoundedCorners As Boolean
-            Get
-                Return m_AutoRounded
-            End Get
-            Set(value As Boolean)
-                m_AutoRounded = value : Invalidate()
-            End Set
-        End Property
 
         ''' <summary>Kept for the designers; state changes are drawn at once.</summary>
         Public Property Animated As Boolean = False
@@ -146,30 +85,6 @@ Namespace Guna.UI2.WinForms
             End Set
         End Property
 
-        Public Property TextAlign As HorizontalAlignment
-            Get
-                Return m_TextAlign
-            End Get
-            Set(value As HorizontalAlignment)
-                m_TextAlign = value : Invalidate()
-            End Set
-        End Property
-
-        Protected Overrides Sub OnTextChanged(e As EventArgs)
-            MyBase.OnTextChanged(e)
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnEnabledChanged(e As EventArgs)
-            MyBase.OnEnabledChanged(e)
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnPaddingChanged(e As EventArgs)
-            MyBase.OnPaddingChanged(e)
-            Invalidate()
-        End Sub
-
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             Dim g = e.Graphics
             Disegno.Qualita(g)
@@ -180,23 +95,21 @@ Namespace Guna.UI2.WinForms
                 ' The shadow is the body moved towards the side that has the larger room.
                 Dim ombra = corpo
                 ombra.Offset(s.Right - s.Left, s.Bottom - s.Top)
-                Dim rOmbra = If(m_Shadow.BorderRadius > 0, m_Shadow.BorderRadius,
-                                Disegno.RaggioEffettivo(corpo, m_BorderRadius, m_AutoRounded))
+                Dim rOmbra = If(m_Shadow.BorderRadius > 0, m_Shadow.BorderRadius, RaggioPer(corpo))
                 Disegno.DisegnaCorpo(g, ombra, rOmbra, m_Edges, Color.FromArgb(m_Shadow.Depth, m_Shadow.Color), Color.Empty, 0)
             End If
-            Dim raggio = Disegno.RaggioEffettivo(corpo, m_BorderRadius, m_AutoRounded)
-            Disegno.DisegnaCorpo(g, corpo, raggio, m_Edges,
-                                 Disegno.Scegli(m_Fill, m_Disabled.FillColor, Enabled),
-                                 Disegno.Scegli(m_BorderColor, m_Disabled.BorderColor, Enabled), m_BorderThickness)
+            Disegno.DisegnaCorpo(g, corpo, RaggioPer(corpo), m_Edges,
+                                 Disegno.Scegli(FillColor, m_Disabled.FillColor, Enabled),
+                                 Disegno.Scegli(BorderColor, m_Disabled.BorderColor, Enabled), BorderThickness)
             DisegnaContenuto(g, Rectangle.Round(corpo), Text, Font,
                              Disegno.Scegli(ForeColor, m_Disabled.ForeColor, Enabled),
-                             m_TextAlign, m_Image, m_ImageSize, m_ImageAlign, m_ImageOffset, Padding, Enabled)
+                             TextAlign, m_Image, m_ImageSize, m_ImageAlign, m_ImageOffset, Padding, Enabled)
             MyBase.OnPaint(e)
         End Sub
 
         ''' <summary>Image and text: the image is placed in the body by ImageAlign (vertically centred) and moved by
         ''' ImageOffset; the text goes in the body less Padding. With both centred they sit side by side.</summary>
-        Friend Shared Sub DisegnaContenuto(g As Graphics, corpo As Rectangle, testo As String, font As Font, colore As Color,
+        Private Shared Sub DisegnaContenuto(g As Graphics, corpo As Rectangle, testo As String, font As Font, colore As Color,
                                           allTesto As HorizontalAlignment, img As Image, imgSize As Size,
                                           allImg As HorizontalAlignment, offset As Point, pad As Padding, abilitato As Boolean)
             Dim rTesto As New Rectangle(corpo.X + pad.Left, corpo.Y + pad.Top, corpo.Width - pad.Horizontal, corpo.Height - pad.Vertical)
@@ -229,11 +142,7 @@ Namespace Guna.UI2.WinForms
                     End Using
                 End If
             End If
-            If haTesto AndAlso rTesto.Width > 0 AndAlso rTesto.Height > 0 Then
-                Using sf = Disegno.FormatoTesto(allTesto), b As New SolidBrush(colore)
-                    g.DrawString(testo, font, b, rTesto, sf)
-                End Using
-            End If
+            Disegno.DisegnaTesto(g, rTesto, testo, font, colore, allTesto)
         End Sub
     End Class
 

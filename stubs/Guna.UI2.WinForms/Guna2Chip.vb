@@ -7,71 +7,16 @@ Imports System.Windows.Forms
 Namespace Guna.UI2.WinForms
 
     Public Class Guna2Chip
-        Inherits Control
+        Inherits ControlloConTesto
 
-        Private m_Fill As Color = Color.FromArgb(94, 148, 255)
-        Private m_BorderColor As Color = Color.FromArgb(94, 148, 255)
-        Private m_BorderThickness As Integer = 1
-        Private m_BorderRadius As Integer = 0
-        Private m_AutoRounded As Boolean = False
         Private m_IsClosable As Boolean = True
-        Private m_TextAlign As HorizontalAlignment = HorizontalAlignment.Center
         Private m_PremutoChiudi As Boolean = False
 
         Public Sub New()
-            SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or
-                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                     ControlStyles.ResizeRedraw, True)
-            BackColor = Color.Transparent
-            ForeColor = Color.White
-            Font = New Font("Segoe UI", 9.0F)
+            BorderColor = Color.FromArgb(94, 148, 255)
+            BorderThickness = 1
             Size = New Size(130, 30)
         End Sub
-
-        Public Property FillColor As Color
-            Get
-                Return m_Fill
-            End Get
-            Set(value As Color)
-                m_Fill = value : Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderColor As Color
-            Get
-                Return m_BorderColor
-            End Get
-            Set(value As Color)
-                m_BorderColor = value : Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderThickness As Integer
-            Get
-                Return m_BorderThickness
-            End Get
-            Set(value As Integer)
-                m_BorderThickness = Math.Max(0, value) : Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderRadius As Integer
-            Get
-                Return m_BorderRadius
-            End Get
-            Set(value As Integer)
-                m_BorderRadius = Math.Max(0, value) : Invalidate()
-            End Set
-        End Property
-
-        Public Property AutoRoundedCorners As Boolean
-            Get
-                Return m_AutoRounded
-            End Get
-            Set(value As Boolean)
-                m_AutoRounded = value : Invalidate()
-            End Set
-        End Property
 
         Public Property IsClosable As Boolean
             Get
@@ -82,34 +27,10 @@ Namespace Guna.UI2.WinForms
             End Set
         End Property
 
-        Public Property TextAlign As HorizontalAlignment
-            Get
-                Return m_TextAlign
-            End Get
-            Set(value As HorizontalAlignment)
-                m_TextAlign = value : Invalidate()
-            End Set
-        End Property
-
         Private Function RettangoloChiusura() As Rectangle
             Dim lato = Math.Max(6, Math.Min(Height - 8, 16))
             Return New Rectangle(Width - lato - Math.Max(6, Height \ 4), (Height - lato) \ 2, lato, lato)
         End Function
-
-        Protected Overrides Sub OnTextChanged(e As EventArgs)
-            MyBase.OnTextChanged(e)
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnEnabledChanged(e As EventArgs)
-            MyBase.OnEnabledChanged(e)
-            Invalidate()
-        End Sub
-
-        Protected Overrides Sub OnPaddingChanged(e As EventArgs)
-            MyBase.OnPaddingChanged(e)
-            Invalidate()
-        End Sub
 
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             m_PremutoChiudi = m_IsClosable AndAlso e.Button = MouseButtons.Left AndAlso RettangoloChiusura().Contains(e.Location)
@@ -133,9 +54,9 @@ Namespace Guna.UI2.WinForms
             Dim g = e.Graphics
             Disegno.Qualita(g)
             Dim corpo As RectangleF = ClientRectangle
-            Dim raggio = Disegno.RaggioEffettivo(corpo, m_BorderRadius, m_AutoRounded)
+            Dim raggio = RaggioPer(corpo)
             Dim colTesto = If(Enabled, ForeColor, SystemColors.GrayText)
-            Disegno.DisegnaCorpo(g, corpo, raggio, Nothing, m_Fill, m_BorderColor, m_BorderThickness)
+            Disegno.DisegnaCorpo(g, corpo, raggio, Nothing, FillColor, BorderColor, BorderThickness)
             Dim rTesto As New Rectangle(Padding.Left + CInt(raggio / 2), Padding.Top,
                                         Width - Padding.Horizontal - CInt(raggio), Height - Padding.Vertical)
             If m_IsClosable Then
@@ -146,11 +67,7 @@ Namespace Guna.UI2.WinForms
                     g.DrawLine(pen, rc.Right - 3, rc.Top + 3, rc.Left + 3, rc.Bottom - 3)
                 End Using
             End If
-            If Not String.IsNullOrEmpty(Text) AndAlso rTesto.Width > 0 AndAlso rTesto.Height > 0 Then
-                Using sf = Disegno.FormatoTesto(m_TextAlign), b As New SolidBrush(colTesto)
-                    g.DrawString(Text, Font, b, rTesto, sf)
-                End Using
-            End If
+            Disegno.DisegnaTesto(g, rTesto, Text, Font, colTesto, TextAlign)
             MyBase.OnPaint(e)
         End Sub
     End Class

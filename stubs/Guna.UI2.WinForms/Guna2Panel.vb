@@ -21,10 +21,8 @@ Namespace Guna.UI2.WinForms
         Private ReadOnly m_Edges As CustomizableEdges
 
         Public Sub New()
-            m_Edges = New CustomizableEdges(AddressOf Invalidate)
-            SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or
-                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                     ControlStyles.ResizeRedraw, True)
+            m_Edges = New CustomizableEdges With {.Cambio = AddressOf Invalidate}
+            SetStyle(Disegno.Stili, True)
             BackColor = Color.Transparent
         End Sub
 

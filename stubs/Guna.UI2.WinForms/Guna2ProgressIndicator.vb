@@ -15,9 +15,7 @@ Namespace Guna.UI2.WinForms
         Private ReadOnly m_Timer As Timer
 
         Public Sub New()
-            SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or
-                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                     ControlStyles.ResizeRedraw, True)
+            SetStyle(Disegno.Stili, True)
             BackColor = Color.Transparent
             Size = New Size(90, 90)
             m_Timer = New Timer() With {.Interval = 100}

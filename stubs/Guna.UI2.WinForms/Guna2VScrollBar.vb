@@ -7,15 +7,12 @@ Imports System.Windows.Forms
 Namespace Guna.UI2.WinForms
 
     Public Class Guna2VScrollBar
-        Inherits Control
+        Inherits ControlloArrotondato
 
         Private m_Container As Control = Nothing
-        Private m_Fill As Color = Color.FromArgb(243, 243, 243)
         Private m_ThumbColor As Color = Color.FromArgb(170, 170, 170)
         Private m_ThumbStyle As Enums.ThumbStyle = Enums.ThumbStyle.Circular
         Private m_FillOffset As Padding = Padding.Empty
-        Private m_BorderRadius As Integer = 0
-        Private m_AutoRounded As Boolean = False
         Private m_ScrollbarSize As Integer = 18
         Private m_ThumbSize As Single = 20.0F
         Private m_Trascina As Boolean = False
@@ -32,11 +29,8 @@ Namespace Guna.UI2.WinForms
         Public Sub New()
             m_Controllo = New Timer() With {.Interval = 100}
             AddHandler m_Controllo.Tick, AddressOf ControllaContainer
-            SetStyle(ControlStyles.SupportsTransparentBackColor Or ControlStyles.UserPaint Or
-                     ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or
-                     ControlStyles.ResizeRedraw, True)
             SetStyle(ControlStyles.Selectable, False)
-            BackColor = Color.Transparent
+            FillColor = Color.FromArgb(243, 243, 243)
             Size = New Size(18, 300)
         End Sub
 
@@ -79,15 +73,6 @@ Namespace Guna.UI2.WinForms
             End Set
         End Property
 
-        Public Property FillColor As Color
-            Get
-                Return m_Fill
-            End Get
-            Set(value As Color)
-                m_Fill = value : Invalidate()
-            End Set
-        End Property
-
         Public Property ThumbColor As Color
             Get
                 Return m_ThumbColor
@@ -113,24 +98,6 @@ Namespace Guna.UI2.WinForms
             End Get
             Set(value As Padding)
                 m_FillOffset = value : Invalidate()
-            End Set
-        End Property
-
-        Public Property BorderRadius As Integer
-            Get
-                Return m_BorderRadius
-            End Get
-            Set(value As Integer)
-                m_BorderRadius = Math.Max(0, value) : Invalidate()
-            End Set
-        End Property
-
-        Public Property AutoRoundedCorners As Boolean
-            Get
-                Return m_AutoRounded
-            End Get
-            Set(value As Boolean)
-                m_AutoRounded = value : Invalidate()
             End Set
         End Property
 
@@ -258,14 +225,14 @@ Namespace Guna.UI2.WinForms
             Dim g = e.Graphics
             Disegno.Qualita(g)
             Dim t As RectangleF = RettangoloTraccia()
-            Disegno.DisegnaCorpo(g, t, Disegno.RaggioEffettivo(t, m_BorderRadius, m_AutoRounded), Nothing, m_Fill, Color.Empty, 0)
+            Disegno.DisegnaCorpo(g, t, RaggioPer(t), Nothing, FillColor, Color.Empty, 0)
             Dim th As RectangleF = RettangoloThumb()
             If th.Width > 0 AndAlso th.Height > 0 Then
                 Dim raggio As Single
                 Select Case m_ThumbStyle
                     Case Enums.ThumbStyle.Square : raggio = 0
                     Case Enums.ThumbStyle.AllRounded : raggio = th.Width / 2.0F
-                    Case Else : raggio = Disegno.RaggioEffettivo(th, m_BorderRadius, m_AutoRounded)
+                    Case Else : raggio = RaggioPer(th)
                 End Select
                 Disegno.DisegnaCorpo(g, th, raggio, Nothing, m_ThumbColor, Color.Empty, 0)
             End If

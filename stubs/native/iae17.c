@@ -17,6 +17,8 @@
 #include <stdlib.h>
 #include <string.h>
 #include <ctype.h>
+#include <errno.h>
+#include <poll.h>
 #include <unistd.h>
 #include <sys/socket.h>
 #include <sys/time.h>
@@ -127,6 +129,20 @@ void IAE17AX_Free(void)
     g_ip[0] = g_porta[0] = 0;
 }
 
+/* The calling process (Mono) stops threads with signals for its garbage collector: a blocking call
+ * then fails with EINTR (also under SA_RESTART, since the socket has timeouts) and is carried on. */
+static int connessione_finita(int s)
+{
+    struct pollfd p = { s, POLLOUT, 0 };
+    int errore = 0;
+    socklen_t n = sizeof errore;
+    int r;
+
+    while ((r = poll(&p, 1, TIMEOUT_S * 1000)) < 0 && errno == EINTR)
+        ;
+    return r == 1 && getsockopt(s, SOL_SOCKET, SO_ERROR, &errore, &n) == 0 && errore == 0;
+}
+
 static int connetti(void)
 {
     struct sockaddr_in sa;
@@ -146,7 +162,7 @@ static int connetti(void)
         return -1;
     setsockopt(s, SOL_SOCKET, SO_RCVTIMEO, &tv, sizeof tv);
     setsockopt(s, SOL_SOCKET, SO_SNDTIMEO, &tv, sizeof tv);
-    if (connect(s, (struct sockaddr *)&sa, sizeof sa) != 0) {
+    if (connect(s, (struct sockaddr *)&sa, sizeof sa) != 0 && !(errno == EINTR && connessione_finita(s))) {
         close(s);
         return -1;
     }
@@ -158,6 +174,8 @@ static int leggi_riga(int s, char *buf, size_t dim)
     size_t n = 0;
     while (n + 1 < dim) {
         ssize_t r = recv(s, buf + n, 1, 0);
+        if (r < 0 && errno == EINTR)
+            continue;
         if (r <= 0)
             return -1;
         if (buf[n] == '\n')
@@ -201,7 +219,10 @@ int IAE17AX_Payment(TECRData *ecr, TPOSData *pos)
         return -2;
     }
     snprintf(riga, sizeof riga, "PAY %s\n", importo);
-    if (send(s, riga, strlen(riga), MSG_NOSIGNAL) != (ssize_t)strlen(riga) || leggi_riga(s, riga, sizeof riga) < 0) {
+    ssize_t inviati;
+    while ((inviati = send(s, riga, strlen(riga), MSG_NOSIGNAL)) < 0 && errno == EINTR)
+        ;
+    if (inviati != (ssize_t)strlen(riga) || leggi_riga(s, riga, sizeof riga) < 0) {
         close(s);
         METTI(pos->KODescription, "NESSUNA RISPOSTA POS");
         return -2;

@@ -87,7 +87,7 @@ Public Class OrdineTests
                          "VALUES ('" & p(0) & " " & s & "', 'desc', " & id("cat") & ", 0, 1, " & p(1) & ", " & p(4) & ", " & p(2) & ", 0, " & p(3) & ", 50, 0, '', 0.4)")
             id(p(0)) = ultimo("Articoli")
         Next
-        Ambiente.Sql("INSERT INTO Categorie_Varianti (id_cat, id_art, gruppo, descrizione, prezzo) VALUES (0, " & id("BURGER") & ", 'EXTRA " & s & "', 'BACON " & s & "', 1)",
+        Ambiente.Sql("INSERT INTO Categorie_Varianti (id_cat, id_art, tipo, gruppo, descrizione, prezzo) VALUES (0, " & id("BURGER") & ", '+', 'EXTRA " & s & "', 'BACON " & s & "', 1)",
                      "INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo_meno) VALUES (" & id("BURGER") & ", " & id("CIPOLLA") & ", 1, 0)",
                      "INSERT INTO Articoli_Menu_Giorno (id_rif, id_art, Gruppo, Posizione, PrezzoMenu, Facoltativo, SceltaMin) VALUES (" & id("MENU") & ", " & id("BURGER") & ", 'PANINO', 1, 10, 0, 1)",
                      "INSERT INTO Articoli_Menu_Giorno (id_rif, id_art, Gruppo, Posizione, PrezzoMenu, Facoltativo, SceltaMin) VALUES (" & id("MENU") & ", " & id("ACQUA") & ", 'BIBITA', 2, 0, 0, 1)")
@@ -199,7 +199,7 @@ Public Class OrdineTests
         Dim id = Catalogo("ORD4")
         Ambiente.Sql("INSERT INTO Articoli (articolo, id_sca, id_cat, posizione, Listino1, visibile_cliente, MenuGiorno, richiedi_quantita, Cantina, prezzoA, YouCanEatCountPranzo, YouCanEatCount) VALUES ('PIADINA ORD4', " & id("cat") & ", 0, 2, 5, 1, 6, 0, 'SALSE ORD4', 1, 0, 0)",
                      "INSERT INTO Articoli (articolo, id_sca, id_cat, posizione, Listino1, visibile_cliente, MenuGiorno, richiedi_quantita, Cantina, prezzoA) VALUES ('PIZZA ORD4', " & id("cat") & ", 0, 3, 0, 1, 0, 1, '', 1)",
-                     "INSERT INTO Categorie_Varianti (id_cat, id_art, gruppo, descrizione, prezzo, prezzo_con, prezzo_meno, menu_gratis) VALUES (0, 0, 'SALSE ORD4', 'MAIONESE ORD4', 0.5, 0.5, 0, 0)",
+                     "INSERT INTO Categorie_Varianti (id_cat, id_art, tipo, gruppo, descrizione, prezzo, prezzo_con, prezzo_meno, menu_gratis) VALUES (0, 0, '+', 'SALSE ORD4', 'MAIONESE ORD4', 0.5, 0.5, 0, 0)",
                      "INSERT INTO Sale (nome) VALUES ('SALA ORD4')",
                      "INSERT INTO Tavoli (id_sal, Codice, nome, Stato, Asporto) SELECT max(id_sys), 'T41', 'TAVOLO 41', 'L', 0 FROM Sale",
                      "INSERT INTO Tavoli (id_sal, Codice, nome, Stato, Asporto) SELECT max(id_sys), 'T42', 'TAVOLO 42', 'O', 0 FROM Sale")

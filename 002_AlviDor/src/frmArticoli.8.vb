@@ -12,7 +12,8 @@ Partial Public Class frmArticoli
         Dim l_ID_var As String = String.Empty
 
         ' Unchanged rows are skipped, so moving through the grid writes nothing.
-        If dgVarianti.IsCurrentRowDirty = False Then Exit Sub
+        If dgVarianti.IsCurrentRowDirty = False And m_RigaModificata IsNot dgVarianti Then Exit Sub
+        m_RigaModificata = Nothing
 
         If dgVarianti("Variante", e.RowIndex).Value = Nothing Then
             strMsg = "Attenzione, inserire una variante."
@@ -89,6 +90,20 @@ Partial Public Class frmArticoli
             MsgBox(objClsDB.sqlErrorDescription, vbCritical)
         End If
 
+    End Sub
+
+    ' Mono raises no RowValidating and keeps no dirty row state: the grid whose row the user
+    ' changed is kept here, and the row is validated when it is left (after the cell is committed).
+    Private m_RigaModificata As DataGridView
+
+    Private Sub dgRiga_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgVarianti.CellValueChanged, dgBarcode.CellValueChanged
+        If sender.IsCurrentCellInEditMode Then m_RigaModificata = sender
+    End Sub
+
+    Private Sub dgRiga_RowLeave(sender As Object, e As DataGridViewCellEventArgs) Handles dgVarianti.RowLeave, dgBarcode.RowLeave
+        If m_RigaModificata IsNot sender Then Exit Sub
+        Dim args As New DataGridViewCellCancelEventArgs(e.ColumnIndex, e.RowIndex)
+        If sender Is dgVarianti Then dgVarianti_RowValidating(sender, args) Else dgBarcode_RowValidating(sender, args)
     End Sub
 
     ''' <summary>

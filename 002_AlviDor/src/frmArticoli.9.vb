@@ -121,6 +121,14 @@ Partial Public Class frmArticoli
         e.Cancel = Not ExecuteQuery("DELETE FROM Articoli_Barcode WHERE id_sys=" & id_delete)
     End Sub
 
+    ' Mono removes the selected rows on Delete without raising UserDeletingRow.
+    Private Sub dgBarcode_KeyDown(sender As Object, e As KeyEventArgs) Handles dgBarcode.KeyDown
+        If e.KeyCode <> Keys.Delete Then Exit Sub
+        For Each r As DataGridViewRow In dgBarcode.SelectedRows
+            dgBarcode_UserDeletingRow(sender, New DataGridViewRowCancelEventArgs(r))
+        Next
+    End Sub
+
     Private Sub dgFornitori_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgFornitori.CellDoubleClick
 
         If e.RowIndex = -1 Then Exit Sub
@@ -282,9 +290,10 @@ Partial Public Class frmArticoli
 
     Private Sub dgBarcode_RowValidating(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgBarcode.RowValidating
         ' Rows that were not edited are not written back.
-        If dgBarcode.IsCurrentRowDirty = False Then
+        If dgBarcode.IsCurrentRowDirty = False And m_RigaModificata IsNot dgBarcode Then
             Exit Sub
         End If
+        m_RigaModificata = Nothing
 
         If dgBarcode.Item("bar_barcode", e.RowIndex).Value = String.Empty Then
             MsgBoxExt("Attenzione, Barcode non valido!")

@@ -517,16 +517,16 @@ Public Class frmKCheckout
 
     End Sub
     ''' <summary>
-    ''' Loads into the cart the latest saved order whose ClientGuid is "alvidor_" and m_id_ordine
-    ''' (the code scanned on the home screen), then shows it as CompilaOrdine does. SENZA/+ rows
-    ''' (id_art -1) go into the description of the row before them; menu components, their SENZA/+
-    ''' rows and the payment marker (#...) are left out.
+    ''' Loads into the cart the saved order whose Tavoli_Ordini id is m_id_ordine (the number of
+    ''' the "alvidor_" QR printed on the 80 mm ticket and scanned on the home screen), then shows
+    ''' it as CompilaOrdine does. SENZA/+ rows (id_art -1) go into the description of the row
+    ''' before them; menu components, their SENZA/+ rows and the payment marker (#...) are left out.
     ''' </summary>
     Private Sub CompilaOrdineDB()
         Dim oData As New DataTable
         If Not OpenConnection() Then Exit Sub
-        Dim sqlComm As New SqlClient.SqlDataAdapter("SELECT a.* FROM Tavoli_Ordini_Articoli a WHERE a.id_ord=(SELECT max(id_sys) FROM Tavoli_Ordini WHERE ClientGuid=@guid) ORDER BY a.id_sys", connDB)
-        sqlComm.SelectCommand.Parameters.AddWithValue("@guid", "alvidor_" & m_id_ordine)
+        Dim sqlComm As New SqlClient.SqlDataAdapter("SELECT a.* FROM Tavoli_Ordini_Articoli a WHERE a.id_ord=@id ORDER BY a.id_sys", connDB)
+        sqlComm.SelectCommand.Parameters.AddWithValue("@id", m_id_ordine)
         sqlComm.Fill(oData)
         m_TableOrder.Rows.Clear()
         For Each r As DataRow In oData.Rows

@@ -33,7 +33,7 @@ Public Class frmKHome
         End If
     End Sub
 
-    Private Sub frmHome_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub frmHome_Activated(sender As Object, e As EventArgs) Handles Me.Activated, Me.Shown
         Try
             If m_config_home_video Then oVideoPlayer.Ctlcontrols.play()
         Catch ex As Exception
@@ -460,6 +460,7 @@ Public Class frmKHome
             If sResult.ToLower() = m_password.ToLower() Then
                 frmkDashBoard.ShowDialog(Me)
                 frmkDashBoard.Dispose()
+                frmHome_Activated(Me, EventArgs.Empty) ' the kiosk switch of the dashboard, also where no window manager activates the home
             End If
 
             txtBarcode.Clear()

@@ -337,7 +337,7 @@ Public Class frmKMenu
 
                         If rows(iRigaBase).Item("varianti_importo").ToString <> "" Then
                             If CDec(rows(iRigaBase).Item("varianti_importo").ToString) > 0 Then
-                                oScelteMenu.Prezzo += FormatCurrency(rows(iRigaBase).Item("varianti_importo").ToString, 2)
+                                oScelteMenu.Prezzo = FormatCurrency(CDec(oScelteMenu.Prezzo) + CDec(rows(iRigaBase).Item("varianti_importo").ToString), 2)
                             End If
                         End If
 

@@ -1938,7 +1938,7 @@ Module mdlMain
         Dim sSQL As String = "SELECT COUNT(DISTINCT Tavoli_Ordini.id_sys) AS nProg" &
                           " FROM Tavoli_Ordini INNER JOIN Tavoli_Ordini_Articoli ON Tavoli_Ordini_Articoli.id_ord = Tavoli_Ordini.id_sys" &
                           " WHERE Tavoli_Ordini.Data='" & Today.ToString("dd/MM/yyyy") & "'" &
-                          " AND Tavoli_Ordini_Articoli.id_rep='" & Microsoft.VisualBasic.Replace(sReparto, "'", "''") & "' AND Tavoli_Ordini.id_sys<=" & id_ordine
+                          " AND Tavoli_Ordini_Articoli.id_rep='" & Microsoft.VisualBasic.Replace(sReparto, "'", "''") & "' AND Tavoli_Ordini.id_sys<" & id_ordine
         dtOrdine = getDataTable(sSQL)
 
         If dtOrdine.Rows.Count > 0 Then

@@ -56,6 +56,21 @@ Public Class ArticoliTests
         Assert.Equal(nome.ToUpper, f.txtArticolo.Text.ToUpper)
     End Sub
 
+    ''' <summary>A mouse click on a grid cell ("" as column: the row header).</summary>
+    Private Shared Sub Clic(dg As DataGridView, colonna As String, riga As Integer)
+        Dim r = dg.GetCellDisplayRectangle(If(colonna = "", -1, dg.Columns(colonna).Index), riga, False)
+        Dim m As New MouseEventArgs(MouseButtons.Left, 1, r.X + 3, r.Y + 3, 0)
+        Chiama(dg, "OnMouseDown", m)
+        Chiama(dg, "OnMouseUp", m)
+    End Sub
+
+    ''' <summary>A user's edit of a grid cell: a click on it and the text typed in; a click elsewhere leaves it.</summary>
+    Private Shared Sub Scrivi(dg As DataGridView, colonna As String, riga As Integer, testo As String)
+        Clic(dg, colonna, riga)
+        dg.BeginEdit(True)
+        dg.EditingControl.Text = testo
+    End Sub
+
     Private Shared Function Cella(dg As DataGridView, colonna As String) As List(Of String)
         Return dg.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(colonna).Value?.ToString)).ToList()
     End Function
@@ -216,7 +231,6 @@ Public Class ArticoliTests
     Public Sub VariantiDellArticoloDaFrmVarianti()
         Dim c = Categoria("AR7")
         Dim id = Articolo("PANINO AR7", c, 0, 5)
-        ColonnaStato()
         ConArticoli(Sub(f)
                         Apri(f, "PANINO AR7")
                         f.tabArticolo.SelectedTab = f.tabDistintaBase
@@ -236,6 +250,17 @@ Public Class ArticoliTests
                         Assert.Equal("+", r(0)("tipo").ToString)
                         Assert.Equal(0, CInt(r(0)("id_cat")))
                         Assert.Equal({"DOPPIO FORMAGGIO"}, Cella(f.dgVarianti, "Variante").ToArray())
+                        ' in the grid: the saved variant's price changed, a variant typed in the new row
+                        Scrivi(f.dgVarianti, "PrezzoVariante", 0, "2,50")
+                        Scrivi(f.dgVarianti, "TipoVariante", 1, "+")
+                        Scrivi(f.dgVarianti, "Variante", 1, "Doppia mozzarella")
+                        Scrivi(f.dgVarianti, "PrezzoVariante", 1, "1,50")
+                        Clic(f.dgVarianti, "Variante", 0)
+                        Apri(f, "PANINO AR7")
+                        f.tabArticolo.SelectedTab = f.tabDistintaBase
+                        Assert.Equal({"DOPPIA MOZZARELLA|1,50", "DOPPIO FORMAGGIO|2,50"},
+                                     getDataTable("SELECT descrizione, prezzo FROM Categorie_Varianti WHERE id_art=" & id & " ORDER BY descrizione").Rows.Cast(Of DataRow).Select(Function(x) x(0) & "|" & FormatNumber(x(1), 2)).ToArray())
+                        Assert.Equal({"DOPPIA MOZZARELLA", "DOPPIO FORMAGGIO"}, Cella(f.dgVarianti, "Variante").OrderBy(Function(x) x).ToArray())
                     End Sub)
     End Sub
 
@@ -273,10 +298,21 @@ Public Class ArticoliTests
                         Apri(f, "BIRRA AR9")
                         f.tabArticolo.SelectedTab = f.tabFornitori
                         f.btnCreaBarcode.PerformClick()
-                        Assert.Equal({"-"}, Cella(f.dgBarcode, "bar_barcode").ToArray())
-                        Dim ev As New DataGridViewRowCancelEventArgs(f.dgBarcode.Rows(0))
-                        Chiama(f.dgBarcode, "OnUserDeletingRow", ev)
-                        Assert.Equal(0, CInt(Valore("SELECT count(*) FROM Articoli_Barcode WHERE id_art=" & id)))
+                        f.btnCreaBarcode.PerformClick()
+                        Assert.Equal({"-", "-"}, Cella(f.dgBarcode, "bar_barcode").ToArray())
+                        ' typed in and left, kept after the article is opened again; then one deleted with the Delete key
+                        Scrivi(f.dgBarcode, "bar_barcode", 0, "8001234567890")
+                        Scrivi(f.dgBarcode, "bar_barcode", 1, "8001234567891")
+                        Clic(f.dgBarcode, "bar_barcode", 0)
+                        Apri(f, "BIRRA AR9")
+                        f.tabArticolo.SelectedTab = f.tabFornitori
+                        Assert.Equal({"8001234567890", "8001234567891"}, Cella(f.dgBarcode, "bar_barcode").ToArray())
+                        Clic(f.dgBarcode, "", 0)
+                        Chiama(f.dgBarcode, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                        Apri(f, "BIRRA AR9")
+                        f.tabArticolo.SelectedTab = f.tabFornitori
+                        Assert.Equal({"8001234567891"}, Cella(f.dgBarcode, "bar_barcode").ToArray())
+                        Assert.Equal(1, CInt(Valore("SELECT count(*) FROM Articoli_Barcode WHERE id_art=" & id)))
                         f.txtCodiceFornitore.Text = "EANLIST:111,222"
                         f.txtFornitore.Text = "GROSSISTA"
                         f.txtQuantitaF.Text = "6"

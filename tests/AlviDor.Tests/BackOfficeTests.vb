@@ -98,11 +98,6 @@ Public Module Finestre
                   End Sub)
     End Sub
 
-    ''' <summary>The stato column of Categorie_Varianti, which the kiosk adds when it starts (frmKHome.updateDatabase).</summary>
-    Public Sub ColonnaStato()
-        ExecuteQuery("ALTER TABLE Categorie_Varianti ADD [stato] INT Default(1)", False)
-    End Sub
-
     Public Function Valore(sql As String) As Object
         Dim t = getDataTable(sql)
         Return If(t.Rows.Count = 0, Nothing, t.Rows(0)(0))
@@ -112,31 +107,33 @@ End Module
 ''' <summary>frmkDashBoard and the screens it opens, on rows each test puts in.</summary>
 Public Class BackOfficeTests
 
+    ''' <summary>The kiosk switch as started by start.sh (no window manager, so the home is never activated):
+    ''' off line from the start, then switched on and off again in the dashboard opened from the home.</summary>
     <Fact>
     Public Sub DallaHomeConPasswordFuoriServizioEDiNuovoAlKiosk()
         Ambiente.Inizializza()
         UI.Risposta = DialogResult.OK
         UI.Esegui(Sub()
-                      AlviDor.My.MySettings.Default.KioskOnLine = 1
+                      AlviDor.My.MySettings.Default.KioskOnLine = 0
                       Dim home As New frmKHome
                       home.Show()
+                      Dim fuoriServizio = Function(atteso As Boolean) AttendiChe(Function() home.lblFuoriServizio.Visible = atteso AndAlso home.btnStart.Visible = Not atteso, 3000)
                       Try
-                          Quando(Of frmTastiera)(Sub(t) Digita(t, "kfood"))
-                          Quando(Of frmkDashBoard)(Sub(d)
-                                                       Clicca(d.btnKioskStato)
-                                                       Assert.Equal(0, AlviDor.My.MySettings.Default.KioskOnLine)
-                                                       Assert.Equal("Kiosk Off-Line", d.btnKioskStato.Text)
-                                                       Clicca(d.btnKiosk)
-                                                       Assert.Equal(DialogResult.Cancel, d.DialogResult)
-                                                   End Sub)
-                          For i = 1 To 3
-                              Clicca(home.lblVersione)
+                          Assert.True(fuoriServizio(True))
+                          For Each stato In {1, 0}
+                              Quando(Of frmTastiera)(Sub(t) Digita(t, "kfood"))
+                              Quando(Of frmkDashBoard)(Sub(d)
+                                                           Clicca(d.btnKioskStato)
+                                                           Assert.Equal(stato, AlviDor.My.MySettings.Default.KioskOnLine)
+                                                           Clicca(d.btnKiosk)
+                                                           Assert.Equal(DialogResult.Cancel, d.DialogResult)
+                                                       End Sub)
+                              For i = 1 To 3
+                                  Clicca(home.lblVersione)
+                              Next
+                              Controlla()
+                              Assert.True(fuoriServizio(stato = 0))
                           Next
-                          Controlla()
-                          ' the home gets the focus back (no window manager here to give it)
-                          Chiama(home, "OnActivated", EventArgs.Empty)
-                          Assert.True(home.lblFuoriServizio.Visible)
-                          Assert.False(home.btnStart.Visible)
                       Finally
                           AlviDor.My.MySettings.Default.KioskOnLine = 1
                           AlviDor.My.MySettings.Default.Save()
@@ -271,7 +268,6 @@ Public Class BackOfficeTests
     <Fact>
     Public Sub CategorieSottocategorieEVariantiDellaSottocategoria()
         Ambiente.Inizializza()
-        ColonnaStato()
         ConDashboard(Sub(d)
                          Quando(Of frmCategorie)(
                              Sub(f)

@@ -21,7 +21,7 @@ Public Class FiscaleTests
         Dim suffisso = cartella.ToUpper
         Ambiente.Sql("INSERT INTO Stampanti (numero, reparto, stampante, IdStampanteControllo, com, ip, fontsize, StampaRiepilogativa, Note) " &
                      "VALUES (0, 'CUCINA-" & suffisso & "', '', 0, '', '', '10', 0, ''), (0, 'BAR-" & suffisso & "', '', 0, '', '', '10', 0, '')",
-                     "INSERT INTO Tavoli_Ordini (id_tav, Progressivo_Giornaliero, Note) VALUES (0, 42, 'FISCALE-" & suffisso & "')")
+                     "INSERT INTO Tavoli_Ordini (id_tav, Progressivo_Giornaliero, Note, Data) VALUES (0, 42, 'FISCALE-" & suffisso & "', '" & Today.ToString("dd/MM/yyyy") & "')")
         Dim vecchi = {m_config_reg_driver, m_config_reg_ip, m_config_reg_port}
         Dim vecchioSconto = m_config_sconto_percentuale
         Dim prima = Directory.GetFiles(dir)
@@ -59,11 +59,11 @@ Public Class FiscaleTests
             Assert.Matches({"CONTANTI", "ASSEGNI", "CARTA DI CREDITO"}(pagamentoRT - 1) & " +14,85\n", scontrino)
 
             Dim tallonicini = Stampati(dir, prima, "-nonfiscale-", 2).Select(Function(t) String.Join(vbLf, t)).ToList()
-            Assert.Matches("CUCINA-" & suffisso & " # \d+\n", tallonicini(0))
+            Assert.Matches("CUCINA-" & suffisso & " # 1\n", tallonicini(0))
             Assert.Matches("2 X PIZZA MARGHERITA +15,00\n", tallonicini(0))
             Assert.Contains("    + BUFALA", tallonicini(0))
             Assert.Contains("RalveRix - ", tallonicini(0))
-            Assert.Matches("BAR-" & suffisso & " # \d+\n", tallonicini(1))
+            Assert.Matches("BAR-" & suffisso & " # 1\n", tallonicini(1))
             Assert.Matches("1 X ACQUA +1,50\n", tallonicini(1))
 
             UI.Risposta = DialogResult.OK

@@ -96,8 +96,8 @@ Public Class OrdineTests
     End Function
 
     ''' <summary>Started as after the licence: eat here with a pager disk (a busy and an unknown one refused first),
-    ''' a burger without onion with bacon x2, water, the menu proposed for the burger, chips from the favourites then
-    ''' removed in the checkout, paid at the counter.</summary>
+    ''' a burger without onion with bacon x2, water, the menu proposed for the burger (its burger with bacon), chips
+    ''' from the favourites then removed in the checkout, paid at the counter.</summary>
     <Fact>
     Public Sub MangiaQuiConDischettoProdottiMenuEPagamentoInCassa()
         Ambiente.Inizializza()
@@ -138,7 +138,10 @@ Public Class OrdineTests
          .Quando(Of frmKProduct)(Sub(f) Tocca(f.btnAggiungiCarello)) _
          .Quando(Of frmKOrdine)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = id("BURGER")))) _
          .Quando(Of frmKMenuSceltaProposta)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id("MENU")))) _
-         .Quando(Of frmKProduct)(Sub(f) Tocca(f.btnAggiungiCarello)) _
+         .Quando(Of frmKProduct)(Sub(f)
+                                     Tocca(Tile(Of ucProdotti)(f.flPanelVarianti, Function(c) c.ID = id("variante")))
+                                     Tocca(f.btnAggiungiCarello)
+                                 End Sub) _
          .Quando(Of frmKMenuArticoli)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id("ACQUA")))) _
          .Quando(Of frmKMenu)(Sub(f) Tocca(Tile(Of ucScelteMenu)(f.flPanel, Function(c) c.Posizione = 1).lblInfo)) _
          .Quando(Of frmInfoArticolo)(Sub(f) Tocca(f.btnOK)) _
@@ -175,7 +178,7 @@ Public Class OrdineTests
         Assert.True(p.Errore Is Nothing, p.Errore)
         Assert.Matches("(?s)OCCUPATO.*\|.*CONTROLLARE.*\|.*ELIMINA.*\|.*CONFERMARE", String.Join("|", UI.Messaggi.Skip(primo)).ToUpper)
         Assert.Equal(4, schede)
-        Assert.EndsWith("32,00", totale)
+        Assert.EndsWith("33,00", totale)
 
         Dim ordine = getDataTable("SELECT * FROM Tavoli_Ordini WHERE id_tav=" & idTavolo & " ORDER BY id_sys DESC").Rows(0)
         Dim n = CLng(ordine("Progressivo_Giornaliero"))
@@ -184,7 +187,7 @@ Public Class OrdineTests
         Dim righe = getDataTable("SELECT articolo, quantita, prezzo, importo, MenuGiorno FROM Tavoli_Ordini_Articoli WHERE id_ord=" & CLng(ordine("id_sys")) & " ORDER BY id_sys").Rows.Cast(Of DataRow) _
             .Select(Function(r) String.Format(Globalization.CultureInfo.InvariantCulture, "{0}|{1}|{2:0.00}|{3:0.00}|{4}", r(0), r(1), r(2), r(3), r(4))).ToArray()
         Assert.Equal({"BURGER ORD1|2|9.50|19.00|0", "SENZA CIPOLLA ORD1|2|0.00|0.00|0", "+ BACON ORD1|2|0.00|0.00|0",
-                      "ACQUA ORD1|2|1.50|3.00|0", "MENU ORD1|1|10.00|10.00|1", "BURGER ORD1|1|0.00|0.00|2", "ACQUA ORD1|1|0.00|0.00|3",
+                      "ACQUA ORD1|2|1.50|3.00|0", "MENU ORD1|1|11.00|11.00|1", "BURGER ORD1|1|0.00|0.00|2", "+ BACON ORD1|1|0.00|0.00|3", "ACQUA ORD1|1|0.00|0.00|4",
                       "#ORDER|1|0.00|0.00|0"}, righe)
         ' Paid at the counter: the disk's table is left as it was.
         Assert.Equal("L", getDataTable("SELECT stato FROM Tavoli WHERE id_sys=" & idTavolo).Rows(0)(0).ToString)
@@ -340,7 +343,7 @@ Public Class OrdineTests
         End If
     End Sub
 
-    ''' <summary>The QR code of a saved order, scanned on the home screen, opens the checkout with that order:
+    ''' <summary>The QR code of a saved order (its id, as the 80 mm ticket prints it), scanned on the home screen, opens the checkout with that order:
     ''' SENZA/+ rows join the description of their item, menu components and the payment marker stay out.
     ''' An unknown code shows the warning.</summary>
     <Fact>
@@ -348,7 +351,7 @@ Public Class OrdineTests
         Ambiente.Inizializza()
         UI.Esegui(Sub() OpenConnection())
         Dim id = Catalogo("ORD3")
-        Ambiente.Sql("INSERT INTO Tavoli_Ordini (id_tav, Progressivo_Giornaliero, ClientGuid, Tipo_Asporto, Stato) VALUES (0, 97531, 'alvidor_97531', 'V', 'M')")
+        Ambiente.Sql("INSERT INTO Tavoli_Ordini (id_tav, Progressivo_Giornaliero, ClientGuid, Tipo_Asporto, Stato) VALUES (0, 7, 'alvidor_7', 'V', 'M')")
         Dim idOrd = CLng(getDataTable("SELECT max(id_sys) FROM Tavoli_Ordini").Rows(0)(0))
         For Each r In {id("BURGER") & ",'BURGER ORD3',2,9.5,19,0", "-1,'SENZA CIPOLLA ORD3',2,0,0,0", "-1,'+ BACON ORD3',2,0,0,0",
                        id("MENU") & ",'MENU ORD3',1,10,10,1", id("ACQUA") & ",'ACQUA ORD3',1,0,0,2", "-1,'SENZA GHIACCIO',1,0,0,3", "-1,'#ORDER',1,0,0,0"}
@@ -370,7 +373,7 @@ Public Class OrdineTests
                           home = New frmKHome
                           home.Show()
                           p.Avvia()
-                          For Each codice In {"alvidor_97531", "alvidor_97532"}
+                          For Each codice In {"alvidor_" & idOrd, "alvidor_" & (idOrd + 1000)}
                               home.txtBarcode.Text = codice
                               Tocca(home.txtBarcode, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                           Next

@@ -6,8 +6,6 @@
 -- so the database needs a case-insensitive collation (the SQL Server default).
 -- Dates are sent as culture text (Today -> "dd/MM/yyyy" under Italian settings) into datetime
 -- columns, so the login's language / DATEFORMAT must match the app's culture.
--- Categorie_Varianti.stato is left out on purpose: the app adds it itself at start
--- (frmKHome/frmHome updateDatabase: ALTER TABLE Categorie_Varianti ADD [stato] INT Default(1)).
 -- The file is UTF-8 (table Attività); no GO needed.
 
 CREATE TABLE Articoli (
@@ -91,7 +89,7 @@ CREATE TABLE Categorie (
     Gestione_Magazzino bit NULL
 );
 
--- stato is added by the app (see the header).
+-- stato is the column that frmKHome/frmHome updateDatabase adds to an older database.
 CREATE TABLE Categorie_Varianti (
     id_sys int IDENTITY(1,1) PRIMARY KEY,
     id_cat int NULL,
@@ -109,7 +107,8 @@ CREATE TABLE Categorie_Varianti (
     id_dis int NULL,
     quantita decimal(18,4) NULL,
     menu_gratis int NULL,
-    codice nvarchar(255) NULL
+    codice nvarchar(255) NULL,
+    stato int NULL DEFAULT (1)
 );
 
 -- Bill of materials / removable ingredients: id_rif is the parent article, id_art the component.

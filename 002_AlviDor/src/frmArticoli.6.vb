@@ -198,8 +198,8 @@ Partial Public Class frmArticoli
     Private Sub SalvaImmagine()
         Dim sqlDb As New clsSqlDB
 
-        'Salvo anche nella cartella Locale. GDI+ takes the path as it is, so the separators are the system's.
-        If Not picFotoArticolo.BackgroundImage Is Nothing Then picFotoArticolo.BackgroundImage.Save((m_Local_Dir_Image & txtID.Text & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
+        'Salvo anche nella cartella Locale.
+        If Not picFotoArticolo.BackgroundImage Is Nothing Then picFotoArticolo.BackgroundImage.Save(m_Local_Dir_Image & txtID.Text & ".png")
 
         ' Tag holds a path only after a file was picked in SceltaLogo. An unset Tag (Nothing)
         ' compares equal to String.Empty, so a photo loaded from the database is not written back.

@@ -139,7 +139,7 @@ Partial Public Class frmArticoli
         Dim writer As New ZXing.BarcodeWriter
         writer.Format = ZXing.BarcodeFormat.CODE_39
         Dim result = writer.Write(txtBarcode.Text)
-        result.Save(path_file.Replace("\", IO.Path.DirectorySeparatorChar))   ' GDI+ takes the path as it is
+        result.Save(path_file)
         ' Opens the bitmap in the program associated with .bmp, from which it can be printed.
         Process.Start(path_file)
     End Sub

@@ -37,7 +37,7 @@ Public Class frmHome
             ' BackColor.
             If m_config_home_slide_1 <> String.Empty Then
                 m_SlideIndex = 1
-                Me.BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(m_Local_Dir_Config & m_config_home_slide_1)))
+                Me.BackgroundImage = Image.FromFile(m_Local_Dir_Config & m_config_home_slide_1)
             End If
         Catch ex As Exception
         End Try
@@ -317,7 +317,7 @@ Public Class frmHome
                 Exit Sub
             End If
         End If
-        Me.BackgroundImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(m_Local_Dir_Config & sImage)))
+        Me.BackgroundImage = Image.FromFile(m_Local_Dir_Config & sImage)
         Me.Refresh()
     End Sub
     Private Sub checkLogOut()

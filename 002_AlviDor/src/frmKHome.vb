@@ -103,8 +103,7 @@ Public Class frmKHome
         Try
             If m_config_home_slide_1 <> String.Empty Then
                 m_SlideIndex = 1
-                ' Read through a stream: GDI+ under Mono opens no backslash path (MONO_IOMAP maps managed IO only).
-                Me.BackgroundImage = Image.FromStream(New MemoryStream(File.ReadAllBytes(m_Local_Dir_Config & m_config_home_slide_1)))
+                Me.BackgroundImage = Image.FromFile(m_Local_Dir_Config & m_config_home_slide_1)
                 If Me.Width > 1200 Then Me.BackgroundImageLayout = ImageLayout.Stretch
             End If
         Catch ex As Exception
@@ -348,7 +347,7 @@ Public Class frmKHome
 
         'Carica immagine
         Try
-            Using img As Image = Image.FromStream(New MemoryStream(File.ReadAllBytes(m_Local_Dir_Config & sImage)))
+            Using img As Image = Image.FromFile(m_Local_Dir_Config & sImage)
                 Me.BackgroundImage = New Bitmap(img)
             End Using
         Catch ex As Exception

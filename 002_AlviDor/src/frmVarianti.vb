@@ -323,7 +323,7 @@ Public Class frmVarianti
             ' The PNG named var_<id> is rewritten whenever a picture is shown, including one
             ' loaded from the database. The Articoli_Foto row is written only when Tag holds a
             ' newly chosen file path.
-            picFotoArticolo.BackgroundImage.Save((m_Local_Dir_Image & "var_" & m_id_variante & ".png").Replace("\", IO.Path.DirectorySeparatorChar))
+            picFotoArticolo.BackgroundImage.Save(m_Local_Dir_Image & "var_" & m_id_variante & ".png")
         End If
 
         If picFotoArticolo.Tag = String.Empty Then Exit Sub

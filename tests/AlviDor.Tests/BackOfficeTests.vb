@@ -100,7 +100,11 @@ Public Module Finestre
 
     Public Function Valore(sql As String) As Object
         Dim t = getDataTable(sql)
-        Return If(t.Rows.Count = 0, Nothing, t.Rows(0)(0))
+        Return If(t.Rows.Count = 0 OrElse IsDBNull(t.Rows(0)(0)), Nothing, t.Rows(0)(0))
+    End Function
+
+    Public Function Ultimo(tabella As String) As Long
+        Return CLng(If(Valore("SELECT MAX(id_sys) FROM " & tabella), 0))
     End Function
 End Module
 

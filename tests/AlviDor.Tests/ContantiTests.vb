@@ -65,15 +65,6 @@ Public Class ContantiTests
         m_Timer.Add(tm)
     End Sub
 
-    Private Shared Function Valore(sql As String) As Object
-        Dim t = getDataTable(sql)
-        Return If(t.Rows.Count = 0 OrElse IsDBNull(t.Rows(0)(0)), Nothing, t.Rows(0)(0))
-    End Function
-
-    Private Shared Function Ultimo(tabella As String) As Long
-        Return CLng(If(Valore("SELECT MAX(id_sys) FROM " & tabella), 0))
-    End Function
-
     ''' <summary>
     ''' The kiosk with only this cash machine, digital receipts (reg_driver DIGITAL) and cassa_automatica code 5;
     ''' an article of the test's own, a free take-away table and a cart of qta of it; the hopper's change.

@@ -25,11 +25,12 @@ Public Class FiscaleTests
         Dim vecchi = {m_config_reg_driver, m_config_reg_ip, m_config_reg_port}
         Dim vecchioSconto = m_config_sconto_percentuale
         Dim prima = Directory.GetFiles(dir)
+        Dim cucina, bar, ordine As Long
         Try
             UI.Esegui(Sub()
-                          Dim cucina = CLng(getDataTable("SELECT id_sys FROM Stampanti WHERE reparto='CUCINA-" & suffisso & "'").Rows(0)(0))
-                          Dim bar = CLng(getDataTable("SELECT id_sys FROM Stampanti WHERE reparto='BAR-" & suffisso & "'").Rows(0)(0))
-                          Dim ordine = CLng(getDataTable("SELECT id_sys FROM Tavoli_Ordini WHERE Note='FISCALE-" & suffisso & "'").Rows(0)(0))
+                          cucina = CLng(getDataTable("SELECT id_sys FROM Stampanti WHERE reparto='CUCINA-" & suffisso & "'").Rows(0)(0))
+                          bar = CLng(getDataTable("SELECT id_sys FROM Stampanti WHERE reparto='BAR-" & suffisso & "'").Rows(0)(0))
+                          ordine = CLng(getDataTable("SELECT id_sys FROM Tavoli_Ordini WHERE Note='FISCALE-" & suffisso & "'").Rows(0)(0))
                           Ambiente.Sql("INSERT INTO Tavoli_Ordini_Articoli (id_ord, id_art, id_rep, articolo, quantita, prezzo, importo) VALUES " &
                                        "(" & ordine & ", 1, " & cucina & ", 'PIZZA MARGHERITA', 2, 7.5, 15), (" & ordine & ", -1, " & cucina & ", '+ BUFALA', 1, 0, 0), " &
                                        "(" & ordine & ", 2, " & bar & ", 'ACQUA', 1, 1.5, 1.5)")
@@ -59,11 +60,14 @@ Public Class FiscaleTests
             Assert.Matches({"CONTANTI", "ASSEGNI", "CARTA DI CREDITO"}(pagamentoRT - 1) & " +14,85\n", scontrino)
 
             Dim tallonicini = Stampati(dir, prima, "-nonfiscale-", 2).Select(Function(t) String.Join(vbLf, t)).ToList()
-            Assert.Matches("CUCINA-" & suffisso & " # 1\n", tallonicini(0))
+            ' a department's ticket number counts the day's earlier orders of it: the day's first prints # 1
+            Dim biglietto = Function(reparto As Long) 1 + CInt(Valore("SELECT count(DISTINCT Tavoli_Ordini.id_sys) FROM Tavoli_Ordini INNER JOIN Tavoli_Ordini_Articoli ON Tavoli_Ordini_Articoli.id_ord=Tavoli_Ordini.id_sys" &
+                                                                 " WHERE Data='" & Today.ToString("dd/MM/yyyy") & "' AND id_rep=" & reparto & " AND Tavoli_Ordini.id_sys<" & ordine))
+            Assert.Matches("CUCINA-" & suffisso & " # " & biglietto(cucina) & "\n", tallonicini(0))
             Assert.Matches("2 X PIZZA MARGHERITA +15,00\n", tallonicini(0))
             Assert.Contains("    + BUFALA", tallonicini(0))
             Assert.Contains("RalveRix - ", tallonicini(0))
-            Assert.Matches("BAR-" & suffisso & " # 1\n", tallonicini(1))
+            Assert.Matches("BAR-" & suffisso & " # " & biglietto(bar) & "\n", tallonicini(1))
             Assert.Matches("1 X ACQUA +1,50\n", tallonicini(1))
 
             UI.Risposta = DialogResult.OK
@@ -110,10 +114,6 @@ Public Class FiscaleTests
         Loop
         Assert.True(nuovi.Count = quanti, tipo & ": " & nuovi.Count & " stampati in " & dir & ", attesi " & quanti)
         Return nuovi.Select(Function(f) File.ReadAllLines(f)).ToList()
-    End Function
-
-    Private Shared Function Chiama(oggetto As Object, metodo As String, ParamArray argomenti() As Object) As Object
-        Return oggetto.GetType.GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oggetto, argomenti)
     End Function
 
     Private Shared Sub Imposta(oggetto As Object, campo As String, valore As Object)

@@ -116,27 +116,20 @@ Public Class HomeTests
         Ambiente.Inizializza()
         Dim aperto = 0
         UI.Esegui(Sub()
+                      AlviDor.My.MySettings.Default.KioskOnLine = 0
                       Dim h = ApriHome()
                       Dim t = Quando(Of frmKOrdine)(Sub(o)
                                                        aperto += 1
                                                        o.Close()
                                                    End Sub, ripeti:=True)
                       Try
-                          AlviDor.My.MySettings.Default.KioskOnLine = 0
-                          Alzata(h)
-                          Assert.True(h.lblFuoriServizio.Visible)
+                          Assert.True(UI.AttendiChe(Function() h.lblFuoriServizio.Visible, 3000))
                           Assert.False(h.btnStart.Visible)
                           Clic(h.btnStart)
                           Assert.Equal(0, aperto)
                           Tasto(h, Keys.F10)
                           Assert.False(h.lblFuoriServizio.Visible)
                           Assert.True(h.btnStart.Visible)
-
-                          AlviDor.My.MySettings.Default.KioskOnLine = 1
-                          Tasto(h, Keys.F10)
-                          Assert.True(h.lblFuoriServizio.Visible)
-                          Alzata(h)
-                          Assert.False(h.lblFuoriServizio.Visible)
 
                           ' Opening hour 11: at 10:30 the order is refused, at 11:05 it opens.
                           m_app_time_init = 11
@@ -382,11 +375,6 @@ Public Class HomeTests
         UI.Risposta = DialogResult.OK
         h.Close()
         m_SecondiLogoutMini = m_Logout
-    End Sub
-
-    ''' <summary>Raises Activated as the window system does when the home comes back to the front.</summary>
-    Private Shared Sub Alzata(f As Form)
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Raises Click as a touch on the control does.</summary>

@@ -53,15 +53,6 @@ Public Class PagamentiTests
         m_Timer.Add(tm)
     End Sub
 
-    Private Shared Function Valore(sql As String) As Object
-        Dim t = getDataTable(sql)
-        Return If(t.Rows.Count = 0 OrElse IsDBNull(t.Rows(0)(0)), Nothing, t.Rows(0)(0))
-    End Function
-
-    Private Shared Function Ultimo(tabella As String) As Long
-        Return CLng(If(Valore("SELECT MAX(id_sys) FROM " & tabella), 0))
-    End Function
-
     ''' <summary>
     ''' The kiosk as app_config.xml would set it with only this payment method, digital receipts (reg_driver DIGITAL)
     ''' and the test's reg_pagamenti; a catalogue article of the test's own, a free take-away table and a cart of

@@ -109,7 +109,7 @@ Public Class clsSqlDB
         Select Case Val(IsStringa)
             ' Testo
             Case 1
-                strValueCampo = Replace(strValueCampo, "’", "'")
+                strValueCampo = strValueCampo.Replace("’", "'")
 
                 colFieldValue.Add(strValueCampo)
 

@@ -493,7 +493,8 @@ Partial Public Class frmArticoli
         If CDbl(sIdSys) = 0 Then Exit Sub
         ExecuteQuery("DELETE FROM Articoli_Legami_Scarico WHERE id_sys ='" & sIdSys & "'", True, Nothing)
 
-        CalcolaCostoProduzione(True)
+        ' The row leaves the grid after this event, so the cost is worked out once it has gone.
+        BeginInvoke(New Action(Of Boolean)(AddressOf CalcolaCostoProduzione), True)
 
     End Sub
 

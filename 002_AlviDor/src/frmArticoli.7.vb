@@ -302,6 +302,12 @@ Partial Public Class frmArticoli
         CalcolaCostoProduzione()
     End Sub
 
+    ' Mono puts the typed value into the cell only after CellValidated, so the cost is worked out
+    ' again when the edited value reaches the cell.
+    Private Sub dgDistintaBase_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgDistintaBase.CellValueChanged
+        If dgDistintaBase.IsCurrentCellInEditMode Then CalcolaCostoProduzione()
+    End Sub
+
     Private Sub dgMagazzino_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) _
         Handles dgMagazzino.CellDoubleClick
 

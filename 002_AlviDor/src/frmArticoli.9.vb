@@ -46,6 +46,7 @@ Partial Public Class frmArticoli
         ' with the same checked quantity.
         If txtCodiceFornitore.Text.ToUpper.Contains("EANLIST:") = True Then
             getFornitoriEanList(txtCodiceFornitore.Text)
+            CompilaBarcode()
             Exit Sub
         End If
 
@@ -57,6 +58,7 @@ Partial Public Class frmArticoli
         sqlDb.sqlSetField("barcode", txtCodiceFornitore.Text, clsSqlDB.sqlTipoDati.Testo)
         sqlDb.sqlSetField("quantita", txtQuantitaF.Text, clsSqlDB.sqlTipoDati.Numerico)
         sqlDb.sqlInsert()
+        CompilaBarcode()
 
         'Se il prezzo acquisto è 0, imposta il prezzo di acquisto
         If CDec(txtPrezzoA.Text) = 0 Then
@@ -80,6 +82,7 @@ Partial Public Class frmArticoli
 
         ' The grid is cleared before the id check, so an unsaved article shows no barcodes.
         dgBarcode.Rows.Clear()
+        dgFornitori.Rows.Clear()
 
         If Val(txtID.Text) = 0 Then
             Exit Sub
@@ -96,6 +99,15 @@ Partial Public Class frmArticoli
 
         ' Leaves no row selected after the refill.
         dgBarcode.ClearSelection()
+
+        ' The supplier codes of the article, with the supplier's name where id_for names one.
+        Dim daFornitori As New SqlDataAdapter("SELECT c.id_sys, c.barcode, c.quantita, f.RagioneSociale FROM Fornitori_Codici c LEFT JOIN Fornitori f ON f.id_sys=c.id_for WHERE c.id_art=@id_art ORDER BY c.id_sys", connDB)
+        daFornitori.SelectCommand.Parameters.AddWithValue("@id_art", Val(txtID.Text))
+        dt = New DataTable
+        daFornitori.Fill(dt)
+        For Each dr In dt.Rows
+            dgFornitori.Rows.Add(dr("id_sys").ToString, dr("barcode").ToString, dr("quantita").ToString, dr("RagioneSociale").ToString)
+        Next
 
     End Sub
 
@@ -121,12 +133,31 @@ Partial Public Class frmArticoli
         e.Cancel = Not ExecuteQuery("DELETE FROM Articoli_Barcode WHERE id_sys=" & id_delete)
     End Sub
 
-    ' Mono removes the selected rows on Delete without raising UserDeletingRow.
-    Private Sub dgBarcode_KeyDown(sender As Object, e As KeyEventArgs) Handles dgBarcode.KeyDown
+    ' Mono removes the selected rows on Delete without raising UserDeletingRow (.NET raises it
+    ' after KeyDown). So the key runs the grid's own UserDeletingRow handlers here, removes the
+    ' rows they do not cancel and leaves no row selected for the grid to remove again.
+    Private Sub dgRiga_KeyDown(sender As Object, e As KeyEventArgs) Handles dgBarcode.KeyDown, dgDistintaBase.KeyDown, dgMenuGiorno.KeyDown, dgVarianti.KeyDown, dgFornitori.KeyDown
         If e.KeyCode <> Keys.Delete Then Exit Sub
-        For Each r As DataGridViewRow In dgBarcode.SelectedRows
-            dgBarcode_UserDeletingRow(sender, New DataGridViewRowCancelEventArgs(r))
+        Dim dg As DataGridView = sender
+        e.Handled = True
+        For Each r As DataGridViewRow In dg.SelectedRows.Cast(Of DataGridViewRow).Where(Function(x) Not x.IsNewRow).ToList()
+            Dim args As New DataGridViewRowCancelEventArgs(r)
+            GetType(DataGridView).GetMethod("OnUserDeletingRow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dg, {args})
+            If Not args.Cancel Then dg.Rows.Remove(r)
         Next
+        dg.ClearSelection()
+    End Sub
+
+    ' Mono raises CellDoubleClick only over a cell, not over a row header (ColumnIndex -1, where a
+    ' double-click deletes the row), so there the grid's handler is run here; .NET raises it itself.
+    Private Sub dgRiga_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles dgMagazzino.MouseDoubleClick, dgDistintaBase.MouseDoubleClick, dgVarianti.MouseDoubleClick, dgFornitori.MouseDoubleClick
+        Dim hit As DataGridView.HitTestInfo = sender.HitTest(e.X, e.Y)
+        If hit.Type <> DataGridViewHitTestType.RowHeader Or Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        Dim args As New DataGridViewCellEventArgs(-1, hit.RowIndex)
+        If sender Is dgMagazzino Then dgMagazzino_CellDoubleClick(sender, args)
+        If sender Is dgDistintaBase Then dgDistintaBase_CellDoubleClick(sender, args)
+        If sender Is dgVarianti Then dgVarianti_CellDoubleClick(sender, args)
+        If sender Is dgFornitori Then dgFornitori_CellDoubleClick(sender, args)
     End Sub
 
     Private Sub dgFornitori_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgFornitori.CellDoubleClick

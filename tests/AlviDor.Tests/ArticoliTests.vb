@@ -71,6 +71,12 @@ Public Class ArticoliTests
         dg.EditingControl.Text = testo
     End Sub
 
+    ''' <summary>The row selected with a click on its header, then the Delete key.</summary>
+    Private Shared Sub Canc(dg As DataGridView, riga As Integer)
+        Clic(dg, "", riga)
+        Chiama(dg, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+    End Sub
+
     Private Shared Function Cella(dg As DataGridView, colonna As String) As List(Of String)
         Return dg.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(colonna).Value?.ToString)).ToList()
     End Function
@@ -193,7 +199,7 @@ Public Class ArticoliTests
     End Sub
 
     <Fact>
-    Public Sub MenuDelGiornoRigheScelteSpostateEdEliminate()
+    Public Sub MenuDelGiornoRigheScelteESpostate()
         Dim c = Categoria("AR6")
         Dim menu = Articolo("MENU AR6", c, 0, 15, 1)
         Dim a1 = Articolo("PRIMO AR6", c, 0, 7), a2 = Articolo("SECONDO AR6", c, 0, 9)
@@ -217,13 +223,55 @@ Public Class ArticoliTests
                         f.dgMenuGiorno.CurrentCell = f.dgMenuGiorno("MenuArticolo", 1)
                         f.btnMenuRowUp.PerformClick()
                         Assert.Equal("PRIMO AR6", f.dgMenuGiorno("MenuArticolo", 0).Value)
-                        ' the user deletes the first row: its stored row goes at once
-                        Dim riga = f.dgMenuGiorno.Rows(0)
-                        Dim ev As New DataGridViewRowCancelEventArgs(riga)
-                        Chiama(f.dgMenuGiorno, "OnUserDeletingRow", ev)
-                        Assert.False(ev.Cancel)
-                        Assert.Equal(1, CInt(Valore("SELECT count(*) FROM Articoli_Menu_Giorno WHERE id_rif=" & menu)))
-                        Assert.Equal(a2, CInt(Valore("SELECT id_art FROM Articoli_Menu_Giorno WHERE id_rif=" & menu)))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TastoCancEliminaRigheDiDistintaVariantiEMenu()
+        Dim c = Categoria("AR13")
+        Dim c1 = Articolo("PANE AR13", c, 1.25D, 0), c2 = Articolo("SALSA AR13", c, 0.4D, 0)
+        Dim menu = Articolo("MENU AR13", c, 0, 10, 1)
+        Ambiente.Sql("INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & menu & ", " & c1 & ", 2, 1.25, 0, 1)",
+                     "INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & menu & ", " & c2 & ", 3, 0.4, 0, 1)",
+                     "INSERT INTO Articoli_Menu_Giorno (id_rif, id_art, Gruppo, Posizione, PrezzoMenu, Turno, TurnoStampa, Facoltativo, Nota) VALUES (" & menu & ", " & c1 & ", 'PRIMI', 1, 0, 1, 1, 0, 0)",
+                     "INSERT INTO Categorie_Varianti (id_art, id_cat, tipo, descrizione, prezzo, prezzo_meno) VALUES (" & menu & ", 0, '+', 'EXTRA AR13', 1, 0)")
+        ConArticoli(Sub(f)
+                        Apri(f, "MENU AR13")
+                        Dim n = UI.Messaggi.Count
+                        f.tabArticolo.SelectedTab = f.tabDistintaBase
+                        Canc(f.dgDistintaBase, Cella(f.dgDistintaBase, "id_art").IndexOf(c1.ToString))
+                        ' the cost of the row left: 3 x 0.40
+                        UI.AttendiChe(Function() f.txtFoodCost.Text = FormatCurrency(1.2, 5), 2000)
+                        Assert.Equal(FormatCurrency(1.2, 5), f.txtFoodCost.Text)
+                        Assert.Single(UI.Messaggi.Skip(n), Function(m) m.ToUpper.Contains("ELIMINARE LA RIGA"))
+                        Canc(f.dgVarianti, 0)
+                        f.tabArticolo.SelectedTab = f.tabMenuDelGiorno
+                        Canc(f.dgMenuGiorno, 0)
+                        Assert.Equal(c2, CInt(Valore("SELECT id_art FROM Articoli_Legami_Scarico WHERE id_rif=" & menu)))
+                        Assert.Equal(0, CInt(Valore("SELECT count(*) FROM Categorie_Varianti WHERE id_art=" & menu)))
+                        ' with no menu rows left the article can be deleted
+                        f.btnDelete.PerformClick()
+                        Assert.Null(Valore("SELECT id_sys FROM Articoli WHERE id_sys=" & menu))
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CostoDellaDistintaDopoLaQuantitaDigitata()
+        Dim c = Categoria("AR14")
+        Dim c1 = Articolo("PANE AR14", c, 1.25D, 0), c2 = Articolo("SALSA AR14", c, 0.4D, 0)
+        Dim id = Articolo("PANINO AR14", c, 0, 10)
+        Ambiente.Sql("INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & id & ", " & c1 & ", 1, 1.25, 0, 1)",
+                     "INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & id & ", " & c2 & ", 1, 0.4, 0, 1)")
+        ConArticoli(Sub(f)
+                        Apri(f, "PANINO AR14")
+                        f.tabArticolo.SelectedTab = f.tabDistintaBase
+                        Dim righe = Cella(f.dgDistintaBase, "id_art")
+                        Scrivi(f.dgDistintaBase, "Quantita", righe.IndexOf(c1.ToString), "2")
+                        Scrivi(f.dgDistintaBase, "Quantita", righe.IndexOf(c2.ToString), "3")
+                        Clic(f.dgDistintaBase, "Descrizione", 0)
+                        ' 2 x 1.25 + 3 x 0.40
+                        Assert.Equal(FormatCurrency(3.7, 5), f.txtFoodCost.Text)
+                        Assert.Equal(FormatNumber(3.7, 5), f.txtPrezzoA.Text)
                     End Sub)
     End Sub
 
@@ -250,9 +298,8 @@ Public Class ArticoliTests
                         Assert.Equal("+", r(0)("tipo").ToString)
                         Assert.Equal(0, CInt(r(0)("id_cat")))
                         Assert.Equal({"DOPPIO FORMAGGIO"}, Cella(f.dgVarianti, "Variante").ToArray())
-                        ' in the grid: the saved variant's price changed, a variant typed in the new row
+                        ' in the grid: the saved variant's price changed, a variant typed in the new row with no type
                         Scrivi(f.dgVarianti, "PrezzoVariante", 0, "2,50")
-                        Scrivi(f.dgVarianti, "TipoVariante", 1, "+")
                         Scrivi(f.dgVarianti, "Variante", 1, "Doppia mozzarella")
                         Scrivi(f.dgVarianti, "PrezzoVariante", 1, "1,50")
                         Clic(f.dgVarianti, "Variante", 0)
@@ -260,12 +307,13 @@ Public Class ArticoliTests
                         f.tabArticolo.SelectedTab = f.tabDistintaBase
                         Assert.Equal({"DOPPIA MOZZARELLA|1,50", "DOPPIO FORMAGGIO|2,50"},
                                      getDataTable("SELECT descrizione, prezzo FROM Categorie_Varianti WHERE id_art=" & id & " ORDER BY descrizione").Rows.Cast(Of DataRow).Select(Function(x) x(0) & "|" & FormatNumber(x(1), 2)).ToArray())
-                        Assert.Equal({"DOPPIA MOZZARELLA", "DOPPIO FORMAGGIO"}, Cella(f.dgVarianti, "Variante").OrderBy(Function(x) x).ToArray())
+                        Assert.Equal({"DOPPIO FORMAGGIO", "DOPPIA MOZZARELLA"}, Cella(f.dgVarianti, "Variante").ToArray())
+                        Assert.Equal({f.TipoVariante.Items(2), f.TipoVariante.Items(0)}, Cella(f.dgVarianti, "TipoVariante").ToArray())
                     End Sub)
     End Sub
 
     <Fact>
-    Public Sub MovimentiDiMagazzinoConPrezzoCambiatoDallaTastiera()
+    Public Sub MovimentiDiMagazzinoPrezzoCambiatoDallaTastieraEMovimentoEliminato()
         Dim c = Categoria("AR8")
         Dim id = Articolo("ACQUA AR8", c, 0.2D, 1)
         Ambiente.Sql("INSERT INTO Magazzino_Articoli (Tipo, data, tab_rif, id_art, prezzoA, prezzoV, quantita, Note) VALUES ('C', '01/02/2001', 'CARICO', " & id & ", 0.2, 0, 10, 'c')",
@@ -287,11 +335,22 @@ Public Class ArticoliTests
                         Controlla()
                         Assert.Equal(1.5D, CDec(Valore("SELECT prezzoV FROM Magazzino_Articoli WHERE id_sys=" & mov)))
                         Assert.Equal(FormatCurrency(1.5, 2), f.dgMagazzino("PrezzoV", riga).Value)
+                        ' a double-click with the mouse on the row's header deletes the movement, after one confirmation
+                        Dim n = UI.Messaggi.Count
+                        Dim r = f.dgMagazzino.GetCellDisplayRectangle(-1, riga, False)
+                        Dim p = f.dgMagazzino.PointToScreen(New Drawing.Point(r.X + 5, r.Y + 5))
+                        Xdotool("mousemove " & p.X & " " & p.Y & " click --repeat 2 --delay 80 1")
+                        UI.AttendiChe(Function() Not Cella(f.dgMagazzino, "id_mov").Contains(mov.ToString), 5000)
+                        UI.Attendi(300)
+                        Assert.DoesNotContain(mov.ToString, Cella(f.dgMagazzino, "id_mov"))
+                        Assert.Null(Valore("SELECT id_sys FROM Magazzino_Articoli WHERE id_sys=" & mov))
+                        Assert.Equal(10D, CDec(Valore("SELECT Disponibilita FROM Articoli WHERE id_sys=" & id)))
+                        Assert.Single(UI.Messaggi.Skip(n), Function(m) m.ToUpper.Contains("ELIMINARE IL MOVIMENTO"))
                     End Sub)
     End Sub
 
     <Fact>
-    Public Sub BarcodeCodiciFornitoreEBarcodeGenerato()
+    Public Sub BarcodeDigitatiEliminatiEBarcodeGenerato()
         Dim c = Categoria("AR9")
         Dim id = Articolo("BIRRA AR9", c, 1, 3)
         ConArticoli(Sub(f)
@@ -307,19 +366,11 @@ Public Class ArticoliTests
                         Apri(f, "BIRRA AR9")
                         f.tabArticolo.SelectedTab = f.tabFornitori
                         Assert.Equal({"8001234567890", "8001234567891"}, Cella(f.dgBarcode, "bar_barcode").ToArray())
-                        Clic(f.dgBarcode, "", 0)
-                        Chiama(f.dgBarcode, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+                        Canc(f.dgBarcode, 0)
                         Apri(f, "BIRRA AR9")
                         f.tabArticolo.SelectedTab = f.tabFornitori
                         Assert.Equal({"8001234567891"}, Cella(f.dgBarcode, "bar_barcode").ToArray())
                         Assert.Equal(1, CInt(Valore("SELECT count(*) FROM Articoli_Barcode WHERE id_art=" & id)))
-                        f.txtCodiceFornitore.Text = "EANLIST:111,222"
-                        f.txtFornitore.Text = "GROSSISTA"
-                        f.txtQuantitaF.Text = "6"
-                        f.btnAggiungiFornitore.PerformClick()
-                        Dim codici = getDataTable("SELECT barcode, quantita FROM Fornitori_Codici WHERE id_art=" & id & " ORDER BY barcode").Rows
-                        Assert.Equal({"111", "222"}, codici.Cast(Of DataRow).Select(Function(r) r("barcode").ToString).ToArray())
-                        Assert.Equal(6D, CDec(codici(0)("quantita")))
                         f.tabArticolo.SelectedTab = f.tabAnagrafica
                         f.btnGeneraBarcode.PerformClick()
                         Dim atteso = Today.Year.ToString.Substring(2) & id.ToString("000000")
@@ -329,6 +380,35 @@ Public Class ArticoliTests
                             Dim letto = New ZXing.BarcodeReader With {.Options = New ZXing.Common.DecodingOptions With {.PossibleFormats = {ZXing.BarcodeFormat.CODE_39}}}.Decode(bmp)
                             Assert.Equal(atteso, letto.Text)
                         End Using
+                    End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CodiciFornitoreAggiuntiElencatiModificatiEdEliminati()
+        Dim c = Categoria("AR15")
+        Dim id = Articolo("SUCCO AR15", c, 1, 3)
+        Ambiente.Sql("INSERT INTO Fornitori (RagioneSociale) VALUES ('BEVANDE AR15')")
+        Ambiente.Sql("INSERT INTO Fornitori_Codici (id_art, id_for, barcode, quantita) SELECT " & id & ", max(id_sys), 'F15', 12 FROM Fornitori")
+        Dim codici = Function() getDataTable("SELECT barcode, quantita FROM Fornitori_Codici WHERE id_art=" & id & " ORDER BY id_sys").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & CDbl(r(1))).ToArray()
+        ConArticoli(Sub(f)
+                        Apri(f, "SUCCO AR15")
+                        f.tabArticolo.SelectedTab = f.tabFornitori
+                        Assert.Equal({"BEVANDE AR15"}, Cella(f.dgFornitori, "for_anagrafica").ToArray())
+                        f.txtCodiceFornitore.Text = "EANLIST:111,222"
+                        f.txtFornitore.Text = "GROSSISTA"
+                        f.txtQuantitaF.Text = "6"
+                        f.btnAggiungiFornitore.PerformClick()
+                        Assert.Equal({"F15|12", "111|6", "222|6"}, codici())
+                        Assert.Equal({"F15", "111", "222"}, Cella(f.dgFornitori, "for_barcode").ToArray())
+                        Apri(f, "SUCCO AR15")
+                        f.tabArticolo.SelectedTab = f.tabFornitori
+                        Assert.Equal({"12", "6", "6"}, Cella(f.dgFornitori, "QuantitaF").Select(Function(q) CDbl(q).ToString).ToArray())
+                        ' a quantity typed in the grid, then a code deleted with the Delete key
+                        Scrivi(f.dgFornitori, "QuantitaF", 1, "24")
+                        Clic(f.dgFornitori, "for_barcode", 0)
+                        Canc(f.dgFornitori, 2)
+                        Assert.Equal({"F15|12", "111|24"}, codici())
+                        Assert.Equal({"F15", "111"}, Cella(f.dgFornitori, "for_barcode").ToArray())
                     End Sub)
     End Sub
 

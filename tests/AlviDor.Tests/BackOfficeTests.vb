@@ -106,6 +106,13 @@ Public Module Finestre
     Public Function Ultimo(tabella As String) As Long
         Return CLng(If(Valore("SELECT MAX(id_sys) FROM " & tabella), 0))
     End Function
+
+    ''' <summary>Real input on the X display (XTest), as a person's.</summary>
+    Public Sub Xdotool(argomenti As String)
+        Using p = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False})
+            p.WaitForExit()
+        End Using
+    End Sub
 End Module
 
 ''' <summary>frmkDashBoard and the screens it opens, on rows each test puts in.</summary>

@@ -391,13 +391,6 @@ Public Class HomeTests
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Tutti(x)))
     End Function
 
-    ''' <summary>Real input on the X display (XTest), as a person's.</summary>
-    Private Shared Sub Xdotool(argomenti As String)
-        Using p = Process.Start(New ProcessStartInfo("xdotool", argomenti) With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
-    End Sub
-
     ''' <summary>Sets the kiosk's clock to read hh:mm now (the seconds stay), through a time zone made with zic
     ''' (Mono reads TZ; zic offsets are whole minutes); Nothing puts it back.</summary>
     Private Shared Sub Orologio(ora As TimeSpan?)

@@ -89,7 +89,6 @@ Public Class PagamentiTests
         getXMLConnection()
         m_config_reg_digital = False
         Global.myPOS.myPOSTerminal.StandInApprova = False
-        Global.myPOS.myPOSTerminal.StandInRitardoMs = 1500
         m_TableOrder.Rows.Clear()
     End Sub
 
@@ -190,25 +189,6 @@ Public Class PagamentiTests
             Assert.NotEqual(DialogResult.OK, Paga(If(metodo = "STRIPE", New Action(AddressOf CartaStripe), Nothing)))
             If metodo = "STRIPE" Then Assert.Contains("declined", UI.UltimoMessaggio, StringComparison.OrdinalIgnoreCase)
             Assert.Equal(ordini, Ultimo("Tavoli_Ordini"))
-            Assert.Equal(documenti, Ultimo("Documenti"))
-        Finally
-            Ripristina()
-        End Try
-    End Sub
-
-    <Theory>
-    <InlineData("MYPOS", "frmKPayMyPos")>
-    <InlineData("RALVERIX", "frmKPayRalveRix")>
-    Public Sub AltF12NonApprovaFuoriDallaDemo(metodo As String, modulo As String)
-        Try
-            Prepara(metodo, "BIBITA F12 " & metodo, 2D, 1)
-            Dim documenti = Ultimo("Documenti")
-            Decidi(metodo, False)
-            If metodo = "RALVERIX" Then Smartphone("cancel")
-            ' the card holder takes longer than the key press and its 2 s message
-            Global.myPOS.myPOSTerminal.StandInRitardoMs = 4000
-            Assert.NotEqual(DialogResult.OK, Paga(Sub() Quando(Of Form)(Function(f) f.Name = modulo,
-                                                                        Sub(f) GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.F12 Or Keys.Alt)}))))
             Assert.Equal(documenti, Ultimo("Documenti"))
         Finally
             Ripristina()

@@ -22,6 +22,11 @@ Public Class ArticoliTests
         Return CInt(Valore("SELECT max(id_sys) FROM Articoli"))
     End Function
 
+    ''' <summary>A bill-of-materials row of the article rif: quantita of the component art at prezzo.</summary>
+    Private Shared Sub Componente(rif As Integer, art As Integer, quantita As Decimal, prezzo As Decimal)
+        Ambiente.Sql("INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & rif & ", " & art & ", " & Str(quantita) & ", " & Str(prezzo) & ", 0, 1)")
+    End Sub
+
     ''' <summary>frmArticoli opened from the back office, after its timer has filled the combos.</summary>
     Private Shared Sub ConArticoli(azione As Action(Of frmArticoli))
         ConDashboard(Sub(d)
@@ -159,7 +164,7 @@ Public Class ArticoliTests
         Dim c = Categoria("AR4")
         Dim comp = Articolo("BASE AR4", c, 1, 0)
         Dim orig = Articolo("FOCACCIA AR4", c, 1, 4, 0, "8001")
-        Ambiente.Sql("INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & orig & ", " & comp & ", 2, 1, 0, 1)")
+        Componente(orig, comp, 2, 1)
         ConArticoli(Sub(f)
                         Apri(f, "FOCACCIA AR4")
                         f.btnDuplica.PerformClick()
@@ -179,8 +184,8 @@ Public Class ArticoliTests
         Dim c = Categoria("AR5")
         Dim c1 = Articolo("FARINA AR5", c, 0.5D, 0), c2 = Articolo("OLIO AR5", c, 2, 0)
         Dim pane = Articolo("PANE AR5", c, 0, 3)
-        Ambiente.Sql("INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & pane & ", " & c1 & ", 2, 0.5, 0, 1)",
-                     "INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & pane & ", " & c2 & ", 1, 2, 0, 1)")
+        Componente(pane, c1, 2, 0.5D)
+        Componente(pane, c2, 1, 2)
         ConArticoli(Sub(f)
                         Apri(f, "PANE AR5")
                         ' the food cost of the rows: 2 x 0.50 + 1 x 2.00
@@ -231,9 +236,9 @@ Public Class ArticoliTests
         Dim c = Categoria("AR13")
         Dim c1 = Articolo("PANE AR13", c, 1.25D, 0), c2 = Articolo("SALSA AR13", c, 0.4D, 0)
         Dim menu = Articolo("MENU AR13", c, 0, 10, 1)
-        Ambiente.Sql("INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & menu & ", " & c1 & ", 2, 1.25, 0, 1)",
-                     "INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & menu & ", " & c2 & ", 3, 0.4, 0, 1)",
-                     "INSERT INTO Articoli_Menu_Giorno (id_rif, id_art, Gruppo, Posizione, PrezzoMenu, Turno, TurnoStampa, Facoltativo, Nota) VALUES (" & menu & ", " & c1 & ", 'PRIMI', 1, 0, 1, 1, 0, 0)",
+        Componente(menu, c1, 2, 1.25D)
+        Componente(menu, c2, 3, 0.4D)
+        Ambiente.Sql("INSERT INTO Articoli_Menu_Giorno (id_rif, id_art, Gruppo, Posizione, PrezzoMenu, Turno, TurnoStampa, Facoltativo, Nota) VALUES (" & menu & ", " & c1 & ", 'PRIMI', 1, 0, 1, 1, 0, 0)",
                      "INSERT INTO Categorie_Varianti (id_art, id_cat, tipo, descrizione, prezzo, prezzo_meno) VALUES (" & menu & ", 0, '+', 'EXTRA AR13', 1, 0)")
         ConArticoli(Sub(f)
                         Apri(f, "MENU AR13")
@@ -260,8 +265,8 @@ Public Class ArticoliTests
         Dim c = Categoria("AR14")
         Dim c1 = Articolo("PANE AR14", c, 1.25D, 0), c2 = Articolo("SALSA AR14", c, 0.4D, 0)
         Dim id = Articolo("PANINO AR14", c, 0, 10)
-        Ambiente.Sql("INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & id & ", " & c1 & ", 1, 1.25, 0, 1)",
-                     "INSERT INTO Articoli_Legami_Scarico (id_rif, id_art, quantita, prezzo, prezzo_meno, cassa) VALUES (" & id & ", " & c2 & ", 1, 0.4, 0, 1)")
+        Componente(id, c1, 1, 1.25D)
+        Componente(id, c2, 1, 0.4D)
         ConArticoli(Sub(f)
                         Apri(f, "PANINO AR14")
                         f.tabArticolo.SelectedTab = f.tabDistintaBase

@@ -517,9 +517,14 @@ Partial Public Class SF20_NET
                         Esito = False
                         ReplyExt = PostActionError
                         ScriviLog(2, "Condizione stampante : " & ReplyExt & ".", 0, 0)
+                        Exit For
                     End If
                 Catch exc As Exception
                     ex = exc
+                    ScriviLog(2, "Errore durante la richiesta dati: " & exc.Message, 0, 0)
+                    Esito = False
+                    ReplyExt = exc.Message
+                    Exit For
                 End Try
             End If
         Next

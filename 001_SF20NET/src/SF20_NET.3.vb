@@ -454,7 +454,6 @@ RipetiCom:
                             If indx > 0 Then
                                 FW_Version = wData.Substring(0, indx - 1).Trim
                             End If
-                            fres = True
 
                         ElseIf select_index = 2 Then
 
@@ -665,6 +664,10 @@ RipetiCom:
                     ReplyExt = ex.Message
                     Exit For
                 Catch ex As Exception
+
+                    fres = False
+                    ReplyExt = ex.Message
+                    ScriviLog(2, "Errore richiesta dati : " & ex.Message, 0, 0)
 
                 End Try
 

@@ -35,6 +35,7 @@ Partial Public Class SF20_NET
         Tentativi = 0
         WaitReceive = 0
         Dim sendBytesEnqX(0) As Byte
+        Dim InvioAnnullo As Boolean = False
         Dim sendBytesEnq(0) As Byte
 
         TempoD = 0
@@ -72,8 +73,14 @@ Partial Public Class SF20_NET
                 nextComando = "+/"
                 ScriviLog(2, "Invio Comando di Annullo Scontrino '+/", 0, 0)
                 Tentativi = 3
+                InvioAnnullo = True
 
             Else
+                InvioAnnullo = False
+                ' "+/" was not answered 00: nothing was cancelled, so the rows go on normally.
+                If Tentativi = 3 Then
+                    Tentativi = 0
+                End If
                 If nextRecord = False Then
                     nextComando = Ticket.Items(XX).ToString.Trim
                     CheckCommand = False
@@ -307,10 +314,16 @@ Partial Public Class SF20_NET
                         If RetryAction > 1 Then
                             RetryAction = RetryAction - 1
                             Thread.Sleep(50)
-                            ' With RepeatCommand the same row goes out again; otherwise the loop
+                            ' With RepeatCommand the same row, check or cancel goes out again; otherwise the loop
                             ' moves to the next index and the row gets no reply.
                             If TimeoutAction = TimeoutActionType.RepeatCommand Then
-                                XX = XX - 1
+                                If InvioAnnullo Then
+                                    Tentativi = 2
+                                ElseIf CheckCommand Then
+                                    nextRecord = True
+                                Else
+                                    XX = XX - 1
+                                End If
                             End If
 
                         Else
@@ -458,7 +471,9 @@ Partial Public Class SF20_NET
                                 InviaComandiUDP = False
                                 Exit Function
                             ElseIf PostAction = 1 Then
-                                XX = XX - 1
+                                If CheckCommand = False Then
+                                    XX = XX - 1
+                                End If
                                 nextRecord = False
                             ElseIf PostAction = 2 Then
                                 nextRecord = False
@@ -472,7 +487,9 @@ Partial Public Class SF20_NET
                                 End If
                                 nextRecord = True
                             ElseIf PostAction = 5 Then
-                                XX = XX - 1
+                                If CheckCommand = False Then
+                                    XX = XX - 1
+                                End If
                                 nextRecord = False
                             End If
 
@@ -483,6 +500,7 @@ Partial Public Class SF20_NET
                 Catch ex As Exception
 
                     ' Any exception, socket errors included, ends the run and returns False.
+                    ScriviLog(1, "Errore in invio comando: " & ex.Message, 0, 2)
                     Exit Function
 
                 End Try
@@ -490,9 +508,9 @@ Partial Public Class SF20_NET
         Next
         ScriviLog(1, "Fine Elaborazione File", 0, 2)
 
-        ' Tentativi at 3 means "+/" was sent. ScontrinoAnnullato is set here but not cleared by
+        ' Tentativi at 3 with InvioAnnullo still set means "+/" was answered 00. ScontrinoAnnullato is set here but not cleared by
         ' this method.
-        If Tentativi = 3 Then
+        If Tentativi = 3 And InvioAnnullo Then
             ScontrinoAnnullato = True
         End If
 
@@ -525,6 +543,7 @@ Partial Public Class SF20_NET
         Dim sendBytesEnq(0) As Byte
         Dim sendBytesAck(0) As Byte
         Dim sendBytesNak(0) As Byte
+        Dim InvioAnnullo As Boolean = False
 
         TempoD = 0
         Dim GiriEnq As Integer = 0
@@ -551,8 +570,14 @@ Partial Public Class SF20_NET
                 nextComando = "+/"
                 ScriviLog(2, "Invio Comando di Annullo Scontrino '+/", 0, 0)
                 Tentativi = 3
+                InvioAnnullo = True
 
             Else
+                InvioAnnullo = False
+                ' "+/" was not answered 00: nothing was cancelled, so the rows go on normally.
+                If Tentativi = 3 Then
+                    Tentativi = 0
+                End If
                 If nextRecord = False Then
                     nextComando = Ticket.Items(XX).ToString.Trim
                     CheckCommand = False
@@ -767,7 +792,13 @@ Partial Public Class SF20_NET
                             RetryAction = RetryAction - 1
                             Thread.Sleep(50)
                             If TimeoutAction = TimeoutActionType.RepeatCommand Then
-                                XX = XX - 1
+                                If InvioAnnullo Then
+                                    Tentativi = 2
+                                ElseIf CheckCommand Then
+                                    nextRecord = True
+                                Else
+                                    XX = XX - 1
+                                End If
                             End If
 
                         Else
@@ -894,7 +925,9 @@ Partial Public Class SF20_NET
                                 InviaComandiRS232 = False
                                 Exit Function
                             ElseIf PostAction = 1 Then
-                                XX = XX - 1
+                                If CheckCommand = False Then
+                                    XX = XX - 1
+                                End If
                                 nextRecord = False
                             ElseIf PostAction = 2 Then
                                 nextRecord = False
@@ -908,7 +941,9 @@ Partial Public Class SF20_NET
                                 End If
                                 nextRecord = True
                             ElseIf PostAction = 5 Then
-                                XX = XX - 1
+                                If CheckCommand = False Then
+                                    XX = XX - 1
+                                End If
                                 nextRecord = False
                             End If
 
@@ -919,6 +954,7 @@ Partial Public Class SF20_NET
                 Catch ex As Exception
 
                     ' Any exception, port errors included, ends the run and returns False.
+                    ScriviLog(1, "Errore in invio comando: " & ex.Message, 0, 2)
                     Exit Function
 
                 End Try
@@ -926,7 +962,7 @@ Partial Public Class SF20_NET
         Next
         ScriviLog(1, "Fine Elaborazione File", 0, 2)
 
-        If Tentativi = 3 Then
+        If Tentativi = 3 And InvioAnnullo Then
             ScontrinoAnnullato = True
         End If
         InviaComandiRS232 = True

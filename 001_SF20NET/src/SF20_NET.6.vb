@@ -35,7 +35,7 @@ Partial Public Class SF20_NET
         ' The checksum travels as two ASCII digit characters ahead of ETX, not as a single binary
         ' byte.
         ComandoSF20 += CKbyte + Chr(3)
-        ComandoSF20vedi += "CK[" + Hex(CKbyte) + "] ETX"
+        ComandoSF20vedi += "CK[" + CKbyte + "] ETX"
     End Sub
 
     ''' <summary>

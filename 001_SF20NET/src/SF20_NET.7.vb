@@ -200,13 +200,14 @@ Partial Public Class SF20_NET
 
 
         ' Timestamp format is yyyy-MM-dd HH.mm.ss.fff, with every field zero-padded.
-        cTimbro = System.DateTime.Now.Year.ToString.Trim & "-" & _
-                    System.DateTime.Now.Month.ToString.Trim.PadLeft(2, "0"c) & "-" & _
-                    System.DateTime.Now.Day.ToString.Trim.PadLeft(2, "0"c) & " " & _
-                    System.DateTime.Now.Hour.ToString.Trim.PadLeft(2, "0"c) & "." & _
-                    System.DateTime.Now.Minute.ToString.Trim.PadLeft(2, "0"c) & "." & _
-                    System.DateTime.Now.Second.ToString.Trim.PadLeft(2, "0"c) & "." & _
-                    System.DateTime.Now.Millisecond.ToString.Trim.PadLeft(3, "0"c)
+        Dim dAdesso As DateTime = System.DateTime.Now
+        cTimbro = dAdesso.Year.ToString.Trim & "-" & _
+                    dAdesso.Month.ToString.Trim.PadLeft(2, "0"c) & "-" & _
+                    dAdesso.Day.ToString.Trim.PadLeft(2, "0"c) & " " & _
+                    dAdesso.Hour.ToString.Trim.PadLeft(2, "0"c) & "." & _
+                    dAdesso.Minute.ToString.Trim.PadLeft(2, "0"c) & "." & _
+                    dAdesso.Second.ToString.Trim.PadLeft(2, "0"c) & "." & _
+                    dAdesso.Millisecond.ToString.Trim.PadLeft(3, "0"c)
 
         cSeparatore = "=============================================================================" & _
                         "================================="

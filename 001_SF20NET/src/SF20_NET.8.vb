@@ -311,10 +311,12 @@ Partial Public Class SF20_NET
                                 If arrAnsw(1).Length > 5 Then
                                     GoTo Err_NumCif
                                 ElseIf arrAnsw(1).Length > 0 Then
-                                    k = InStr(1, "1234567890", arrAnsw(1), CompareMethod.Text)
-                                    If k = 0 Then
-                                        GoTo Err_Comando
-                                    End If
+                                    For j = 0 To (arrAnsw(1).Length - 1)
+                                        k = InStr(1, "1234567890", arrAnsw(1).Substring(j, 1), CompareMethod.Text)
+                                        If k = 0 Then
+                                            GoTo Err_Comando
+                                        End If
+                                    Next
                                 End If
                             ElseIf arrAnsw(0) = "R" Then
                                 ' R allows up to 20 characters of any content in its second field.
@@ -396,7 +398,7 @@ Partial Public Class SF20_NET
                                     ' The value test comes after the digit loop, so
                                     ' Convert.ToInt32 sees only text whose characters are digits.
                                     ' "20" and "007" pass; "21" fails.
-                                    If Convert.ToInt32(arrAnsw(2)) > 20 Then GoTo Err_Comando
+                                    If arrAnsw(2).Length = 0 OrElse Convert.ToInt32(arrAnsw(2)) > 20 Then GoTo Err_Comando
                                     ' The empty Then branch means accept; only a field 3 longer
                                     ' than 48 characters fails.
                                     If arrAnsw(3).Length <= 48 Then

@@ -774,7 +774,7 @@ Public Class FiskalySignIT
         Dim nTot_Periodo As Decimal
         nTot_Periodo = 0
 
-        Dim fiskaly = New FiskalySignIT(_apiKey, _apiSecret, False)
+        Dim fiskaly = New FiskalySignIT(_apiKey, _apiSecret, _baseUrl = BASE_URL_SANDBOX)
         Dim tokenResult = fiskaly.CreateToken()
 
         If Not tokenResult.Success Then
@@ -797,7 +797,7 @@ Public Class FiskalySignIT
         request.DocumentNumber = nDocumento
         request.IssuedAt = Date.UtcNow
 
-        Dim asset_vat_rate As Decimal = -1
+        Dim asset_vat_rate As Decimal = 10
 
         ' Voci (scarico)
         For Each oRow As DataRow In oTableItem.Rows

@@ -123,7 +123,7 @@ Public Class clsMicrelec
 
         Catch ex As Exception
 
-            MsgBox(ex.Message, True, True)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             bolResult = False
 
         End Try
@@ -159,7 +159,7 @@ Public Class clsMicrelec
 
         Catch ex As Exception
 
-            MsgBox(ex.Message, True, True)
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
             bolResult = False
 
         End Try
@@ -223,7 +223,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -253,7 +253,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -277,7 +277,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -300,7 +300,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -337,7 +337,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -374,7 +374,7 @@ Public Class clsMicrelec
 
         ' This runs even after an exception, so the document is ended with m/ and the connection
         ' is closed.
-        NoFiscalClose()
+        If NoFiscalClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -401,7 +401,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -425,7 +425,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -456,7 +456,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -533,6 +533,7 @@ Public Class clsMicrelec
     Public Function FiscalOpen() As Boolean
 
         Dim bolResult As Boolean = True
+        m_total_row_fiscal = 0
         If Me.MicrelecOpen = False Then bolResult = False
 
         Return bolResult
@@ -571,8 +572,8 @@ Public Class clsMicrelec
         sArticoloDescrizione = Replace(sArticoloDescrizione, Chr(34), "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, "®", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, "/", "-")
-        ' Every "X " anywhere in the text is removed, so "BOX PIZZA" becomes "BOPIZZA".
-        sArticoloDescrizione = Replace(sArticoloDescrizione, "X ", "")
+        ' A standalone "X " is removed; an X that ends a longer word, as in "BOX PIZZA", is kept.
+        sArticoloDescrizione = System.Text.RegularExpressions.Regex.Replace(sArticoloDescrizione, "\bX ", "")
         sArticoloDescrizione = Trim(sArticoloDescrizione)
 
         ' Truncation happens after Trim, so the limit does not count leading or trailing spaces.
@@ -672,8 +673,9 @@ Public Class clsMicrelec
             SendCommand("5/1/0.00////")
         End If
 
-        ' This closes the connection without the m/ command that NoFiscalClose sends.
-        MicrelecClose()
+        ' This closes the connection without the m/ command that NoFiscalClose sends. With a payment
+        ' list each row was printed in the loop, so the ticket left here is empty.
+        If MicrelecClose() = False And dtPagamenti.Rows.Count = 0 Then bolResult = False
 
         Return bolResult
 
@@ -806,7 +808,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 
@@ -822,7 +824,7 @@ Public Class clsMicrelec
 
             If nDalNumero > 0 And nAlNumero > 0 Then
 
-                SendCommand("@/3/1/10/2/3/" & sData1.ToString("ddMMyy") & "/" & sData2.ToString("ddMMyy") & "/1")
+                SendCommand("@/3/1/10/" & nDalNumero & "/" & nAlNumero & "/" & sData1.ToString("ddMMyy") & "/" & sData2.ToString("ddMMyy") & "/1")
 
             Else
 
@@ -837,7 +839,7 @@ Public Class clsMicrelec
 
         End Try
 
-        MicrelecClose()
+        If MicrelecClose() = False Then bolResult = False
 
         Return bolResult
 

@@ -101,22 +101,27 @@ Public Class clsPrintEscPos
             ' MsgBox blocks the calling thread until the user closes it. Errors raised by Send
             ' after connecting are not caught here.
             MsgBox("Error: " + ex.Message, MsgBoxStyle.Critical)
+            skt.Close()
             Return False
         End Try
 
-        'Tramette dati
-        For a As Integer = 0 To cmd.Count - 1
-            ' Adds a 25 ms pause before each command, so a receipt of N commands takes at least N
-            ' × 25 ms to send.
-            Threading.Thread.Sleep(25)
-            ' Each command is encoded separately with code page IBM865, which the serial path also
-            ' uses.
-            Dim data As Byte() = Text.Encoding.GetEncoding("IBM865").GetBytes(cmd(a).ToString)
-            skt.Send(data)
-        Next
+        Try
+            'Tramette dati
+            For a As Integer = 0 To cmd.Count - 1
+                ' Adds a 25 ms pause before each command, so a receipt of N commands takes at least N
+                ' × 25 ms to send.
+                Threading.Thread.Sleep(25)
+                ' Each command is encoded separately with code page IBM865, which the serial path also
+                ' uses.
+                Dim data As Byte() = Text.Encoding.GetEncoding("IBM865").GetBytes(cmd(a).ToString)
+                skt.Send(data)
+            Next
 
-        'disconnetto socket
-        skt.Disconnect(False)
+            'disconnetto socket
+            skt.Disconnect(False)
+        Finally
+            skt.Close()
+        End Try
 
         Return bRet
     End Function
@@ -146,8 +151,8 @@ Public Class clsPrintEscPos
         ' No DiscardNull: it only filters bytes read (none are), and Mono's SerialPort throws NotImplementedException on it.
         ' Set di caratteri
         port.Encoding = Text.Encoding.GetEncoding("IBM865")
-        ' From here on, errors from Open, Write or Close are skipped and the function still
-        ' returns True.
+        ' From here on, errors from Open, Write or Close are skipped and the function then
+        ' returns False.
         On Error Resume Next
         port.Open()
 
@@ -168,6 +173,7 @@ Public Class clsPrintEscPos
 
         'chiudo porta com
         port.Close()
+        If Err.Number <> 0 Then bRet = False
 
         Return bRet
     End Function
@@ -274,7 +280,7 @@ Public Class clsPrintEscPos
         If nQnt = 0 Then nQnt = 1
 
         'Verifica dimensione Riga totale
-        Dim nRimanente As Integer = oMaxLenght - sTmp.Length - sPrezzo.Length
+        Dim nRimanente As Integer = oMaxLenght - (sTmp.Length - sTmp.LastIndexOf(ControlChars.Lf) - 1) - sPrezzo.Length
 
         'Controlla di non avere meno di 1 carattere
         If nRimanente < 1 Then nRimanente = 1

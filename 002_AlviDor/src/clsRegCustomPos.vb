@@ -103,7 +103,7 @@ Public Class clsRegCustomPos
             ' request, not in answer to a 401 challenge.
             If Me.m_custom_user <> String.Empty Then
 
-                Dim encoded As String = System.Convert.ToBase64String(System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(Me.m_custom_user & ":" & Me.m_custom_user))
+                Dim encoded As String = System.Convert.ToBase64String(System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(Me.m_custom_user & ":" & Me.m_custom_password))
                 request.Headers.Add("Authorization", "Basic " + encoded)
 
             End If
@@ -131,11 +131,12 @@ Public Class clsRegCustomPos
             ' This timeout in milliseconds covers both GetRequestStream and GetResponse.
             request.Timeout = Me.m_comunication_timeout
 
-            Dim newStream As System.IO.Stream = request.GetRequestStream()
+            Using newStream As System.IO.Stream = request.GetRequestStream()
 
-            newStream.Write(byteSource, 0, byteSource.Length)
-            newStream.Flush()
-            newStream.Close()
+                newStream.Write(byteSource, 0, byteSource.Length)
+                newStream.Flush()
+                newStream.Close()
+            End Using
 
             ' Recupero la risposta XML
             Try
@@ -147,6 +148,7 @@ Public Class clsRegCustomPos
             Catch we As WebException
 
                 Dim resp As WebResponse = we.Response
+                If resp IsNot Nothing Then resp.Close()
 
                 ' The exception message is not XML, so LoadXml below throws and control goes to
                 ' the outer Catch, which logs the command and offers a retry.
@@ -167,7 +169,7 @@ Public Class clsRegCustomPos
                 If return_status = True Then
                     MsgBox("Attenzione, errore comando in corso! " & vbCrLf & vbCrLf & Me.m_result_log, MsgBoxStyle.Critical)
                 End If
-                Me.CreateLogFile(oXml.OuterXml, Me.m_result_log)
+                Me.CreateLogFile(If(oXmlRoot Is Nothing, sEcrCommand, oXmlRoot.OuterXml), Me.m_result_log)
                 If MsgBox("Controllare lo stato della stampante!" & vbCrLf & vbCrLf & "(Fine carta, inceppamento carta, sportello aperto, comunicazione...)" & vbCrLf & vbCrLf & "Vuoi rilanciare il comando in corso?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = vbYes Then
                     ' The retry runs before the root is cleared below, so it posts the same
                     ' document again. Its result is not used: this call still returns False.
@@ -212,6 +214,7 @@ Public Class clsRegCustomPos
         ' to oXmlRoot must follow FiscalOpen, NoFiscalOpen or another call that creates a root.
         ' Appending after a send throws a NullReferenceException, which the calling method shows
         ' in a MsgBox and reports as False.
+        If oXmlRoot Is Nothing Then sEcrCommand = String.Empty
         oXmlRoot = Nothing
         oXmlCommand = Nothing
 
@@ -695,6 +698,7 @@ Public Class clsRegCustomPos
 
         Try
 
+            Me.m_total_row_fiscal = 0
             oXmlRoot = oXml.CreateElement("printerFiscalReceipt")
             oXmlCommand = oXml.CreateElement("beginFiscalReceipt")
             oXmlCommand.InnerText = ""
@@ -881,6 +885,7 @@ Public Class clsRegCustomPos
         ' positive. A payment shortfall is reported with both totals.
         If Me.m_total_row_fiscal > 0 And nTotalPayment < Me.m_total_row_fiscal Then
             MsgBox("Attenzione, errore calcolo righe/pagamenti!" & vbCrLf & vbCrLf & "Totale Pagamenti: " & nTotalPayment & " - Totale Righe: " & Me.m_total_row_fiscal, MsgBoxStyle.Critical)
+            If oXmlRoot Is Nothing Then oXmlRoot = oXml.CreateElement("printerFiscalReceipt")
             oXmlCommand = oXml.CreateElement("printRecTotal")
             oXmlCommand.InnerText = ""
             oXmlCommand.SetAttribute("description", mdlMain.getPagamento(1))
@@ -1310,11 +1315,12 @@ SendPing:
             oXmlCommand.SetAttribute("command", "3217")
             oXmlCommand.SetAttribute("data", "01")
             oXmlRoot.AppendChild(oXmlCommand)
+            m_result_fiscal_key = String.Empty
             SendWebServer()
 
             ' This depends on the responseData key set by the send just above. Mid is 1-based and
             ' returns a shorter or empty string when the key is too short, so a failed send yields
-            ' a short or stale value rather than an error. Example: for the key "0123456789AB" the
+            ' a short or empty value rather than an error. Example: for the key "0123456789AB" the
             ' result is "AB" + "89" + "234567" = "AB89234567", with "M" or "I" inserted after "AB"
             ' when characters 9-10 are EX/EY or EB.
             sMatricola = Mid(m_result_fiscal_key, 11, 2)
@@ -1358,7 +1364,7 @@ SendPing:
 
 
             oXmlCommand.SetAttribute("command", "1133")
-            oXmlCommand.SetAttribute("data", id & eid & "02")
+            oXmlCommand.SetAttribute("data", id & eid & If(money_code = "02", "13", "02"))
             oXmlRoot.AppendChild(oXmlCommand)
 
 

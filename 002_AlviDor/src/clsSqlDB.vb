@@ -25,8 +25,7 @@ Public Class clsSqlDB
 #Region "Funzioni private"
 
     ''' <summary>
-    ''' Called right after an insert, so the new row's id is taken as the highest id_sys in the
-    ''' table.
+    ''' Returns the highest id_sys in the table.
     ''' </summary>
     Private Function getIdMax() As Long
         Dim sql_sel As New SqlClient.SqlCommand
@@ -148,7 +147,7 @@ Public Class clsSqlDB
     ''' </summary>
     Public Sub sqlSetImage(ByVal strNomeCampoImage As String, ByVal strFileImage As String)
         'Imposta il file immagine
-        On Error Resume Next
+        On Error GoTo L0
         Dim IFS As New System.IO.FileStream(strFileImage, IO.FileMode.Open, IO.FileAccess.Read)
         Dim IBR As New System.IO.BinaryReader(IFS)
         Dim b() As Byte = IBR.ReadBytes(IFS.Length)
@@ -161,11 +160,18 @@ Public Class clsSqlDB
         Com.Parameters.AddWithValue("@id", sql_id)
 
         Com.ExecuteNonQuery()
+        Exit Sub
+L0:
+        sql_ErrorNumber = Err.Number
+        sql_ErrorDescription = Err.Description
+
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        Exit Sub
     End Sub
 
     Public Sub sqlSetWhere(ByVal strNomeCampo As String, ByVal strValueCampo As String, ByVal IsStringa As sqlTipoDati)
-        ' Turns ' into ’, the reverse of the mapping in sqlSetField.
-        strValueCampo = Replace(strValueCampo, "'", "’")
+        ' Turns ’ into ', the same mapping as in sqlSetField.
+        strValueCampo = Replace(strValueCampo, "’", "'")
 
         ' Conditions are joined with AND. Two calls give "WHERE a=@w1 AND b=@w2".
         If sql_where = String.Empty Then
@@ -227,19 +233,18 @@ Public Class clsSqlDB
         sql &= " (" & sFields & ")"
         sql &= " VALUES "
         sql &= " (" & sFieldValues & ")"
+        sql &= "; SELECT SCOPE_IDENTITY()"
 
         sql_insert.Connection = sql_connection
         sql_insert.CommandText = sql
 
-        sql_insert.ExecuteNonQuery()
+        sql_id = CStr(sql_insert.ExecuteScalar())
         sql_insert.Dispose()
 
         ' The field collections are released after success, so this instance cannot be reused for
         ' another insert or update.
         colField = Nothing
         colFieldValue = Nothing
-
-        sql_id = getIdMax()
 
         sqlInsert = True
         Exit Function

@@ -24,8 +24,8 @@ Public Class clsXonXoff
 
     Public m_chr_no_fiscal As String = "@"
     ''' <summary>
-    ''' Running total of fiscal sale rows. Only FiscalPrintRowSell changes it, and FiscalClose
-    ''' compares it with the payments.
+    ''' Running total of fiscal sale rows. FiscalOpen resets it, FiscalPrintRowSell changes it, and
+    ''' FiscalClose compares it with the payments.
     ''' </summary>
     Private m_total_row_fiscal As Decimal = 0
 
@@ -53,8 +53,10 @@ Public Class clsXonXoff
                     MsgBoxExt("Errore comunicazione stampante fiscale (" & m_ip & ")", True, True, False, Nothing, False, False)
                     Return False
                 End If
-                oSocket = New System.Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
-                oSocket.Connect(m_ip, m_ip_port)
+                If oSocket Is Nothing OrElse oSocket.Connected = False Then
+                    oSocket = New System.Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
+                    oSocket.Connect(m_ip, m_ip_port)
+                End If
             End If
             If m_comunication_type = "COM" Then
                 ' The serial port is only configured while closed, because a SerialPort refuses
@@ -66,6 +68,7 @@ Public Class clsXonXoff
                 End If
             End If
         Catch ex As Exception
+            If m_comunication_type = "ETH" AndAlso oSocket IsNot Nothing Then oSocket.Close()
             MsgBoxExt(ex.Message, True, True, False, Nothing, False, False)
             XonXoffOpen = False
         End Try
@@ -410,6 +413,7 @@ Public Class clsXonXoff
     ''' </summary>
     Public Function FiscalOpen() As Boolean
         FiscalOpen = True
+        m_total_row_fiscal = 0
         If XonXoffOpen() = False Then
             Return False
         End If
@@ -446,8 +450,8 @@ Public Class clsXonXoff
         sArticoloDescrizione = Replace(sArticoloDescrizione, "'", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, Chr(34), "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, "®", "")
-        ' Removes every "X ", also at the end of a word, so "BOX MENU" becomes "BOMENU".
-        sArticoloDescrizione = Replace(sArticoloDescrizione, "X ", "")
+        ' Removes "X " only where it starts a word, so "BOX MENU" stays as it is.
+        sArticoloDescrizione = System.Text.RegularExpressions.Regex.Replace(sArticoloDescrizione, "\bX ", "")
         sArticoloDescrizione = Trim(sArticoloDescrizione)
         If sArticoloDescrizione.Length > nMaxLenght Then
             sArticoloDescrizione = Mid(sArticoloDescrizione, 1, nMaxLenght)
@@ -502,7 +506,7 @@ Public Class clsXonXoff
                 Else
                     Threading.Thread.Sleep(100)
                     nTotalPagamenti = nIncassato
-                    Dim sCasseValue As String = nIncassato.ToString.Replace(",", ".")
+                    Dim sCasseValue As String = getValueNumber(nIncassato.ToString("0.00"))
                     If m_ip_port = 1471 Then sCasseValue = Replace(Math.Abs(nIncassato), ",", ".")
                     If m_ip_port = 1471 Then SendCommand("=")
                     SendCommand(sCasseValue & "H" & nTipoPagamento & "T")
@@ -514,7 +518,7 @@ Public Class clsXonXoff
                     nTotalPagamenti = nTotalPagamenti + row("Totale").ToString
                     nTipoPagamento = CInt(row("Codice").ToString)
                     nTipoPagamento = getPagamentoRT(nTipoPagamento)
-                    Dim sCash As String = getValueNumber(row("Totale").ToString)
+                    Dim sCash As String = getValueNumber(CDec(row("Totale").ToString).ToString("0.00"))
                     If m_ip_port = 1471 Then sCash = Replace(Math.Abs(CDec(row("Totale").ToString)), ",", ".")
                     Dim nCashResto As Decimal = CDec(row("resto").ToString)
                     ' Type 5 is the type after getPagamentoRT mapping.

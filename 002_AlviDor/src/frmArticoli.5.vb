@@ -4,6 +4,8 @@ Imports System.Data.SqlClient
 Partial Public Class frmArticoli
     Inherits System.Windows.Forms.Form
 
+    Private m_righe_salvate As Boolean = True
+
     Private Sub Salva(Optional bolNew As Boolean = True)
 
         Dim strMsg As String = String.Empty
@@ -210,9 +212,12 @@ Partial Public Class frmArticoli
 
 
             ' These run only when the item row itself saved without error.
+            m_righe_salvate = True
             SalvaMenuGiorno()
             SalvaDistintaBase()
             SalvaImmagine()
+
+            If Not m_righe_salvate Then Exit Sub
 
             m_modified = False
             MsgBoxExt("Salvataggio effettuato con successo.", False, False, False, , False, False)
@@ -283,6 +288,7 @@ Partial Public Class frmArticoli
             If nMenu.sqlErrorNumber <> 0 Then
 
                 MsgBox(nMenu.sqlErrorDescription, MsgBoxStyle.Critical)
+                m_righe_salvate = False
                 ' The first failing row stops the loop, so the rows after it are not saved.
                 Exit For
 
@@ -345,6 +351,7 @@ Partial Public Class frmArticoli
             dgDistintaBase(dgDistintaBase.Columns("id_sys").Index, row - 1).Value = nDb.sqlID
             If nDb.sqlErrorNumber <> 0 Then
                 MsgBox(nDb.sqlErrorDescription, MsgBoxStyle.Critical)
+                m_righe_salvate = False
                 ' Rows after the first failure are not saved.
                 Exit For
             End If

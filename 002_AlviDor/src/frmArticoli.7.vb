@@ -143,7 +143,7 @@ Partial Public Class frmArticoli
 
             ' The bottom row is treated as the grid's entry row, so the last row that can move
             ' down is at RowCount - 2; with 5 rows, index 3 is the last that moves.
-            If intCurrentRow = (intTotalRows - 2) Then Exit Sub
+            If intCurrentRow >= (intTotalRows - 2) Then Exit Sub
 
             '// avvia lo spostamento delle righe##
 
@@ -215,10 +215,12 @@ Partial Public Class frmArticoli
         Codice = Replace(Codice, "i", String.Empty)
         Codice = Replace(Codice, vbCr, String.Empty)
 
-        txtBarcode.Text = Codice
-        Call getBarcode()
+        Me.Invoke(Sub()
+                      txtBarcode.Text = Codice
+                      Call getBarcode()
+                  End Sub)
         Threading.Thread.Sleep(100)
-        txtBarcode.Focus()
+        Me.Invoke(Sub() txtBarcode.Focus())
 
     End Sub
 

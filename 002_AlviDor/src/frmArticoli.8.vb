@@ -326,12 +326,21 @@ Partial Public Class frmArticoli
         Next index
 
 
+        Dim errNumero As Integer = Err.Number
+        Dim errDescrizione As String = Err.Description
+
+        oXlDoc.Close(False)
         MyApp.Quit()
-        oXlDoc.Dispose()
-        oSheet.Dispose()
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(oSheet)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(oXlDoc)
+        System.Runtime.InteropServices.Marshal.ReleaseComObject(MyApp)
         MyApp = Nothing
         oXlDoc = Nothing
         oSheet = Nothing
+        If errNumero <> 0 Then
+            MsgBox(errDescrizione, vbCritical)
+            Return Nothing
+        End If
         Return dt
 
     End Function
@@ -365,7 +374,7 @@ Partial Public Class frmArticoli
         Else
             pos = InStr(txtDescrizioneArticoloFull.Text, vbCrLf)
             params.Add("articolo", Mid(txtDescrizioneArticoloFull.Text, 1, pos - 1))
-            params.Add("descrizione", Mid(txtDescrizioneArticoloFull.Text, pos + 1, txtDescrizioneArticoloFull.Text.ToString.Length - pos + 1))
+            params.Add("descrizione", Mid(txtDescrizioneArticoloFull.Text, pos + 2, txtDescrizioneArticoloFull.Text.ToString.Length - pos + 1))
         End If
 
         ' Listino3 is sent as the main price, Listino1 as lunch and Listino2 as dinner.

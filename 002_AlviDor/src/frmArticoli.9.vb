@@ -182,8 +182,8 @@ Partial Public Class frmArticoli
     End Sub
 
     ''' <summary>
-    ''' Returns False only when the id is zero or the user answers No. The callers keep the row in
-    ''' the grid in that case.
+    ''' Returns False when the id is zero, the user answers No or the delete fails. The callers keep
+    ''' the row in the grid in that case.
     ''' </summary>
     Private Function EliminaBarcodeFornitore(id_delete As Long) As Boolean
         Dim sqlCmd As New SqlCommand
@@ -208,7 +208,7 @@ Partial Public Class frmArticoli
             Return True
         Catch ex As Exception
             MsgBox(Err.Description)
-            Return True
+            Return False
         End Try
 
 
@@ -390,12 +390,12 @@ Partial Public Class frmArticoli
         nomeStampanteCat = getNomeStampanteByCategoria(Val(cmbSottocategoria.SelectedValue))
 
         'La stampante 2 non può essere uguale a quella di categoria
-        If cmbStampanteReparto2.Text.ToUpper = nomeStampanteCat.ToUpper Then
+        If cmbStampanteReparto2.Text <> String.Empty And cmbStampanteReparto2.Text.ToUpper = nomeStampanteCat.ToUpper Then
             checkStampantiReparto = False
         End If
 
         'La stampante 3 non può essere uguale a quella di categoria
-        If cmbStampanteReparto3.Text.ToUpper = nomeStampanteCat.ToUpper Then
+        If cmbStampanteReparto3.Text <> String.Empty And cmbStampanteReparto3.Text.ToUpper = nomeStampanteCat.ToUpper Then
             checkStampantiReparto = False
         End If
 

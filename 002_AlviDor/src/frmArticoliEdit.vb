@@ -44,7 +44,7 @@ Public Class frmArticoliEdit
             lblListinoDelivery.Text = "Listino4"
             lblListinoBilancia.Text = "Listino5"
 
-            txtListino1.Select(1, txtListino1.Text.Length)
+            txtListino1.Select(0, txtListino1.Text.Length)
         End If
 
     End Sub
@@ -196,10 +196,10 @@ Public Class frmArticoliEdit
         If Not e.Cancel Then  'se il listino 1 e' ok allora lo setto sugli altri campi se non compilati - new 2.2.7.5
             ' As soon as Listino1 passes validation, empty or zero listini are filled with it,
             ' before any save.
-            If Val(txtListino2.Text) = 0 Then txtListino2.Text = txtListino1.Text
-            If Val(txtListino3.Text) = 0 Then txtListino3.Text = txtListino1.Text
-            If Val(txtListino4.Text) = 0 Then txtListino4.Text = txtListino1.Text
-            If Val(txtListino5.Text) = 0 Then txtListino5.Text = txtListino1.Text
+            If Not IsNumeric(txtListino2.Text) OrElse CDec(txtListino2.Text) = 0 Then txtListino2.Text = txtListino1.Text
+            If Not IsNumeric(txtListino3.Text) OrElse CDec(txtListino3.Text) = 0 Then txtListino3.Text = txtListino1.Text
+            If Not IsNumeric(txtListino4.Text) OrElse CDec(txtListino4.Text) = 0 Then txtListino4.Text = txtListino1.Text
+            If Not IsNumeric(txtListino5.Text) OrElse CDec(txtListino5.Text) = 0 Then txtListino5.Text = txtListino1.Text
         End If
     End Sub
     Private Sub txtListino2_Validating(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles txtListino2.Validating, txtListino4.Validating, txtListino5.Validating, txtListino3.Validating

@@ -276,9 +276,10 @@ Public Class frmHome
         sCodice = Replace(sCodice, "?", "_")
         ' Val reads leading digits only, so "alvidor_123" gives 123. Text without leading digits
         ' gives 0, and the not-found message is shown.
-        Dim iID As Long = CLng(Val(Replace(sCodice, "alvidor_", "")))
+        Dim iID As Long = CLng(Val(Replace(Replace(sCodice, "alvidor_", ""), "net_food_kiosk_", "")))
         If iID = 0 Then
             MsgBoxExt("Attenzione, codice ordine non presente nel database!", True, True)
+            txtBarcode.Clear()
             Exit Sub
         End If
         frmKCheckout.m_id_ordine = iID
@@ -317,7 +318,9 @@ Public Class frmHome
                 Exit Sub
             End If
         End If
+        Dim oOldImage As Image = Me.BackgroundImage
         Me.BackgroundImage = Image.FromFile(m_Local_Dir_Config & sImage)
+        If oOldImage IsNot Nothing Then oOldImage.Dispose()
         Me.Refresh()
     End Sub
     Private Sub checkLogOut()

@@ -19,6 +19,7 @@ Public Class frmKCheckout
     ''' </summary>
     Private Sub frmOrdine_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
+            If bolModificaQuantita Then DialogResult = Windows.Forms.DialogResult.Yes
             Close()
         End If
     End Sub
@@ -215,6 +216,7 @@ Public Class frmKCheckout
         If sender.Menu_Guid = "MENUCONDIMENTI" Then
             Dim m_arrayRowArticolo() As DataRow = m_TableProduct.Select("id_sys=" & sender.ID)
 
+            index = getRowIndexByPosizione(index)
             frmKMenuCondimenti.m_RowEdit = index
             frmKMenuCondimenti.m_GuidMenu = sender.Menu_Guid
             frmKMenuCondimenti.m_IdArticolo = sender.ID
@@ -277,7 +279,7 @@ Public Class frmKCheckout
 
                 If m_arrayRowArticolo.Length > 0 Then
                     ' A non-zero variant amount is added to the dialog's price. Otherwise the
-                    ' card's current price is kept.
+                    ' dialog's price is used alone.
                     If nVariantePrezzo <> 0 Then
                         m_TableOrder.AsEnumerable()(index)("prezzo") = (frmKMenu.m_Prezzo + nVariantePrezzo)
                         m_TableOrder.AsEnumerable()(index)("importo") = (lQta * (frmKMenu.m_Prezzo + nVariantePrezzo))
@@ -285,8 +287,8 @@ Public Class frmKCheckout
                         m_TableOrder.AsEnumerable()(index)("varianti_descrizioni") = sVarianti_descrizioni
                         m_TableOrder.AsEnumerable()(index)("varianti_importo") = nVariantePrezzo
                     Else
-                        m_TableOrder.AsEnumerable()(index)("prezzo") = (sender.Prezzo + nVariantePrezzo)
-                        m_TableOrder.AsEnumerable()(index)("importo") = (lQta * (sender.Prezzo + nVariantePrezzo))
+                        m_TableOrder.AsEnumerable()(index)("prezzo") = (frmKMenu.m_Prezzo + nVariantePrezzo)
+                        m_TableOrder.AsEnumerable()(index)("importo") = (lQta * (frmKMenu.m_Prezzo + nVariantePrezzo))
                         m_TableOrder.AsEnumerable()(index)("varianti_ids") = sVarianti_ids
                         m_TableOrder.AsEnumerable()(index)("varianti_descrizioni") = sVarianti_descrizioni
                         m_TableOrder.AsEnumerable()(index)("varianti_importo") = nVariantePrezzo
@@ -396,14 +398,8 @@ Public Class frmKCheckout
             msg = getTextLanguage("checkout_elimina_prodotto", msg)
             If MsgBoxExt(msg & vbCrLf & vbCrLf & sender.Articolo & vbCrLf & vbCrLf, False, False, False, Nothing, False, False) = Windows.Forms.DialogResult.OK Then
                 ' Posizione counts visible cards, not table rows, so the real row index is found
-                ' again by article id and menu guid.
-                For i As Integer = 0 To m_TableOrder.Rows.Count - 1
-                    Dim dr As DataRow = m_TableOrder.Rows(i)
-                    If dr("id_art").ToString() = sender.ID And dr("guid_menu").ToString() = sender.Menu_Guid Then
-                        sender.Posizione = i
-                        Exit For
-                    End If
-                Next
+                ' again by counting the rows that have a card.
+                sender.Posizione = getRowIndexByPosizione(sender.Posizione)
                 If sender.Menu Then
                     Dim m_FieldChange() As DataRow = m_TableOrder.Select("id_rif='" & sender.ID & "' AND guid_menu='" & sender.Menu_Guid & "'")
                     If m_FieldChange.Length > 0 Then
@@ -429,25 +425,31 @@ Public Class frmKCheckout
                 CompilaOrdine()
                 ' With the last card gone there is nothing to check out, so the form closes.
                 If flPanel.Controls.Count = 0 Then
+                    DialogResult = Windows.Forms.DialogResult.Yes
                     Close()
                 End If
             End If
         Else
-            For i As Integer = 0 To m_TableOrder.Rows.Count - 1
-                Dim dr As DataRow = m_TableOrder.Rows(i)
-                If dr("id_art").ToString() = sender.ID And dr("guid_menu").ToString() = sender.Menu_Guid Then
-                    sender.Posizione = i
-                    Exit For
-                End If
-            Next
+            Dim nRiga As Integer = getRowIndexByPosizione(sender.Posizione)
             ' Only the row and the totals are updated here. The cards are not rebuilt, so the card
             ' being edited stays alive.
-            m_TableOrder.Rows(sender.Posizione)("quantita") = sender.Quantita
-            m_TableOrder.Rows(sender.Posizione)("importo") = sender.Quantita * sender.Prezzo
+            m_TableOrder.Rows(nRiga)("quantita") = sender.Quantita
+            m_TableOrder.Rows(nRiga)("importo") = sender.Quantita * sender.Prezzo
             bolModificaQuantita = True
         End If
         RicalcolaTotali()
     End Sub
+
+    Private Function getRowIndexByPosizione(nPosizione As Integer) As Integer
+        Dim n As Integer = 0
+        For i As Integer = 0 To m_TableOrder.Rows.Count - 1
+            If Val(m_TableOrder.Rows(i)("id_rif")) = 0 Then
+                If n = nPosizione Then Return i
+                n += 1
+            End If
+        Next
+        Return nPosizione
+    End Function
 
     ''' <summary>
     ''' Rebuilds all cards from m_TableOrder and recalculates quantity, total and discount. Rows
@@ -776,7 +778,10 @@ Public Class frmKCheckout
         nTotale = nTotale - Math.Abs(m_Sconto)
 
         ' A total of zero or less starts no payment.
-        If nTotale <= 0 Then Exit Sub
+        If nTotale <= 0 Then
+            pnlCommand.Visible = True
+            Exit Sub
+        End If
         ' Set before dispatch so the payment forms and later steps can read which method was
         ' chosen.
         m_order_pay = sender.tag.ToString.ToUpper

@@ -40,7 +40,7 @@ Public Class frmKHomeScelta
         btnMangiaQui.ForeColor = m_config_app_forecolor
         btnPortaVia.FillColor = m_config_app_backcolor
         btnPortaVia.ForeColor = m_config_app_forecolor
-        btnBack.ForeColor = m_config_app_backcolor
+        btnBack.ForeColor = m_config_app_forecolor
 
         Try
             ' If the image is missing or unreadable, the error is ignored and the configured back

@@ -97,7 +97,9 @@ Public Class frmKMenu
         If m_FileImage <> String.Empty Then
             ' If the image cannot be loaded, the error is ignored and the designer image stays.
             Try
-                picImage.BackgroundImage = Image.FromFile(m_FileImage)
+                Using myImage As Image = Image.FromFile(m_FileImage)
+                    picImage.BackgroundImage = New Bitmap(myImage)
+                End Using
             Catch ex As Exception
 
             End Try
@@ -158,15 +160,15 @@ Public Class frmKMenu
                             frmKProduct.Dispose()
                             CompilaScelteMenu()
                             ' The first group is already filled, so the customer goes straight to
-                            ' the second tile. This needs at least two groups in the panel.
-                            SelezionaArticolo(flPanel.Controls.Item(1))
+                            ' the second tile, when the panel has one.
+                            If flPanel.Controls.Count > 1 Then SelezionaArticolo(flPanel.Controls.Item(1))
                         Else
                             frmKProduct.Dispose()
                             ' Same column order. The extras columns get empty strings, which
                             ' getTotale treats as no extra charge.
                             m_TableArticoliGruppo.Rows.Add(m_first_gruppo, m_Id_Art, m_first_id_select, m_first_articolo_select, m_first_prezzo_select, 1, m_first_prezzo_select, String.Empty, String.Empty, String.Empty, True, String.Empty, String.Empty, String.Empty, 0, m_GuidMenu)
                             CompilaScelteMenu()
-                            SelezionaArticolo(flPanel.Controls.Item(1))
+                            If flPanel.Controls.Count > 1 Then SelezionaArticolo(flPanel.Controls.Item(1))
                         End If
 
                     End If
@@ -525,33 +527,35 @@ Public Class frmKMenu
                         Dim myVarianti_ids() As String = Split(myRowsBase(0).Item("varianti_ids").ToString, ";")
                         Dim myVarianti_descrizioni() As String = Split(myRowsBase(0).Item("varianti_descrizioni").ToString, ";")
 
-                        ' The saved varianti_ids and varianti_descrizioni lists are read
-                        ' positionally. Entry i belongs to group tile i, matching the posizione
-                        ' order in which getTotale built them. For "12; ; 40; " group 1 is empty
-                        ' and is shown as not chosen.
-                        If myVarianti_descrizioni(iGroup).ToString.Trim <> "" Then
+                        ' The saved varianti_ids and varianti_descrizioni lists hold only the
+                        ' chosen items, in the posizione order in which getTotale built them.
+                        ' Entries are taken in turn while they belong to this group, so a group
+                        ' may take several, and a group with none is shown as not chosen.
+                        Dim bScelto As Boolean = False
+                        Do While iSelect < myVarianti_ids.Length AndAlso isArticoloGruppo(m_key_gruppo, myVarianti_ids(iSelect))
                             ''recupero campo data e descrizioni
                             ''per ogni campo
                             Dim myRowArt() As DataRow
                             ' Each chosen item is looked up by article id and menu guid. The first
                             ' match is used, so two identical articles in one menu restore from
                             ' the same row.
-                            myRowArt = m_TableOrder_Edit.Select("id_art='" & Val(myVarianti_ids(iGroup).ToString.Trim) & "' AND guid_menu='" & m_GuidMenu & "'")
+                            myRowArt = m_TableOrder_Edit.Select("id_art='" & Val(myVarianti_ids(iSelect).ToString.Trim) & "' AND guid_menu='" & m_GuidMenu & "'")
                             If myRowArt.Length > 0 Then
                                 Dim mPrezzo As Decimal = CDec(myRowArt(0).Item("importo").ToString)
 
-                                m_TableArticoliGruppo.Rows.Add(m_key_gruppo, m_Id_Art, Val(myVarianti_ids(iGroup).ToString.Trim),
-                                                   myVarianti_descrizioni(iGroup).ToString.Trim, myRowArt(0).Item("prezzo").ToString,
+                                m_TableArticoliGruppo.Rows.Add(m_key_gruppo, m_Id_Art, Val(myVarianti_ids(iSelect).ToString.Trim),
+                                                   myVarianti_descrizioni(iSelect).ToString.Trim, myRowArt(0).Item("prezzo").ToString,
                                                    myRowArt(0).Item("quantita").ToString, myRowArt(0).Item("importo").ToString,
                                                     myRowArt(0).Item("varianti_ids").ToString, myRowArt(0).Item("varianti_descrizioni").ToString, myRowArt(0).Item("varianti_importo").ToString, myRowArt(0).Item("menu_giorno").ToString,
                                                     myRowArt(0).Item("ingredienti_ids").ToString, myRowArt(0).Item("ingredienti_descrizioni").ToString, myRowArt(0).Item("ingredienti_importo").ToString, iGroup, myRowArt(0).Item("guid_menu").ToString)
 
-                                If CInt(oRow("Facoltativo")) = 0 Then m_Selection_Count += 1
+                                If CInt(oRow("Facoltativo")) = 0 And Not bScelto Then m_Selection_Count += 1
+                                bScelto = True
 
-                                oScelteMenu.SceltaArticolo = Val(myRowArt(0).Item("quantita").ToString) & " X " & myVarianti_descrizioni(iGroup).ToString.Trim
+                                oScelteMenu.SceltaArticolo = Val(myRowArt(0).Item("quantita").ToString) & " X " & myVarianti_descrizioni(iSelect).ToString.Trim
                                 oScelteMenu.Prezzo = mPrezzo
 
-                                oScelteMenu.Image = getImageArticolo(Val(myVarianti_ids(iGroup).ToString.Trim))
+                                oScelteMenu.Image = getImageArticolo(Val(myVarianti_ids(iSelect).ToString.Trim))
 
                                 oScelteMenu.Selected = True
 
@@ -559,7 +563,9 @@ Public Class frmKMenu
                                     myRowArt(0).Item("ingredienti_descrizioni").ToString <> "" Then oScelteMenu.InfoScelta = True
 
                             End If
-                        Else
+                            iSelect += 1
+                        Loop
+                        If Not bScelto Then
                             oScelteMenu.SceltaArticolo = String.Empty
                             oScelteMenu.Prezzo = 0
                             oScelteMenu.Image = String.Empty
@@ -640,9 +646,9 @@ Public Class frmKMenu
 
         btnClose.Visible = False
 
-        ' The first group opens the product customisation directly instead of the chooser, except
-        ' for menu 168.
-        If sender.Posizione = 0 And m_Id_Art <> 168 Then
+        ' Once it holds a choice, the first group opens the product customisation directly instead
+        ' of the chooser, except for menu 168.
+        If sender.Posizione = 0 And m_Id_Art <> 168 And sender.SceltaArticolo <> String.Empty Then
             EventItemEdit(sender, Nothing)
         Else
 
@@ -828,6 +834,14 @@ Public Class frmKMenu
             .Sort = Campo
             Return .ToTable
         End With
+    End Function
+
+    Private Function isArticoloGruppo(ByVal m_key_gruppo As String, ByVal id_art As String) As Boolean
+        If id_art.Trim = "" Then Return False
+        For Each oRowGruppo As DataRow In oTableGruppi.Rows
+            If oRowGruppo("Gruppo").ToString.ToUpper = m_key_gruppo AndAlso Val(oRowGruppo("id_art").ToString) = Val(id_art.Trim) Then Return True
+        Next
+        Return False
     End Function
 
     Private Function getPrezzoArticoloGruppo(ByVal m_key_gruppo As String, ByVal id_art As String) As Decimal

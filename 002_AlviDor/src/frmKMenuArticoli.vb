@@ -75,7 +75,7 @@ Public Class frmKMenuArticoli
             lblMenuGruppo.Text = m_DescrizioneGruppo & " (" & m_ScelteMax & " Opzioni)"
         Else
             m_TextLanguage = getTextLanguage("menu_facoltativo", m_TextLanguage)
-            lblMenuGruppo.Text = m_DescrizioneGruppo
+            lblMenuGruppo.Text = m_DescrizioneGruppo & " (" & m_TextLanguage & ")"
         End If
         lblPrezzo.Text = "€ " & FormatNumber(m_Prezzo, 2)
         Call getArticoliGruppo()
@@ -100,9 +100,9 @@ Public Class frmKMenuArticoli
         m_CmdText = m_CmdText + " ORDER BY Articoli_Menu_Giorno.Posizione, Articoli_Menu_Giorno.Gruppo, Articoli.Articolo"
         Dim m_DataTable As DataTable = getDataTable(m_CmdText, "Table", Nothing, True)
         ' Each row becomes one tile; a tile already present in m_TableArticoliGruppo for this
-        ' group starts selected and adds one to m_Selection_Count, whatever its stored quantity.
+        ' group starts selected and adds its stored quantity to m_Selection_Count.
         For Each m_DataRow As DataRow In m_DataTable.Rows
-            Dim m_DataReturn() As DataRow = m_TableArticoliGruppo.Select("gruppo='" & m_key_gruppo & "' AND id_rif='" & m_Id_Art & "' AND id_art='" & m_DataRow("id_art").ToString & "'")
+            Dim m_DataReturn() As DataRow = m_TableArticoliGruppo.Select("gruppo='" & Replace(m_key_gruppo, "'", "''") & "' AND id_rif='" & m_Id_Art & "' AND id_art='" & m_DataRow("id_art").ToString & "'")
             Dim m_ucProduct As New ucProdotti
             m_ucProduct.Width = 184
             m_ucProduct.Height = 145
@@ -121,7 +121,7 @@ Public Class frmKMenuArticoli
             End If
             If m_DataReturn.Length > 0 Then
                 m_ucProduct.Selected = True
-                m_Selection_Count += 1
+                m_Selection_Count += CInt(m_DataReturn(0)("quantita"))
             Else
                 m_ucProduct.Selected = False
             End If
@@ -145,7 +145,7 @@ Public Class frmKMenuArticoli
         ' tiles.
         For xt As Integer = 0 To flPanel.Controls.Count - 1
             Dim m_ucProduct As ucProdotti = flPanel.Controls(xt)
-            Dim m_DataReturn() As DataRow = m_TableArticoliGruppo.Select("gruppo='" & m_key_gruppo & "' AND id_rif='" & m_Id_Art & "' AND id_art='" & m_ucProduct.ID & "'")
+            Dim m_DataReturn() As DataRow = m_TableArticoliGruppo.Select("gruppo='" & Replace(m_key_gruppo, "'", "''") & "' AND id_rif='" & m_Id_Art & "' AND id_art='" & m_ucProduct.ID & "'")
             If m_DataReturn.Length > 0 Then
                 m_ucProduct.Edit = True
                 m_ucProduct.Selected = True
@@ -244,7 +244,7 @@ Public Class frmKMenuArticoli
         frm.m_menu = True
         ' When the item is already in the order, the editor gets the shared table and the row's
         ' stored position so it edits that row.
-        Dim m_DataReturn() As DataRow = m_TableArticoliGruppo.Select("gruppo='" & m_key_gruppo & "' AND id_rif='" & m_Id_Art & "' AND id_art='" & sender.ID & "'")
+        Dim m_DataReturn() As DataRow = m_TableArticoliGruppo.Select("gruppo='" & Replace(m_key_gruppo, "'", "''") & "' AND id_rif='" & m_Id_Art & "' AND id_art='" & sender.ID & "'")
         If m_DataReturn.Length > 0 Then
             frm.m_TableOrder_Edit = m_TableArticoliGruppo
             frm.m_IndexOrder_Edit = Val(m_DataReturn(0)("posizione"))

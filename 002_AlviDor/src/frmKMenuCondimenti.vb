@@ -208,7 +208,7 @@ Public Class frmKMenuCondimenti
             Else
                 ' Matches the 'id; ' list written by getTotaleIngredienti, so an ingredient
                 ' removed earlier comes back struck out.
-                If m_ResultIngredientids.Contains(SelRow(i)("id_sys").ToString & ";") Then
+                If ("; " & m_ResultIngredientids).Contains("; " & SelRow(i)("id_sys").ToString & ";") Then
                     ucProdotto.Selected = False
                     ucProdotto.ForeColor = Color.FromArgb(192, 0, 0)
                     ucProdotto.lblArticolo.Font = New System.Drawing.Font("Segoe UI Semibold", 14.25!, FontStyle.Strikeout)
@@ -327,6 +327,7 @@ Public Class frmKMenuCondimenti
                         If sPrezzo.ToUpper = "GRATIS" Then
                             SelRow(0)("Count") += 1
                         End If
+                        SelRow(0)("Count_Tot") += 1
                     End If
                     getTotaleVarianti()
                     If m_Condizioni.Rows.Count = 0 And (nCustomSalseCount > 0 Or nCustomCondimentiCount > 0) Then
@@ -369,10 +370,10 @@ Public Class frmKMenuCondimenti
 
             ' The sauce free limit comes from YouCanEatCountPranzo and the condiment limit from
             ' YouCanEatCount.
-            If IsNumeric(dt.Rows(0)("YouCanEatCountPranzo") > 0) Then
+            If IsNumeric(dt.Rows(0)("YouCanEatCountPranzo")) Then
                 nCustomSalseLimit = dt.Rows(0)("YouCanEatCountPranzo")
             End If
-            If IsNumeric(dt.Rows(0)("YouCanEatCount") > 0) Then
+            If IsNumeric(dt.Rows(0)("YouCanEatCount")) Then
                 nCustomCondimentiLimit = dt.Rows(0)("YouCanEatCount")
             End If
 
@@ -441,19 +442,19 @@ Public Class frmKMenuCondimenti
 
         ' Select compares strings case-insensitively by default, so the upper-cased grid group
         ' still finds a BASE written in any case.
-        Dim sr() As DataRow = m_Condizioni.Select("Base='" & sGruppo.ToString & "'")
+        Dim sr() As DataRow = m_Condizioni.Select("Base='" & sGruppo.ToString.Replace("'", "''") & "'")
         If sr.Length > 0 Then
             ' Below MIN the group's choices are offered free. Once COUNT or COUNT_TOT reaches MAX,
             ' the whole grid is disabled and greyed. For example, with MIN 1 and MAX 3 the first
             ' pick is free unless Prezzo_Meno sets a surcharge. After three picks nothing more can
             ' be added until one is removed.
-            If (sr(0)("Min") > 0 And sr(0)("Count") < sr(0)("Min")) Then
+            If (Val(sr(0)("Min").ToString) > 0 And Val(sr(0)("Count").ToString) < Val(sr(0)("Min").ToString)) Then
                 sDisableMin = True
             End If
-            If (sr(0)("Max") > 0 And sr(0)("Count") >= sr(0)("Max")) Then
+            If (Val(sr(0)("Max").ToString) > 0 And Val(sr(0)("Count").ToString) >= Val(sr(0)("Max").ToString)) Then
                 sDisableMax = True
             End If
-            If (sr(0)("Max") > 0 And sr(0)("Count_tot") >= sr(0)("Max")) Then
+            If (Val(sr(0)("Max").ToString) > 0 And Val(sr(0)("Count_tot").ToString) >= Val(sr(0)("Max").ToString)) Then
                 sDisableMax = True
             End If
         End If
@@ -729,7 +730,7 @@ Public Class frmKMenuCondimenti
             End If
             getTotaleVarianti()
 
-            If m_Condizioni.Rows.Count = 0 And (nCustomSalseCount > 0 Or nCustomCondimentiCount > 0) Then
+            If m_Condizioni.Rows.Count = 0 Then
                 lblCount.Text = "Salse: " & nCustomSalseCount & " - Condimenti: " & nCustomCondimentiCount
             End If
 

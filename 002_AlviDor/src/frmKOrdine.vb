@@ -1067,7 +1067,7 @@ Public Class frmKOrdine
         Dim rOrder() As DataRow = m_TableOrder.Select("menu_giorno=False AND ingredienti_ids='' AND varianti_ids='' AND id_art=" & sender.ID)
 
         '' aggiunto controllo ingredienti
-        If rOrder.Length = 0 Or m_varianti_descrizioni <> String.Empty Or sender.TipoArticolo = 1 Then
+        If rOrder.Length = 0 Or m_varianti_descrizioni <> String.Empty Or m_varianti_ids <> String.Empty Or m_ingredienti_ids <> String.Empty Or m_menu > 0 Or sender.TipoArticolo = 1 Then
 
             ' m_menu is still above zero only on the frmKMenu path. The condiment path resets it
             ' to 0, so that selection is stored as a single ungrouped row.
@@ -1143,7 +1143,9 @@ Public Class frmKOrdine
         Me.lblMessaggio.Text = sMessage
         If sImage <> String.Empty Then
             Try
+                Dim oOldImage As Image = Me.picProdotto.Image
                 Me.picProdotto.Image = Image.FromFile(sImage)
+                If oOldImage IsNot Nothing Then oOldImage.Dispose()
                 Me.picProdotto.BorderRadius = 50
             Catch ex As Exception
             End Try

@@ -105,6 +105,12 @@ Public Class frmKPayCashLogy
         lblLogPagamento.BackColor = oColor
         lblLogPagamento.ForeColor = Color.White
     End Sub
+    Private Sub frmKPayCashLogy_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If m_Cashlogy_Socket IsNot Nothing Then m_Cashlogy_Socket.Close()
+        m_Cashlogy_Socket = Nothing
+        m_Cashlogy.Close()
+        m_Cashlogy = New System.Net.Sockets.TcpClient()
+    End Sub
 #End Region
 #Region "CASHLOGY"
     Private Sub tTimerPay_Tick(sender As Object, e As EventArgs) Handles tTimerPay.Tick
@@ -354,7 +360,7 @@ Public Class frmKPayCashLogy
                 m_Cashlogy_Socket.Read(myReadBuffer, 0, CInt(m_Cashlogy.ReceiveBufferSize))
                 ' The reply is upper-cased before matching, so "#er" is also treated as an error.
                 m_Cashlogy_result = System.Text.Encoding.ASCII.GetString(myReadBuffer).ToUpper
-                If m_Cashlogy_result.Contains("#0") Then
+                If m_Cashlogy_result.Contains("#0") And Not m_Cashlogy_result.Contains("#ER") Then
                     m_cashlogy_init_machine = True
                     Me.DialogResult = Windows.Forms.DialogResult.OK
                 ElseIf m_Cashlogy_result.Contains("#ER") Then

@@ -149,8 +149,9 @@ Public Class frmKPayCashMatic
     Private Sub InitSalva()
         'salvo pagamento  e rientro
         Me.Cursor = Cursors.WaitCursor
-        ' Both timers stop before the modal print dialog. Otherwise ShowDialog keeps pumping
+        ' All timers stop before the modal print dialog. Otherwise ShowDialog keeps pumping
         ' messages and Tick would run the payment check and save again.
+        tTimerDemo.Enabled = False
         tTimerPay.Enabled = False
         tTimerAnimazione.Enabled = False
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

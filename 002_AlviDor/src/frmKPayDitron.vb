@@ -144,13 +144,14 @@ Public Class frmKPayDitron
     End Sub
 
     ''' <summary>
-    ''' Both timers stop before the print dialog opens, so no polling or blinking runs behind it.
+    ''' All timers stop before the print dialog opens, so no polling, blinking or demo tick runs behind it.
     ''' This form returns OK whatever the print dialog returns.
     ''' </summary>
     Private Sub InitSalva()
         Me.Cursor = Cursors.WaitCursor
         tTimerPay.Enabled = False
         tTimerAnimazione.Enabled = False
+        tTimerDemo.Enabled = False
         frmKPayPrint.m_CodicePagamento = 1
         frmKPayPrint.m_CodicePagamentoRT = 1
         getPagamentoByXML("cassa_automatica")
@@ -193,7 +194,7 @@ Public Class frmKPayDitron
     Public Function ditronScontrino(ByVal nValue As Decimal) As Boolean
         Dim parameters As New Dictionary(Of String, String)()
         Dim responseString As String = String.Empty
-        Dim sImporto As String = FormatNumber(nValue, 2)
+        Dim sImporto As String = FormatNumber(nValue, 2, TriState.UseDefault, TriState.UseDefault, TriState.False)
 
         ' The machine expects a dot as the decimal separator, so "12,50" is sent as "12.50".
         sImporto = sImporto.Replace(",", ".")
@@ -202,6 +203,10 @@ Public Class frmKPayDitron
         parameters.Add("toBePaid", sImporto)
         parameters.Add("description", "RALVERIX PAY")
         responseString = mdlMain.postDataStringV2(m_ditron_url & "/pay", parameters, "POST", String.Empty, userPass)
+        If responseString = "error" Then
+            MsgBox("Attenzione, errore invio transazione!", vbCritical)
+            Return False
+        End If
         Dim ditronResultInvio As ditron_result_invio = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ditron_result_invio)(responseString)
         If ditronResultInvio Is Nothing Then
             MsgBox("Attenzione, errore invio transazione!", vbCritical)
@@ -216,6 +221,7 @@ Public Class frmKPayDitron
             responseString = mdlMain.postDataStringV2(m_ditron_url & "/beginPayment", parameters, "POST", String.Empty, userPass)
 
             If responseString = "error" Then
+                ditronAnnullaScontrino(m_ditron_current_token)
                 Return False
             End If
 
@@ -241,8 +247,8 @@ Public Class frmKPayDitron
         Dim responseString As String = String.Empty
         Dim userPass As String = m_ditron_user + ":" + m_ditron_password
 
-        ' With no token nothing is sent, and the function returns the default False, so callers do
-        ' not close the form. With a token it returns True without reading the reply.
+        ' With no token nothing is sent, and the function returns True, so callers close the
+        ' form. With a token it returns True without reading the reply.
         Dim sSuccess As Boolean = True
         ' annullo solo se ho inviato 
         If m_ditron_current_token = String.Empty Then
@@ -256,8 +262,8 @@ Public Class frmKPayDitron
             Dim ditronResultInvio As ditron_result_invio = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ditron_result_invio)(responseString)
 
             m_ditron_log = responseString & vbCrLf
-            Return sSuccess
         End If
+        Return sSuccess
 
     End Function
 
@@ -278,6 +284,10 @@ Public Class frmKPayDitron
         Dim userPass As String = m_ditron_user & ":" & m_ditron_password
         responseString = mdlMain.postDataStringV2(m_ditron_url & "/pay?" + "token=" & m_ditron_current_token, Nothing, "GET", "", userPass)
         Dim ditronResultPayment As ditron_result_payment = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ditron_result_payment)(responseString)
+        If ditronResultPayment Is Nothing Then
+            tTimerPay.Enabled = True
+            Exit Sub
+        End If
         Dim nToBePaid As Decimal = New Decimal(ditronResultPayment.toBePaid)
         Dim nPaid As Decimal = New Decimal(ditronResultPayment.paid)
 
@@ -286,7 +296,7 @@ Public Class frmKPayDitron
         ' Success needs both TERMINATED and SUCCESS. A TERMINATED reply with any other description
         ' that is not ABORTED or ERROR just keeps polling.
         If ditronResultPayment.transactionStatus = "TERMINATED" Then
-            If ditronResultPayment.resDescription.ToUpper() = "SUCCESS" Then
+            If String.Equals(ditronResultPayment.resDescription, "SUCCESS", StringComparison.OrdinalIgnoreCase) Then
                 lblLogPagamento.Visible = True
                 lblLogPagamento.Text = "°°° TRANSAZIONE CONCLUSA °°°" : lblLogPagamento.Refresh()
                 Thread.Sleep(500)
@@ -306,6 +316,7 @@ Public Class frmKPayDitron
 
                 ' ======================================================================================================
                 ' ======================================================================================================
+                m_RestoNonErogato = New Decimal(ditronResultPayment.notDispensed)
                 InitSalva()
                 Exit Sub
             End If
@@ -316,8 +327,7 @@ Public Class frmKPayDitron
             lblLogPagamento.ForeColor = Color.Red
             lblLogPagamento.Text = "ATTENZIONE PAGAMENTO ANNULLATO" : lblLogPagamento.Refresh()
             System.Threading.Thread.Sleep(2500)
-            ' The form closes with Cancel only if the cancel call returns True, which needs a
-            ' token.
+            ' The form closes with Cancel only if the cancel call returns True.
             If ditronAnnullaScontrino(m_ditron_current_token) = True Then
                 m_Annulla = True
                 DialogResult = Windows.Forms.DialogResult.Cancel

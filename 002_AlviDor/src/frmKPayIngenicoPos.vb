@@ -24,6 +24,7 @@ Public Class frmKPayIngenicoPos
         ' KeyPreview lets the form see Alt+F12 before any control does. This approves without the
         ' terminal, and only in demo mode.
         If (m_config_app_demo = True And e.Alt = True And e.KeyCode = Keys.F12) Then
+            tTimerDemo.Enabled = False
             m_PayResult = True
             EndPay(True)
         End If
@@ -36,6 +37,7 @@ Public Class frmKPayIngenicoPos
     ''' terminal.
     ''' </summary>
     Private Sub tTimerDemo_Tick(sender As Object, e As EventArgs) Handles tTimerDemo.Tick
+        tTimerDemo.Enabled = False
         m_PayResult = True
         EndPay(True)
     End Sub

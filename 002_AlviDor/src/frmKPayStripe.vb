@@ -14,6 +14,9 @@ Public Class frmKPayStripe
     ''' </summary>
     Dim m_dtPagamenti As DataTable = New DataTable()
     Dim m_focus As String = String.Empty
+    Dim m_ErroreOrdine As Boolean = False
+    Dim m_Addebitato As Boolean = False
+    Dim m_OrdineSalvato As Boolean = False
 
     ''' <summary>
     ''' Runs when the form loads and moves it vertically against its owner, so it must be shown with
@@ -66,7 +69,9 @@ Public Class frmKPayStripe
 
         Me.Cursor = Cursors.WaitCursor
 
-        If SalvaOrdine() Then
+        If m_OrdineSalvato OrElse SalvaOrdine() Then
+
+            m_OrdineSalvato = True
 
             If SalvaDocumento() Then
 
@@ -92,7 +97,9 @@ Public Class frmKPayStripe
 
         ' This receives -1 when the order is empty. SalvaOrdine still returns True, and the prints
         ' then leave out the order number because it is not positive.
+        m_ErroreOrdine = False
         m_ProgressivoGiornaliero = AddOrdineTavolo(m_IDTavoloSelezionato)
+        If m_ErroreOrdine Then bRet = False
 
         Return bRet
 
@@ -148,6 +155,12 @@ Public Class frmKPayStripe
         db.sqlSetField("id_asp", 0, clsSqlDB.sqlTipoDati.Numerico)
         db.sqlSetField("Stato", "A", clsSqlDB.sqlTipoDati.Testo)
         db.sqlInsert()
+        If Not db.sqlErrorNumber = 0 Then
+            MsgBox(db.sqlErrorDescription, vbCritical)
+            m_ErroreOrdine = True
+            Call setStatoTavolo(id_tav, "L", True, True)
+            Return -1
+        End If
         '-----------------------------------------------------------------------------
         ' PRENDE L'ID DELLA TESTATA INSERITA ED INIZIA A CICLARE PER INSERIRE I CORPI
         '-----------------------------------------------------------------------------
@@ -313,14 +326,14 @@ Public Class frmKPayStripe
             db.sqlSetField("note", String.Empty, clsSqlDB.sqlTipoDati.Testo)
             db.sqlInsert()
 
-            SalvaMovimentiArticoli("S", Now, nNumeroDocumento, "SCONTRINO", row("id_art").ToString, "", 0, row("prezzo").ToString, nQtaTot, "", "", 0, "SCO")
-
-            ' This check runs after SalvaMovimentiArticoli, so a movement has already been written
-            ' for the row whose insert failed.
+            ' This check runs before SalvaMovimentiArticoli, so no movement is written for the
+            ' row whose insert failed.
             If Not db.sqlErrorNumber = 0 Then
                 MsgBox(db.sqlErrorDescription, vbCritical)
                 Return False
             End If
+
+            SalvaMovimentiArticoli("S", Now, nNumeroDocumento, "SCONTRINO", row("id_art").ToString, "", 0, row("prezzo").ToString, nQtaTot, "", "", 0, "SCO")
 
         Next
 
@@ -547,8 +560,9 @@ Public Class frmKPayStripe
         ' Val turns the combo text into numbers: "01" becomes 1 and "2026" becomes 2026. InitSalva
         ' runs only when the charge call returns True, so nothing is saved or printed unless the
         ' card was charged.
-        If sendPaymentStripe(Me.txtCardNumber.Text, Val(Me.txtCardMonth.Text), Val(Me.txtCardYear.Text), Me.txtCardCvc.Text, Me.m_ValoreDaPagare) Then
+        If m_Addebitato OrElse sendPaymentStripe(Me.txtCardNumber.Text, Val(Me.txtCardMonth.Text), Val(Me.txtCardYear.Text), Me.txtCardCvc.Text, Me.m_ValoreDaPagare) Then
 
+            m_Addebitato = True
             InitSalva()
 
         End If

@@ -63,6 +63,8 @@ Public Class frmKPayVivaWallet
     End Sub
     Private Sub ChiudiForm()
         If MsgBoxExt("Vuoi annullare l'operazione in corso?" & vbCrLf & vbCrLf & "Premi il tasto annulla (X rossa) sul pos!", False, False, False, Color.Empty, False, False) = Windows.Forms.DialogResult.OK Then
+            If Me.DialogResult = Windows.Forms.DialogResult.OK Then Exit Sub
+            tTimerPay.Enabled = False
             ' The terminal session is aborted only if initPay created one.
             If m_vivawallet_guid <> String.Empty And m_vivawallet_register_id <> String.Empty Then
                 Dim strRes As String = postDataStringV2(m_vivawallet_url_sessions_abort & m_vivawallet_guid & "?cashRegisterId=" & m_vivawallet_register_id, Nothing, "DELETE", oToken.access_token, "")
@@ -116,9 +118,12 @@ Public Class frmKPayVivaWallet
             myobj.isvDetails = myisvDetail
             'POST v1/transactions:sale
             Dim strRes2 As String = postDataStringV2(m_vivawallet_url_transactions, myobj, "POST", oToken.access_token, "")
-            ' An empty reply is taken as success here. Any other text leaves polling off.
+            ' An empty reply is taken as success here. Any other text is an error and closes the form.
             If strRes2 = String.Empty Then
                 tTimerPay.Enabled = True
+            Else
+                If strRes2 <> "error" Then MsgBox(strRes2, MsgBoxStyle.Critical)
+                Me.DialogResult = Windows.Forms.DialogResult.Cancel
             End If
         End If
     End Sub

@@ -12,6 +12,7 @@ Public Class frmKProduct
     Public m_FileImage As String = String.Empty
     Public m_menu As Boolean = False
     Private m_SceltaUnica As Boolean = False
+    Private m_LoadedImage As Image = Nothing
 
     ''' <summary>
     ''' Output fields read by the caller after the dialog closes. The ids and descriptions are ";
@@ -52,6 +53,15 @@ Public Class frmKProduct
             Me.Close()
         End If
     End Sub
+    Private Sub frmProduct_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        If m_LoadedImage IsNot Nothing Then
+            If picImage.BackgroundImage Is m_LoadedImage Then
+                picImage.BackgroundImage = Nothing
+            End If
+            m_LoadedImage.Dispose()
+            m_LoadedImage = Nothing
+        End If
+    End Sub
     Private Sub frmProduct_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' In accessibility mode the form drops below the margin and matches frmKOrdine's width,
         ' filling the height that remains.
@@ -82,9 +92,12 @@ Public Class frmKProduct
         lblPrezzo.Text = "€ " & FormatNumber(m_Prezzo, 2)
         If m_FileImage <> String.Empty Then
             Try
-                ' Any load failure keeps the designer's default picture. Image.FromFile keeps the
-                ' file open while the image is in use.
-                picImage.BackgroundImage = Image.FromFile(m_FileImage)
+                ' Any load failure keeps the designer's default picture. The file is copied into a
+                ' bitmap so it is closed at once; the copy is released when the form closes.
+                Using myFileImage As Image = Image.FromFile(m_FileImage)
+                    m_LoadedImage = New Bitmap(myFileImage)
+                End Using
+                picImage.BackgroundImage = m_LoadedImage
             Catch ex As Exception
 
             End Try

@@ -21,7 +21,7 @@ Public Class frmMSQLConfig
         ' KIOSK1 gives server KIOSK1\SQLEXPRESS.
         If txtServer.Text = String.Empty Then txtServer.Text = txtPC.Text & "\SQLEXPRESS"
         If txtUser.Text = String.Empty Then txtUser.Text = "sa"
-        If txtPassword.Text = String.Empty Then txtPassword.Text = "net"
+        If txtPassword.Text = String.Empty Then Me.ActiveControl = txtPassword
         If txtDatabase.Text = String.Empty Then txtDatabase.Text = "RalveRix"
 
 

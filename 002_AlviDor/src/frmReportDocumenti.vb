@@ -405,7 +405,7 @@ Public Class frmReportDocumenti
 
 
     Private Sub dgDati_CellClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgDati.CellClick
-        Call SelezionaDocumento(dgDati.CurrentRow.Index)
+        Call SelezionaDocumento(e.RowIndex)
     End Sub
 
     Private Sub SelezionaDocumento(ByVal nRowIndex As Int32)

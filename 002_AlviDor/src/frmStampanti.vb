@@ -223,6 +223,7 @@ Public Class frmStampanti
 
             If objDatabase.sqlErrorNumber <> 0 Then
                 MsgBox(objDatabase.sqlErrorDescription, MsgBoxStyle.Critical)
+                Exit Sub
             End If
 
         Next
@@ -249,6 +250,10 @@ Public Class frmStampanti
         Dim KeyNum As String = ""
         Dim nRowIndex As Integer = 0
         Dim sTemp As String = String.Empty
+
+        If dgStampanti.SelectedCells.Count = 0 Then
+            Exit Sub
+        End If
 
         nRowIndex = dgStampanti.SelectedCells.Item(0).RowIndex
 
@@ -330,7 +335,9 @@ Public Class frmStampanti
 
         Me.Cursor = Cursors.WaitCursor
 
-        nIndex = dgStampanti.SelectedCells(0).RowIndex
+        If dgStampanti.SelectedCells.Count > 0 Then
+            nIndex = dgStampanti.SelectedCells(0).RowIndex
+        End If
 
         dgStampanti.Rows(nIndex).Selected = True
 
@@ -456,7 +463,7 @@ Public Class frmStampanti
             bClear = True
         End If
 
-        sCode = sCode & "clear" & vbCrLf & vbCrLf
+        sCode = sCode & "cls" & vbCrLf & vbCrLf
         sCode = sCode & "net stop spooler" & vbCrLf & vbCrLf
 
         If bClear Then

@@ -181,13 +181,16 @@ Public Class frmTastieraNumerica
         If Not IsNumeric(txtDisplay.Text) Then
             txtDisplay.Text = Replace(txtDisplay.Text, ",", ".")
         End If
+        If m_RichiestaPassword = True AndAlso txtDisplay.Text = String.Empty Then
+            txtDisplay.Text = "0"
+        End If
 
         ' A quantity below 1 is silently raised to 1. A place-setting count below 1 is rejected
         ' instead.
-        If m_RichiestaQuantita = True And CDec(txtDisplay.Text) < 1 Then
+        If m_RichiestaQuantita = True AndAlso CDec(txtDisplay.Text) < 1 Then
             txtDisplay.Text = 1
         End If
-        If m_RichiestaCoperti = True And CDec(txtDisplay.Text) < 1 Then
+        If m_RichiestaCoperti = True AndAlso CDec(txtDisplay.Text) < 1 Then
             strMsg = "Attenzione, impostare un numero di coperti valido!"
             MsgBoxExt(strMsg, False, False, False, Nothing, False, False)
 
@@ -196,14 +199,15 @@ Public Class frmTastieraNumerica
             Exit Sub
         End If
         ' Place settings above 999 are rejected the same way.
-        If m_RichiestaCoperti = True And CDbl(txtDisplay.Text) > 999 Then
+        If m_RichiestaCoperti = True AndAlso CDbl(txtDisplay.Text) > 999 Then
+            strMsg = "Attenzione, impostare un numero di coperti valido!"
             MsgBoxExt(strMsg, False, False, False, Nothing, False, False)
             Exit Sub
         End If
 
         ' In KG mode an entry of 20 or more is divided by 1000, so 250 becomes 0.25. Entries below
         ' 20 are kept as typed.
-        If m_PesoUM.ToUpper = "KG" And CDec(txtDisplay.Text) >= 20 Then
+        If m_PesoUM.ToUpper = "KG" AndAlso CDec(txtDisplay.Text) >= 20 Then
             txtDisplay.Text = CType(CType(txtDisplay.Text, Double) / 1000, Decimal)
         End If
 

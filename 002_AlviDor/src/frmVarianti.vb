@@ -308,7 +308,7 @@ Public Class frmVarianti
         Me.Cursor = Cursors.WaitCursor
         picFotoArticolo.BackgroundImage = System.Drawing.Image.FromFile(sNewImage)
         picFotoArticolo.Refresh()
-        picFotoArticolo.Tag = sNewImage
+        If Err.Number = 0 Then picFotoArticolo.Tag = sNewImage
         ' On Error Resume Next lets a failed FromFile fall through to this message instead of
         ' throwing.
         If Err.Number <> 0 Then MsgBoxExt("Errore nel caricamento, cambiare immagine", False, False, False, Nothing, False, False)
@@ -348,7 +348,8 @@ Public Class frmVarianti
 
     ''' <summary>
     ''' The blob is written to a temp file, or to sFileName if given, and loaded with
-    ''' Image.FromFile. That call keeps the file open while the image is in use.
+    ''' Image.FromFile. The image is copied into memory, so the file is not kept open, and a
+    ''' temp file is deleted afterwards.
     ''' </summary>
     Private Sub CaricaImmagine(Optional ByVal sFileName As String = "")
         Dim dtFoto As DataTable = getDataTable("SELECT * FROM Articoli_Foto  WHERE id_var='" & Val(m_id_variante) & "'", "Table", Nothing, True)
@@ -359,10 +360,14 @@ Public Class frmVarianti
 
             If sFileName <> String.Empty Then sTempFile = sFileName
 
-            Dim fsNew As New IO.FileStream(sTempFile, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
-            fsNew.Write(dtFoto.Rows(0).Item("img_foto"), 0, dtFoto.Rows(0).Item("img_foto").length)
-            fsNew.Close()
-            picFotoArticolo.BackgroundImage = System.Drawing.Image.FromFile(sTempFile)
+            Using fsNew As New IO.FileStream(sTempFile, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+                fsNew.Write(dtFoto.Rows(0).Item("img_foto"), 0, dtFoto.Rows(0).Item("img_foto").length)
+                fsNew.Close()
+            End Using
+            Using imgFile As System.Drawing.Image = System.Drawing.Image.FromFile(sTempFile)
+                picFotoArticolo.BackgroundImage = New System.Drawing.Bitmap(imgFile)
+            End Using
+            If sFileName = String.Empty Then IO.File.Delete(sTempFile)
 
             picFotoArticolo.Refresh()
         End If

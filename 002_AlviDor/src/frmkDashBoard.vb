@@ -63,9 +63,9 @@ Public Class frmkDashBoard
         Dim bolExec As Boolean = True
         Dim m_registratore = New Object
 
-        ' From here on, a failing statement is skipped and execution continues with the next one,
-        ' up to the message and DialogResult at the end.
-        On Error Resume Next
+        ' From here on, a failing statement jumps to ErrChiusura, which reports the error
+        ' without stamping the documents or setting DialogResult.
+        On Error GoTo ErrChiusura
 
         ' === Esecuzione Chiusura Fiscale? =====================================================================================================
         '
@@ -105,7 +105,11 @@ Public Class frmkDashBoard
 
         If m_isRegRch Then
             ' Chiusura Fiscale ! -------------------------------------------------
-            m_registratore.CashFiscalClose()
+            If Not m_registratore.CashFiscalClose() Then
+                Me.Cursor = Cursors.Default
+                MsgBoxExt("Errore chiusura fiscale: il registratore non ha eseguito la chiusura.")
+                Exit Sub
+            End If
             ' --------------------------------------------------------------------
 
         End If
@@ -160,6 +164,11 @@ Public Class frmkDashBoard
         ' Setting OK closes the modal dashboard and tells the caller a closure ran, unlike Cancel
         ' from Esc or btnKiosk.
         DialogResult = DialogResult.OK
+        Exit Sub
+
+ErrChiusura:
+        Me.Cursor = Cursors.Default
+        MsgBoxExt("Errore chiusura fiscale: " + Err.Description)
 
     End Sub
 

@@ -6,6 +6,7 @@ Module mdlCashMatic
     Private m_DriverInginicoPos As String = m_Local_Dir_RegCassa & "Ingenico\CashmaticElectronicPaymentService.exe"
     Private m_FolderCashMatic As String = "C:\Cashmatic\"
     Private m_Annulla As Boolean = False
+    Private m_ImportoIngenico As Decimal = 0
     '- 
     Private Function runDriverCashMatic() As Boolean
         If Not System.IO.File.Exists(m_DriverCashMatic) Then
@@ -71,7 +72,7 @@ Module mdlCashMatic
         '-	Avvio il driver
         If Not runDriverCashMatic() Then Return False
         '- Valore (FFFF.FF)
-        Dim scSubTotale As String = nValore.ToString
+        Dim scSubTotale As String = FormatNumber(nValore, 2)
         scSubTotale = scSubTotale.Replace(",", "")
         scSubTotale = scSubTotale.Replace(".", "")
         scSubTotale = Format(CInt(scSubTotale), "000000000")
@@ -250,6 +251,7 @@ Module mdlCashMatic
         Dim sc As String = String.Empty
 
         'IMPORTO_OPERAZIONE (FFFFFFFF.FF)
+        m_ImportoIngenico = importo_operazione
         Dim scImporto As String = FormatNumber(importo_operazione, 2)
         scImporto = scImporto.Replace(",", "")
         scImporto = scImporto.Replace(".", "")
@@ -388,7 +390,7 @@ Module mdlCashMatic
         m_Print.PrintRowPos("IAD", getXMLValue(xmlNode, "IAD"), 1, False, 0)
         m_Print.PrintRowPos("CVM", getXMLValue(xmlNode, "CVMR"), 1, False, 0)
         m_Print.PrintRow("", 0, 1, False, 0) '--------------------------------------
-        m_Print.PrintRowPos("IMPORTO EUR", "4,20", 1, True, 0)
+        m_Print.PrintRowPos("IMPORTO EUR", FormatNumber(m_ImportoIngenico, 2), 1, True, 0)
         m_Print.PrintRow("", 0, 1, False, 0)
         Select Case getXMLValue(xmlNode, "TransactionResult")
             Case "00" ' pagamento con successo

@@ -361,13 +361,13 @@ Module mdlLanguage
                 If m_language = "EN" Then sText = "CHECK THE POS DISPLAY " & vbCrLf & "AND MAKE THE PAYMENT"
                 If m_language = "DE" Then sText = "ÜBERPRÜFEN SIE DIE POS-ANZEIGE" & vbCrLf & "UND DIE ZAHLUNG VORNEHMEN"
                 If m_language = "FR" Then sText = "VÉRIFIER L'AFFICHAGE POS" & vbCrLf & "ET EFFECTUER LE PAIEMENT"
-                If m_language = "ES" Then sText = "COMPRUEBE LA PANTALLA DEL TPV" & vbCrLf & "ED ESEGUIRE IL PAGAMENTO"
+                If m_language = "ES" Then sText = "COMPRUEBE LA PANTALLA DEL TPV" & vbCrLf & "Y REALICE EL PAGO"
 
             Case "ingenico_effettua_pagamento" : If m_language = "IT" Then sText = "EFFETTUARE IL PAGAMENTO CON IL POS"
                 If m_language = "EN" Then sText = "MAKE THE PAYMENT WITH POS"
-                If m_language = "DE" Then sText = "ÜBERPRÜFEN SIE DIE POS-ANZEIGE"
-                If m_language = "FR" Then sText = "VÉRIFIER L'AFFICHAGE POS"
-                If m_language = "ES" Then sText = "COMPRUEBE LA PANTALLA DEL TPV"
+                If m_language = "DE" Then sText = "ZAHLUNG MIT DEM POS VORNEHMEN"
+                If m_language = "FR" Then sText = "EFFECTUER LE PAIEMENT AVEC LE TPE"
+                If m_language = "ES" Then sText = "REALICE EL PAGO CON EL TPV"
 
             Case "ingenico_annulla" : If m_language = "IT" Then sText = "Per annullare il pagamento premi il tasto rosso del pos bancario"
                 If m_language = "EN" Then sText = "To cancel the payment, press the red button on the bank pos"

@@ -947,13 +947,13 @@ Module mdlMain
         End If
         nIDProduzione = m_iSQL.sqlID
         AggiornaQntArticoli(id_art)
+        oSqlReadLegami.Close()
+        oSqlCmdLegami.Dispose()
+        oConnLegami.Close()
+        oConnLegami.Dispose()
         If m_iSQL.sqlErrorNumber <> 0 Then
             MsgBox(m_iSQL.sqlErrorDescription, MsgBoxStyle.Critical)
         Else
-            oSqlReadLegami.Close()
-            oSqlCmdLegami.Dispose()
-            oConnLegami.Close()
-            oConnLegami.Dispose()
             SalvaMovimentiArticoli = nIDProduzione
         End If
 
@@ -1641,16 +1641,21 @@ Module mdlMain
                 Catch ex As System.Net.WebException
                     Using resp As System.Net.WebResponse = ex.Response
                         Dim httpResponse = CType(resp, HttpWebResponse)
-                        Using rs As IO.Stream = resp.GetResponseStream()
-                            Using sr = New StreamReader(rs)
-                                Dim message As String = sr.ReadToEnd()
-                                If message = String.Empty Then
-                                    message = httpResponse.StatusDescription
-                                End If
-                                MsgBox("Error code:" & httpResponse.StatusCode & vbCrLf & message, MsgBoxStyle.Critical)
-                                responseString = "error"
+                        If resp IsNot Nothing Then
+                            Using rs As IO.Stream = resp.GetResponseStream()
+                                Using sr = New StreamReader(rs)
+                                    Dim message As String = sr.ReadToEnd()
+                                    If message = String.Empty Then
+                                        message = httpResponse.StatusDescription
+                                    End If
+                                    MsgBox("Error code:" & httpResponse.StatusCode & vbCrLf & message, MsgBoxStyle.Critical)
+                                    responseString = "error"
+                                End Using
                             End Using
-                        End Using
+                        Else
+                            MsgBox(ex.Message, MsgBoxStyle.Critical)
+                            responseString = "error"
+                        End If
                     End Using
                 End Try
 
@@ -2251,7 +2256,7 @@ Module mdlMain
             End If
         End Try
 
-        sqlRead.Close()
+        If sqlRead IsNot Nothing Then sqlRead.Close()
         sqlComm.Dispose()
         sqlConn.Close()
         sqlConn.Dispose()
@@ -2502,7 +2507,7 @@ Module mdlMain
         cmb.DisplayMember = "nome"
         cmb.ValueMember = "id_sys"
         cmb.SelectedIndex = -1
-        If bolEscludiUtenti And cmb.Then Then
+        If bolEscludiUtenti AndAlso cmb.Items.Count > 0 Then
             cmb.SelectedIndex = 0
         End If
         sqlRead.Close()
@@ -2780,7 +2785,7 @@ Module mdlMain
             MsgBoxExt("Attenzione, stampante non connessa!", True, True)
             m_Ok = False
         End If
-        m_Socket.Disconnect(False)
+        If m_Socket.Connected() Then m_Socket.Disconnect(False)
         m_Socket.Dispose()
 
         Return m_Ok

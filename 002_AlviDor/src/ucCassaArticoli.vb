@@ -68,13 +68,13 @@ Public Class ucCassaArticoli
         End Get
         Set(ByVal decData As Boolean)
             m_articolo_lable_gratis = decData
-            ' Any assignment, True or False, turns the price green.
-            lblPrezzo.ForeColor = Color.Green
+            ' Only a True assignment turns the price green.
+            If decData Then lblPrezzo.ForeColor = Color.Green
         End Set
     End Property
     Public Property articolo_icon As Image
         Get
-            Return Me.picImage.BackgroundImage
+            Return Me.picImage.Image
         End Get
         Set(ByVal value As Image)
             If Not value Is Nothing Then
@@ -85,7 +85,9 @@ Public Class ucCassaArticoli
 
                     ' Type 1 scales to 258 px wide with the height kept in proportion, e.g. 516 x
                     ' 200 becomes 258 x 100.
+                    Dim oldImage As Image = Me.picImage.Image
                     Me.picImage.Image = ResizeImage(value, 1, 258)
+                    If oldImage IsNot Nothing Then oldImage.Dispose()
 
                 End If
 
@@ -116,8 +118,9 @@ Public Class ucCassaArticoli
         Dim tmp As Single = Single.Parse(CStr(scale))
         Dim newImg As Bitmap = New Bitmap(CType(imgSource.Width * tmp, Integer),
       CType(imgSource.Height * tmp, Integer))
-        Dim g As Graphics = Graphics.FromImage(newImg)
-        g.DrawImage(imgSource, 0, 0, newImg.Width + 1, newImg.Height + 1)
+        Using g As Graphics = Graphics.FromImage(newImg)
+            g.DrawImage(imgSource, 0, 0, newImg.Width + 1, newImg.Height + 1)
+        End Using
 
         Return newImg
     End Function

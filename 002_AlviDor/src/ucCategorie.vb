@@ -48,7 +48,11 @@ Public Class ucCategorie
             m_image = value
             ' An empty path leaves the current picture in place.
             If m_image <> String.Empty Then
-                picImage.BackgroundImage = System.Drawing.Image.FromFile(m_image)
+                Dim oldImage As System.Drawing.Image = picImage.BackgroundImage
+                Using fileImage As System.Drawing.Image = System.Drawing.Image.FromFile(m_image)
+                    picImage.BackgroundImage = New System.Drawing.Bitmap(fileImage)
+                End Using
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End If
         End Set
     End Property

@@ -45,7 +45,11 @@ Public Class ucCategorieV2
             m_image = value
             ' An empty path keeps the current picture.
             If m_image <> String.Empty Then
-                picImage.BackgroundImage = Drawing.Image.FromFile(m_image)
+                Dim oldImage As Drawing.Image = picImage.BackgroundImage
+                Using img As Drawing.Image = Drawing.Image.FromFile(m_image)
+                    picImage.BackgroundImage = New Bitmap(img)
+                End Using
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End If
         End Set
     End Property

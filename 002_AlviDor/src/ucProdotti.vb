@@ -50,8 +50,10 @@ Public Class ucProdotti
         btnModifica.FillColor = mdlMain.m_config_app_backcolor
         btnModifica.ForeColor = Color.White
 
-        lblPrezzo.FillColor = mdlMain.m_config_app_backcolor
-        lblPrezzo.ForeColor = mdlMain.m_config_app_forecolor
+        If Not m_disabled Then
+            lblPrezzo.FillColor = mdlMain.m_config_app_backcolor
+            lblPrezzo.ForeColor = mdlMain.m_config_app_forecolor
+        End If
 
         ' NewsSpecial is read only here, so it must be set before Load. The edit chip is reused as
         ' the news badge.
@@ -161,11 +163,15 @@ Public Class ucProdotti
         Set(value As String)
             m_image = value
             If m_image <> String.Empty Then
-                ' If the image fails to load, the previous picture stays. Image.FromFile keeps the
-                ' file locked while the image is in use.
+                ' If the image fails to load, the previous picture stays. The file is copied into a
+                ' bitmap, so it is not kept locked.
                 On Error Resume Next
                 If IO.File.Exists(m_image) Then
-                    picImage.Image = Drawing.Image.FromFile(m_image)
+                    Dim oldImage As Drawing.Image = picImage.Image
+                    Dim fileImage As Drawing.Image = Drawing.Image.FromFile(m_image)
+                    picImage.Image = New Drawing.Bitmap(fileImage)
+                    fileImage.Dispose()
+                    If oldImage IsNot Nothing AndAlso picImage.Image IsNot oldImage Then oldImage.Dispose()
                 End If
             End If
         End Set
@@ -369,6 +375,7 @@ Public Class ucProdotti
         If m_quantita > 0 Then
             m_quantita -= 1
             lblQuantita.Text = m_quantita
+            If m_quantita = 0 Then lblQuantita.Visible = False
         End If
         If Not m_disabled Then
             If Not bolOnScroll Then RaiseEvent SelectIndexChange(Me, e)

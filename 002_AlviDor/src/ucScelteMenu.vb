@@ -225,10 +225,14 @@ Public Class ucScelteMenu
 
             ' Image.FromFile throws if the path is missing or unreadable, and the file stays
             ' locked while the image is in use. An empty path shows the built-in placeholder.
+            Dim oldImage As System.Drawing.Image = picImage.BackgroundImage
             If m_image <> String.Empty Then
                 picImage.BackgroundImage = System.Drawing.Image.FromFile(m_image)
             Else
                 picImage.BackgroundImage = My.Resources.menu_select
+            End If
+            If oldImage IsNot Nothing AndAlso oldImage IsNot picImage.BackgroundImage Then
+                oldImage.Dispose()
             End If
         End Set
     End Property

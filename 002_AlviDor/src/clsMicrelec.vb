@@ -700,7 +700,7 @@ Public Class clsMicrelec
 
             Dim sPrice As String = Replace(Math.Abs(CDec(nPrice)).ToString, ",", ".").ToString
             ' The quantity is sent with two decimals and a dot, so 2 becomes 2.00.
-            Dim sQnt As String = FormatNumber(nQnt, 2).ToString.Replace(",", ".")
+            Dim sQnt As String = FormatNumber(nQnt, 2, TriState.UseDefault, TriState.UseDefault, TriState.False).ToString.Replace(",", ".")
 
             'Comando 3 impacco articolo
             'get syntax 3/s/descrizione/00000000000 =25 caratteri e price prezzo incluso
@@ -718,7 +718,7 @@ Public Class clsMicrelec
                     ' A negative price is sent as a separate command with its absolute value, and
                     ' the quantity is not used. So -3.50 with quantity 2 sends 3.50 once and
                     ' lowers the running total by 3.50.
-                    Dim sPriceAbs As String = FormatNumber(Math.Abs(CDec(nPrice)), 2).ToString.Replace(",", ".") '1 = smerce, nPrice negativo per reso
+                    Dim sPriceAbs As String = FormatNumber(Math.Abs(CDec(nPrice)), 2, TriState.UseDefault, TriState.UseDefault, TriState.False).ToString.Replace(",", ".") '1 = smerce, nPrice negativo per reso
                     SendCommand("4/" & sPriceAbs & "///0/1/1/")
                     m_total_row_fiscal -= Math.Abs(CDec(nPrice))
                 End If

@@ -478,8 +478,8 @@ Public Class clsDitronWinEcr
     End Function
 
     ''' <summary>
-    ''' Quotes are removed because DES is enclosed in single quotes in the command. Any "X " is
-    ''' removed wherever it appears. The result is cut to nMaxLenght characters, 36 by default, and
+    ''' Quotes are removed because DES is enclosed in single quotes in the command. A "X " is
+    ''' removed where it starts a word. The result is cut to nMaxLenght characters, 36 by default, and
     ''' padded with spaces only when bolCompleteSpace is True.
     ''' </summary>
     Private Function getDescrizioneArticolo(sArticoloDescrizione As String, Optional nMaxLenght As Integer = 36, Optional bolCompleteSpace As Boolean = False) As String
@@ -494,7 +494,7 @@ Public Class clsDitronWinEcr
         sArticoloDescrizione = Replace(sArticoloDescrizione, "'", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, """", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, "®", "")
-        sArticoloDescrizione = Replace(sArticoloDescrizione, "X ", "")
+        sArticoloDescrizione = System.Text.RegularExpressions.Regex.Replace(sArticoloDescrizione, "\bX ", "")
         sArticoloDescrizione = Trim(sArticoloDescrizione)
 
         If sArticoloDescrizione.Length > nMaxLenght Then sArticoloDescrizione = Mid(sArticoloDescrizione, 1, nMaxLenght)

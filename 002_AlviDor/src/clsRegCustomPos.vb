@@ -743,9 +743,9 @@ Public Class clsRegCustomPos
         sArticoloDescrizione = Replace(sArticoloDescrizione, "'", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, Chr(34), "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, "®", "")
-        ' Every "X " is removed, including inside words: "BOX MENU" becomes "BOMENU". Only the
+        ' Removes "X " only where it starts a word, so "BOX MENU" stays as it is. Only the
         ' uppercase form is matched.
-        sArticoloDescrizione = Replace(sArticoloDescrizione, "X ", "")
+        sArticoloDescrizione = System.Text.RegularExpressions.Regex.Replace(sArticoloDescrizione, "\bX ", "")
         sArticoloDescrizione = Trim(sArticoloDescrizione)
         ' Descriptions are cut to nMaxLenght characters, 36 by default, after trimming.
         If sArticoloDescrizione.Length > nMaxLenght Then sArticoloDescrizione = Mid(sArticoloDescrizione, 1, nMaxLenght)

@@ -787,8 +787,8 @@ Public Class clsRegRCH
     End Function
 
     ''' <summary>
-    ''' Accented vowels become plain, quotes and ® are dropped, and every "X " is removed before
-    ''' trimming, so "BOX X 2" becomes "BO2". The result is then cut to nMaxLenght and, when asked,
+    ''' Accented vowels become plain, quotes and ® are dropped, and a standalone "X " is removed
+    ''' before trimming, so "BOX X 2" becomes "BOX 2". The result is then cut to nMaxLenght and, when asked,
     ''' padded to it.
     ''' </summary>
     Private Function getDescrizioneArticolo(ByVal sArticoloDescrizione As String, Optional nMaxLenght As Integer = 36, Optional ByVal bolCompleteSpace As Boolean = False) As String
@@ -807,7 +807,7 @@ Public Class clsRegRCH
         sArticoloDescrizione = Replace(sArticoloDescrizione, "'", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, """", "")
         sArticoloDescrizione = Replace(sArticoloDescrizione, "®", "")
-        sArticoloDescrizione = Replace(sArticoloDescrizione, "X ", "")
+        sArticoloDescrizione = System.Text.RegularExpressions.Regex.Replace(sArticoloDescrizione, "\bX ", "")
         sArticoloDescrizione = Trim(sArticoloDescrizione)
 
         If sArticoloDescrizione.Length > nMaxLenght Then

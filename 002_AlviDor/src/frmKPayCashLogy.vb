@@ -224,6 +224,7 @@ Public Class frmKPayCashLogy
     ''' </summary>
     Private Sub InitSalva()
         Me.Cursor = Cursors.WaitCursor
+        tTimerDemo.Enabled = False
         tTimerPay.Enabled = False
         tTimerAnimazione.Enabled = False
         Me.DialogResult = DialogResult.OK

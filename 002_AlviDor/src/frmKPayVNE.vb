@@ -132,7 +132,8 @@ Public Class frmKPayVNE
 
     Private Sub InitSalva()
         Me.Cursor = Cursors.WaitCursor
-        ' Both timers stop before the modal print step, so no poll or blink runs behind it.
+        ' The timers stop before the modal print step, so no poll, blink or demo close runs behind it.
+        tTimerDemo.Enabled = False
         tTimerPay.Enabled = False
         tTimerAnimazione.Enabled = False
         frmKPayPrint.m_CodicePagamento = 1 'codice contanti

@@ -293,7 +293,7 @@ Public Class frmKHome
 
         sCodice = Replace(sCodice, "?", "_")
 
-        Dim sID As Long = Val(Replace(sCodice, "alvidor_", ""))
+        Dim sID As Long = Val(Replace(Replace(sCodice, "alvidor_", ""), "net_food_kiosk_", ""))
         If sID = 0 Then
             MsgBoxExt("Attenzione, codice ordine non presente nel database!", True, True)
             txtBarcode.Clear()

@@ -318,7 +318,7 @@ Public Class frmKMenuCondimenti
                         End If
                     End If
 
-                    Dim SelRow() As DataRow = m_Condizioni.Select("Base='" & sGruppo.ToUpper & "'")
+                    Dim SelRow() As DataRow = m_Condizioni.Select("Base='" & sGruppo.ToUpper.Replace("'", "''") & "'")
                     If SelRow.Length > 0 Then
 
                         If Not IsNumeric(SelRow(0)("Count")) Then
@@ -380,7 +380,9 @@ Public Class frmKMenuCondimenti
             If m_FileImage <> String.Empty Then
                 ' A missing or unreadable image file leaves the designer's picture in place.
                 Try
-                    picImage.BackgroundImage = System.Drawing.Image.FromFile(m_FileImage)
+                    Using myImage As Image = System.Drawing.Image.FromFile(m_FileImage)
+                        picImage.BackgroundImage = New Bitmap(myImage)
+                    End Using
                 Catch ex As Exception
                 End Try
             End If
@@ -679,7 +681,7 @@ Public Class frmKMenuCondimenti
                 End If
             End If
 
-            Dim SelRow() As DataRow = m_Condizioni.Select("Base='" & dgVarianti("VarGruppo", e.RowIndex).Value.ToString & "'")
+            Dim SelRow() As DataRow = m_Condizioni.Select("Base='" & dgVarianti("VarGruppo", e.RowIndex).Value.ToString.Replace("'", "''") & "'")
             If SelRow.Length > 0 Then
                 If Not IsNumeric(SelRow(0)("Count")) Then
                     SelRow(0)("Count") = 0
@@ -709,7 +711,7 @@ Public Class frmKMenuCondimenti
 
     Private Sub EventArticoloRemove(sender As ucCassaArticoli, e As EventArgs)
         If bolCustom Then
-            Dim SelRow() As DataRow = Me.m_Condizioni.Select("Base='" & sender.articolo_gruppo & "'")
+            Dim SelRow() As DataRow = Me.m_Condizioni.Select("Base='" & sender.articolo_gruppo.Replace("'", "''") & "'")
             If SelRow.Length > 0 Then
                 ' A card priced "0" is treated as a free pick here, undoing the counters raised
                 ' when it was added.

@@ -338,15 +338,8 @@ Public Class frmKCheckout
             frmKProduct.m_Prezzo = m_arrayRowArticolo(0)("listino1").ToString()
             frmKProduct.m_FileImage = getImageArticolo(sender.ID)
             frmKProduct.m_TableOrder_Edit = m_TableOrder
-            ' The row is matched by article, non-menu and same unit price. This tells apart two
-            ' lines of the same product whose variants give different prices.
-            For i As Integer = 0 To m_TableOrder.Rows.Count - 1
-                Dim drTemp As DataRow = m_TableOrder.Rows(i)
-                If (drTemp("id_art").ToString() = sender.ID And drTemp("menu_giorno").ToString() = "False" And drTemp("prezzo") = sender.Prezzo) Then
-                    index = i
-                    Exit For
-                End If
-            Next
+            ' The card's position is mapped to its row, so two lines of the same product are told apart.
+            index = getRowIndexByPosizione(sender.Posizione)
             frmKProduct.m_IndexOrder_Edit = index
             If frmKProduct.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim nQuantita As Integer = 1

@@ -96,6 +96,7 @@ Public Class frmKPayCashLogy
         smsg = getTextLanguage("pay_vuoi_annullare", smsg)
         ' The machine is told to cancel only after the customer confirms.
         If MsgBoxExt(smsg, False, False, False, Nothing, False, False) = DialogResult.OK Then
+            If Me.DialogResult = DialogResult.OK Then Exit Sub
             m_Annulla = True
             cashlogyAnnulla()
             Me.DialogResult = DialogResult.Cancel

@@ -47,6 +47,7 @@ Public Class frmKPayCashMatic
         Dim xMsg As String
         xMsg = getTextLanguage("pay_vuoi_annullare", xMsg)
         If MsgBoxExt(xMsg, False, False, False, Nothing, False, False) = DialogResult.OK Then
+            If Me.DialogResult = DialogResult.OK Then Exit Sub
             ' This flag stops the demo timer from completing a payment after cancel.
             m_Annulla = True
             cashmaticAnnulla()

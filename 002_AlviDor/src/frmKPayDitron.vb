@@ -129,6 +129,7 @@ Public Class frmKPayDitron
 
         sMessage = getTextLanguage("pay_vuoi_annullare", sMessage)
         If MsgBoxExt(sMessage, False, False, False, Nothing, False, False) = DialogResult.OK Then
+            If Me.DialogResult = DialogResult.OK Then Exit Sub
             If ditronAnnullaScontrino(m_ditron_current_token) = True Then
                 ' Setting this first stops a pending demo tick from completing a cancelled
                 ' payment.

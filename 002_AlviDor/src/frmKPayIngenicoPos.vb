@@ -106,6 +106,7 @@ Public Class frmKPayIngenicoPos
         strMsg = getTextLanguage("ingenico_annullare", strMsg)
         ' Only OK cancels the payment; any other answer leaves the form open.
         If (MsgBoxExt(strMsg, False, False, False, Nothing, False, False) = Windows.Forms.DialogResult.OK) Then
+            If Me.DialogResult = Windows.Forms.DialogResult.OK Then Exit Sub
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End If
     End Sub

@@ -164,6 +164,7 @@ Public Class frmKPayMyPos
         Dim vRet As DialogResult = MsgBoxExt("Vuoi annullare l'operazione in corso?" & vbCrLf & vbCrLf &
                                              "Premi il tasto annulla (X rossa) sul pos!")
         If vRet = DialogResult.OK Then
+            If Me.DialogResult = DialogResult.OK Then Exit Sub
             Me.DialogResult = DialogResult.Cancel
         End If
     End Sub

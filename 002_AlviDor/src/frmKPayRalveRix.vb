@@ -54,6 +54,7 @@ Public Class frmKPayRalveRix
 
     Private Sub ChiudiForm()
         If MsgBoxExt("Vuoi annullare il pagamento in corso?", False, False, False, Nothing, False, False) = DialogResult.OK Then
+            If Me.DialogResult = DialogResult.OK Then Exit Sub
             DialogResult = DialogResult.Cancel
         End If
     End Sub

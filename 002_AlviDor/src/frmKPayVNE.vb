@@ -114,6 +114,7 @@ Public Class frmKPayVNE
         Dim sMessaggio As String
         sMessaggio = getTextLanguage("pay_vuoi_annullare", sMessaggio)
         If MsgBoxExt(sMessaggio, False, False, False, Nothing, False, False) = Windows.Forms.DialogResult.OK Then
+            If Me.DialogResult = Windows.Forms.DialogResult.OK Then Exit Sub
             ' The form closes only when the cancel call returns True. The shown
             ' vneAnnullaScontrino always returns True.
             If vneAnnullaScontrino(m_vne_current_id) Then

@@ -278,15 +278,14 @@ Public Class frmKPayFidelityCard
             dbc.sqlSetField("note", String.Empty, clsSqlDB.sqlTipoDati.Testo)
             dbc.sqlInsert()
 
-            ' Inserisce Movimento
-            SalvaMovimentiArticoli("S", Now, progressivo, "SCONTRINO", row("id_art").ToString, "", 0, row("prezzo").ToString, qtaScontrino, "", "", 0, "SCO", False, "")
-
-            ' This checks the Documenti_Item insert only; the stock movement for the row has
-            ' already been written by then.
+            ' This checks the Documenti_Item insert before the row's stock movement is written.
             If dbc.sqlErrorNumber <> 0 Then
                 MsgBox(dbc.sqlErrorDescription, vbCritical)
                 Return False
             End If
+
+            ' Inserisce Movimento
+            SalvaMovimentiArticoli("S", Now, progressivo, "SCONTRINO", row("id_art").ToString, "", 0, row("prezzo").ToString, qtaScontrino, "", "", 0, "SCO", False, "")
 
         Next
 

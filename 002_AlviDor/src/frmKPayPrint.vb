@@ -632,18 +632,18 @@ Public Class frmKPayPrint
             dSqlCmd.sqlSetField("note", String.Empty, clsSqlDB.sqlTipoDati.Testo)
             dSqlCmd.sqlInsert()
 
+            ' This checks the item insert before its stock movement. When it fails, the rows
+            ' inserted so far stay in the database and the method returns False before printing.
+            If dSqlCmd.sqlErrorNumber <> 0 Then
+                MsgBox(dSqlCmd.sqlErrorDescription, MsgBoxStyle.Critical)
+                Return False
+            End If
+
             ' Rows with id_art -1 (SENZA/+ rows and the payment marker) get no stock movement.
             ' Every other row does, including the -2 discount row.
             If rsRow("id_art").ToString <> "-1" Then SalvaMovimentiArticoli("S", Now, nNumeroScontrino, "SCONTRINO",
                                                                             CLng(rsRow("id_art").ToString), String.Empty, CDec(0), CDec(rsRow("prezzo").ToString),
                                                                             nQuantita, String.Empty, String.Empty, 0, "SCO", False, String.Empty)
-
-            ' This checks the item insert. When it fails, the rows inserted so far stay in the
-            ' database and the method returns False before printing.
-            If dSqlCmd.sqlErrorNumber <> 0 Then
-                MsgBox(dSqlCmd.sqlErrorDescription, MsgBoxStyle.Critical)
-                Return False
-            End If
 
         Next
 

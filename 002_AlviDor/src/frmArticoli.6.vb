@@ -178,7 +178,7 @@ Partial Public Class frmArticoli
         picFotoArticolo.BackgroundImage = Global.System.Drawing.Image.FromFile(sImmagine)
         picFotoArticolo.Refresh()
         ' SalvaImmagine takes the file from this path, and an empty Tag there means no new photo.
-        picFotoArticolo.Tag = sImmagine
+        If Err.Number = 0 Then picFotoArticolo.Tag = sImmagine
 
         ' With Resume Next active, Err.Number reports any failure above, e.g. FromFile on a file
         ' that is not an image. The photo table is reloaded only on success.
@@ -217,6 +217,7 @@ Partial Public Class frmArticoli
             sqlDb.sqlUpdate()
         End If
         sqlDb.sqlSetImage("img_foto", picFotoArticolo.Tag)
+        If sqlDb.sqlErrorNumber <> 0 Then m_righe_salvate = False
 
         sqlDb = Nothing
 
@@ -250,7 +251,11 @@ Partial Public Class frmArticoli
             s.Write(RsSynchro("img_foto"), 0, RsSynchro("img_foto").length)
             s.Close()
 
-            picFotoArticolo.BackgroundImage = Global.System.Drawing.Image.FromFile(sTempFile)
+            ' The image is copied into memory, so the file is not kept open, and a temp file is deleted.
+            Dim imgFile As Image = Global.System.Drawing.Image.FromFile(sTempFile)
+            picFotoArticolo.BackgroundImage = New Bitmap(imgFile)
+            imgFile.Dispose()
+            If sFileName = String.Empty Then IO.File.Delete(sTempFile)
             picFotoArticolo.Refresh()
 
         End If

@@ -107,11 +107,15 @@ Public Class ArticoliTests
     Public Sub SalvaUnNuovoArticoloConLaDistintaBasePoiLoModifica()
         Dim c = Categoria("AR2")
         Dim comp = Articolo("MOZZARELLA AR2", c, 2.5D, 0)
+        Ambiente.Sql("INSERT INTO Stampanti (numero, reparto, stampante, ip) VALUES (1, 'BAR AR2', 'ESC/POS', '127.0.0.1')")
+        Dim stampante = CInt(Valore("SELECT max(id_sys) FROM Stampanti"))
         ConArticoli(Sub(f)
                         f.txtArticolo.Text = "CAPRESE AR2"
                         f.cmbCategoria.SelectedValue = c(0).ToString
                         f.cmbSottocategoria.SelectedValue = c(1).ToString
                         f.txtListino1.Text = "9,00"
+                        ' a second printer only, in a sub-category without one
+                        f.cmbStampanteReparto2.SelectedValue = stampante
                         ' a component from the lookup, on the entry row of the bill of materials
                         f.tabArticolo.SelectedTab = f.tabDistintaBase
                         Scegli("MOZZARELLA AR2")
@@ -122,8 +126,9 @@ Public Class ArticoliTests
                         f.btnSalvaEsci.PerformClick()
                         Dim id = CInt(Valore("SELECT id_sys FROM Articoli WHERE articolo='CAPRESE AR2'"))
                         Assert.Equal(id.ToString, f.txtID.Text)
-                        Dim a = getDataTable("SELECT id_cat, id_sca, categoria, Listino1, Listino2, prezzoA, GuidArticolo FROM Articoli WHERE id_sys=" & id).Rows(0)
+                        Dim a = getDataTable("SELECT id_cat, id_sca, categoria, Listino1, Listino2, prezzoA, GuidArticolo, StampanteReparto2 FROM Articoli WHERE id_sys=" & id).Rows(0)
                         Assert.Equal(c(1), CInt(a("id_sca")))
+                        Assert.Equal(stampante, CInt(a("StampanteReparto2")))
                         Assert.Equal("CAT AR2 - SCA AR2", a("categoria").ToString)
                         Assert.Equal(9D, CDec(a("Listino2")))
                         Assert.Equal(2.5D, CDec(a("prezzoA")))

@@ -158,7 +158,7 @@ Public Class BackOfficeTests
     Public Sub ChiusuraFiscaleNumeraIDocumentiApertiDellaCassa()
         Ambiente.Inizializza()
         ' a register of its own, so the closure stamps no document of the other tests
-        Dim cassa = m_config_reg_cassa_id, driver = m_config_reg_driver
+        Dim cassa = m_config_reg_cassa_id, driver = m_config_reg_driver, ip = m_config_reg_ip, porta = m_config_reg_port
         m_config_reg_cassa_id = 77
         m_config_reg_driver = ""
         Ambiente.Sql("INSERT INTO Documenti (id_cassa, tipoDocumento, Totale, data, ora, numero, Note, GuidCloud) VALUES (77, 'SCO', 4, '01/01/2002', '10:00', 1, 'BO-Z1', 'g1')",
@@ -169,6 +169,12 @@ Public Class BackOfficeTests
                              Clicca(d.btnChiusuraFiscale)
                              Assert.Equal(0, CInt(Valore("SELECT ChiusuraCassa FROM Documenti WHERE Note='BO-Z1'")))
                              UI.Risposta = DialogResult.OK
+                             ' a register that does not answer closes nothing, so no document is stamped
+                             m_config_reg_driver = "XON/XOFF" : m_config_reg_ip = "127.0.0.1" : m_config_reg_port = "9"
+                             Clicca(d.btnChiusuraFiscale)
+                             Assert.Equal(0, CInt(Valore("SELECT ChiusuraCassa FROM Documenti WHERE Note='BO-Z1'")))
+                             Assert.NotEqual(DialogResult.OK, d.DialogResult)
+                             m_config_reg_driver = ""
                              Dim atteso = CInt(Valore("SELECT max(ChiusuraCassa) FROM Documenti")) + 1
                              Clicca(d.btnChiusuraFiscale)
                              Dim r = getDataTable("SELECT ChiusuraCassa, ChiusuraCassaData, GuidCloud FROM Documenti WHERE Note='BO-Z1'").Rows(0)
@@ -181,7 +187,7 @@ Public Class BackOfficeTests
                              Assert.Equal(DialogResult.OK, d.DialogResult)
                          End Sub)
         Finally
-            m_config_reg_driver = driver
+            m_config_reg_driver = driver : m_config_reg_ip = ip : m_config_reg_port = porta
             m_config_reg_cassa_id = cassa
         End Try
     End Sub

@@ -158,6 +158,20 @@ Public Class ContantiTests
         End Try
     End Sub
 
+    ''' <summary>An amount of a thousand or more goes to the Ditron machine as "1250.00", without the thousands separator.</summary>
+    <Fact>
+    Public Sub DitronImportoDaMilleEuroInSu()
+        Try
+            Prepara("DITRON", "PIZZA DITRON MILLE", 625D, 2, "100.00")
+            Dim versamento = Cliente("DITRON", "1300.00")
+            Assert.Equal(DialogResult.OK, Paga("frmKPayDitron"))
+            Assert.True(versamento.Wait(1000))
+            Assert.Contains("stato pagato dovuto 1250.00 inserito 1300.00 erogato 50.00 non_erogato 0.00", Controllo("DITRON", "stato"))
+        Finally
+            Ripristina()
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("CASHMATIC")>
     <InlineData("VNE")>

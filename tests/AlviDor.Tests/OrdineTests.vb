@@ -193,6 +193,81 @@ Public Class OrdineTests
         Assert.Equal("L", getDataTable("SELECT stato FROM Tavoli WHERE id_sys=" & idTavolo).Rows(0)(0).ToString)
     End Sub
 
+    ''' <summary>A plain burger and one without onion stay two lines, and + in the checkout changes only its own;
+    ''' the menu proposed for a burger, taken with bacon, edited again in the checkout without the bacon goes back
+    ''' to its own price.</summary>
+    <Fact>
+    Public Sub PaninoSenzaCipollaEMenuModificatiNelCheckout()
+        Ambiente.Inizializza()
+        UI.Esegui(Sub() OpenConnection())
+        Dim id = Catalogo("ORD5")
+        Ambiente.Sql("INSERT INTO Sale (nome) VALUES ('ASPORTO ORD5')",
+                     "INSERT INTO Tavoli (id_sal, Codice, Stato, Asporto) SELECT max(id_sys), '0RD5', 'L', 1 FROM Sale")
+        Dim prima As String = Nothing, dopo As String = Nothing
+        Dim bacon = Function(f As frmKProduct) Tile(Of ucProdotti)(f.flPanelVarianti, Function(c) c.ID = id("variante"))
+        Dim p As New Passi
+        p.Quando(Of frmKOrdine)(Sub(f)
+                                    Tocca(Tile(Of ucCategorieV2)(f.flpCategorie, Function(c) c.ID = id("cat")))
+                                    Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = id("BURGER")))
+                                End Sub, 1200) _
+         .Quando(Of frmKMenuSceltaProposta)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id("BURGER")))) _
+         .Quando(Of frmKProduct)(Sub(f) Tocca(f.btnAggiungiCarello)) _
+         .Quando(Of frmKOrdine)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = id("BURGER")))) _
+         .Quando(Of frmKMenuSceltaProposta)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id("BURGER")))) _
+         .Quando(Of frmKProduct)(Sub(f)
+                                     Tocca(Tile(Of ucProdotti)(f.flPanelIngredienti, Function(c) True))
+                                     Tocca(f.btnAggiungiCarello)
+                                 End Sub) _
+         .Quando(Of frmKOrdine)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = id("BURGER")))) _
+         .Quando(Of frmKMenuSceltaProposta)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id("MENU")))) _
+         .Quando(Of frmKProduct)(Sub(f)
+                                     Tocca(bacon(f))
+                                     Tocca(f.btnAggiungiCarello)
+                                 End Sub) _
+         .Quando(Of frmKMenuArticoli)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id("ACQUA")))) _
+         .Quando(Of frmKMenu)(Sub(f) Tocca(f.btnConferma)) _
+         .Quando(Of frmKOrdine)(Sub(f) Tocca(f.btnOK)) _
+         .Quando(Of frmKPreferiti)(Sub(f) Tocca(f.btnClose)) _
+         .Quando(Of frmKCheckout)(Sub(f)
+                                      Tocca(f.flPanel.Controls.OfType(Of ucCheckout)().Where(Function(c) c.ID = id("BURGER")).Last().btnPiu)
+                                      prima = f.lblTotale.Text
+                                      Tocca(Tile(Of ucCheckout)(f.flPanel, Function(c) c.Menu).btnModifica)
+                                  End Sub) _
+         .Quando(Of frmKMenu)(Sub(f) Tocca(Tile(Of ucScelteMenu)(f.flPanel, Function(c) c.Posizione = 0).btnModifica)) _
+         .Quando(Of frmKProduct)(Sub(f)
+                                     ' the burger opens again with no extra chosen
+                                     Tocca(f.btnAggiungiCarello)
+                                 End Sub) _
+         .Quando(Of frmKMenu)(Sub(f) Tocca(f.btnConferma)) _
+         .Quando(Of frmKCheckout)(Sub(f)
+                                      dopo = f.lblTotale.Text
+                                      Tocca(f.btnPay1)
+                                  End Sub)
+        Dim home As frmKHome = Nothing
+        Try
+            m_config_category_icon_left = True : m_config_view_menu = True
+            m_config_pay_order = True : m_SecondiLogoutMini = 0
+            UI.Risposta = DialogResult.OK
+            UI.Esegui(Sub()
+                          home = New frmKHome
+                          home.Show()
+                          p.Avvia()
+                          Tocca(home.btnStart)
+                      End Sub)
+        Finally
+            m_config_category_icon_left = False : m_config_view_menu = False
+            m_config_pay_order = False : m_SecondiLogoutMini = 120
+            Chiudi(home)
+        End Try
+        Assert.True(p.Errore Is Nothing, p.Errore)
+        Assert.EndsWith("36,50", prima)
+        Assert.EndsWith("35,50", dopo)
+        Dim idOrd = CLng(getDataTable("SELECT max(id_ord) FROM Tavoli_Ordini_Articoli WHERE id_art=" & id("MENU")).Rows(0)(0))
+        Dim righe = getDataTable("SELECT articolo, quantita, prezzo FROM Tavoli_Ordini_Articoli WHERE id_ord=" & idOrd & " AND MenuGiorno<2 ORDER BY id_sys").Rows.Cast(Of DataRow) _
+            .Select(Function(r) String.Format(Globalization.CultureInfo.InvariantCulture, "{0}|{1}|{2:0.00}", r(0), r(1), r(2))).ToArray()
+        Assert.Equal({"BURGER ORD5|1|8.50", "BURGER ORD5|2|8.50", "SENZA CIPOLLA ORD5|2|0.00", "MENU ORD5|1|10.00"}, righe.Take(4).ToArray())
+    End Sub
+
     ''' <summary>Eat here at a table chosen in frmKTavoli: a condiment item (frmKMenuCondimenti) edited again in
     ''' the checkout, and an item whose price is asked on the keypad (frmTastieraNumerica).</summary>
     <Fact>

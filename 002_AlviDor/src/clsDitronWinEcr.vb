@@ -897,7 +897,8 @@ Public Class clsDitronWinEcr
 
         ' The name is unique only to the second, so two logs in the same second share one file.
         ' CreateText overwrites it.
-        Dim sNameFile As String = m_Local_Dir_RegCassa & "\error_rch_" & Today.Year & "_" & Format(Today.Month, "00") & "_" & Format(Today.Day, "00") & "_" & Format(Now.Hour, "00") & "_" & Format(Now.Minute, "00") & "_" & Format(Now.Second, "00") & ".txt"
+        Dim dAdesso As Date = Now
+        Dim sNameFile As String = m_Local_Dir_RegCassa & "\error_rch_" & dAdesso.Year & "_" & Format(dAdesso.Month, "00") & "_" & Format(dAdesso.Day, "00") & "_" & Format(dAdesso.Hour, "00") & "_" & Format(dAdesso.Minute, "00") & "_" & Format(dAdesso.Second, "00") & ".txt"
         Dim ErrWrittr As System.IO.StreamWriter
 
         ErrWrittr = System.IO.File.CreateText(sNameFile)

@@ -1202,7 +1202,8 @@ SendPing:
         On Error Resume Next
         ' The file name is accurate to the second. Two failures in the same second overwrite one
         ' log, and On Error Resume Next drops any write failure.
-        Dim log1 As String = m_Local_Dir_RegCassa & "error_custom_" & Today.Year & "_" & Format(Today.Month, "00") & "_" & Format(Today.Day, "00") & "_" & Format(Now.Hour, "00") & "_" & Format(Now.Minute, "00") & "_" & Format(Now.Second, "00") & ".txt"
+        Dim dAdesso As Date = Now
+        Dim log1 As String = m_Local_Dir_RegCassa & "error_custom_" & dAdesso.Year & "_" & Format(dAdesso.Month, "00") & "_" & Format(dAdesso.Day, "00") & "_" & Format(dAdesso.Hour, "00") & "_" & Format(dAdesso.Minute, "00") & "_" & Format(dAdesso.Second, "00") & ".txt"
         Dim log2 As IO.StreamWriter
         log2 = IO.File.CreateText(log1)
         log2.Write(sCommand)

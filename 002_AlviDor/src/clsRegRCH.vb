@@ -1199,9 +1199,10 @@ Public Class clsRegRCH
         Dim oFileCreate As StreamWriter
         ' The name has one-second resolution, and File.CreateText overwrites. Two failures in the
         ' same second keep only the last.
-        Dim sFilePathLog As String = m_Local_Dir_RegCassa & "\error_rch_" & Today.Year & "_" & Format(Today.Month, "00") & "_" &
-                                     Format(Today.Day, "00") & "_" & Format(Now.Hour, "00") & "_" & Format(Now.Minute, "00") & "_" &
-                                     Format(Now.Second, "00") & ".txt"
+        Dim dAdesso As Date = Now
+        Dim sFilePathLog As String = m_Local_Dir_RegCassa & "\error_rch_" & dAdesso.Year & "_" & Format(dAdesso.Month, "00") & "_" &
+                                     Format(dAdesso.Day, "00") & "_" & Format(dAdesso.Hour, "00") & "_" & Format(dAdesso.Minute, "00") & "_" &
+                                     Format(dAdesso.Second, "00") & ".txt"
 
         oFileCreate = File.CreateText(sFilePathLog)
         oFileCreate.Write(sCommand)

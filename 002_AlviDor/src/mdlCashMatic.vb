@@ -345,7 +345,8 @@ Module mdlCashMatic
                 sc_Stato = "E"
         End Select
         '- Salvo il file
-        xmlf.Save(m_Local_Dir_Temp & "ingenico_" & Now.Year & "_" & Now.Month & "_" & Now.Day & "_" & Now.Hour & "_" & Now.Minute & ".xml")
+        Dim dAdesso As Date = Now
+        xmlf.Save(m_Local_Dir_Temp & "ingenico_" & dAdesso.Year & "_" & dAdesso.Month & "_" & dAdesso.Day & "_" & dAdesso.Hour & "_" & dAdesso.Minute & ".xml")
         '-
         If m_config_pay_print_document Then PrintIngenicoDocument(xmlNode)
         '-

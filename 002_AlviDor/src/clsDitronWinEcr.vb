@@ -513,7 +513,7 @@ Public Class clsDitronWinEcr
         FiscalOpen = True
 
         Try
-
+            m_total_row_fiscal = 0
         Catch ex As Exception
 
             MsgBox(ex.Message, MsgBoxStyle.Critical)

@@ -730,6 +730,7 @@ Public Class clsRegRCH
         'uso; per quella ci vuole l'operatore o il POS.
 
         Try
+            m_total_row_fiscal = 0
             SendCommand("=K")
             SendCommand("=C1")
         Catch ex As Exception

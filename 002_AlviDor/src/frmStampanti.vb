@@ -443,6 +443,10 @@ Public Class frmStampanti
 
         On Error Resume Next
 
+        If dgStampanti.SelectedCells.Count = 0 Then
+            Exit Sub
+        End If
+
         Dim nIndex As Integer = dgStampanti.SelectedCells(0).RowIndex
 
         If dgStampanti.Item("Stampante", nIndex).Value <> String.Empty Then

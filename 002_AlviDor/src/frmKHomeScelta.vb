@@ -45,7 +45,11 @@ Public Class frmKHomeScelta
         Try
             ' If the image is missing or unreadable, the error is ignored and the configured back
             ' colour shows instead.
-            Me.BackgroundImage = System.Drawing.Image.FromFile(m_Local_Dir_Config & "app_home_empty.png")
+            Dim oldImage As Image = Me.BackgroundImage
+            Using img As Image = Bitmap.FromFile(m_Local_Dir_Config & "app_home_empty.png")
+                Me.BackgroundImage = New Bitmap(img)
+            End Using
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             ' Wider screens stretch the image; narrower ones keep the Zoom layout set in the
             ' designer.
             If Me.Width > 1200 Then Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
@@ -106,4 +110,8 @@ Public Class frmKHomeScelta
     Private Sub btnBack_Click(sender As Object, e As EventArgs) Handles btnBack.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
+    Private Sub frmKHomeScelta_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
+    End Sub
+
 End Class

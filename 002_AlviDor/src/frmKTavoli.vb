@@ -37,7 +37,11 @@ Public Class frmKTavoli
         'background
         Try
             ' If the image cannot be loaded, the configured back colour is left as the background.
-            Me.BackgroundImage = Bitmap.FromFile(m_Local_Dir_Config & "app_home_empty.png")
+            Dim oldImage As Image = Me.BackgroundImage
+            Using img As Image = Bitmap.FromFile(m_Local_Dir_Config & "app_home_empty.png")
+                Me.BackgroundImage = New Bitmap(img)
+            End Using
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             If Me.Width > 1200 Then
                 Me.BackgroundImageLayout = ImageLayout.Tile
             End If
@@ -147,4 +151,8 @@ Public Class frmKTavoli
         m_dischetto_key = String.Empty
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
+    Private Sub frmKTavoli_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If Me.BackgroundImage IsNot Nothing Then Me.BackgroundImage.Dispose()
+    End Sub
+
 End Class

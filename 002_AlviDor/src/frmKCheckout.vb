@@ -278,21 +278,12 @@ Public Class frmKCheckout
                 sGuid_menu = frmKMenu.m_GuidMenu
 
                 If m_arrayRowArticolo.Length > 0 Then
-                    ' A non-zero variant amount is added to the dialog's price. Otherwise the
-                    ' dialog's price is used alone.
-                    If nVariantePrezzo <> 0 Then
-                        m_TableOrder.AsEnumerable()(index)("prezzo") = (frmKMenu.m_Prezzo + nVariantePrezzo)
-                        m_TableOrder.AsEnumerable()(index)("importo") = (lQta * (frmKMenu.m_Prezzo + nVariantePrezzo))
-                        m_TableOrder.AsEnumerable()(index)("varianti_ids") = sVarianti_ids
-                        m_TableOrder.AsEnumerable()(index)("varianti_descrizioni") = sVarianti_descrizioni
-                        m_TableOrder.AsEnumerable()(index)("varianti_importo") = nVariantePrezzo
-                    Else
-                        m_TableOrder.AsEnumerable()(index)("prezzo") = (frmKMenu.m_Prezzo + nVariantePrezzo)
-                        m_TableOrder.AsEnumerable()(index)("importo") = (lQta * (frmKMenu.m_Prezzo + nVariantePrezzo))
-                        m_TableOrder.AsEnumerable()(index)("varianti_ids") = sVarianti_ids
-                        m_TableOrder.AsEnumerable()(index)("varianti_descrizioni") = sVarianti_descrizioni
-                        m_TableOrder.AsEnumerable()(index)("varianti_importo") = nVariantePrezzo
-                    End If
+                    ' The variant amount, zero when none is chosen, is added to the dialog's price.
+                    m_TableOrder.AsEnumerable()(index)("prezzo") = (frmKMenu.m_Prezzo + nVariantePrezzo)
+                    m_TableOrder.AsEnumerable()(index)("importo") = (lQta * (frmKMenu.m_Prezzo + nVariantePrezzo))
+                    m_TableOrder.AsEnumerable()(index)("varianti_ids") = sVarianti_ids
+                    m_TableOrder.AsEnumerable()(index)("varianti_descrizioni") = sVarianti_descrizioni
+                    m_TableOrder.AsEnumerable()(index)("varianti_importo") = nVariantePrezzo
 
                     'ELIMINARE
                     Dim m_fieldTempChange() As DataRow = m_TableOrder.Select("id_rif='" & sender.ID & "' AND guid_menu='" & sGuid_menu & "'")

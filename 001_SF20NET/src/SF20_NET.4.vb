@@ -314,8 +314,8 @@ Partial Public Class SF20_NET
                         If RetryAction > 1 Then
                             RetryAction = RetryAction - 1
                             Thread.Sleep(50)
-                            ' With RepeatCommand the same row, check or cancel goes out again; otherwise the loop
-                            ' moves to the next index and the row gets no reply.
+                            ' With RepeatCommand the same row, check or cancel goes out again; otherwise
+                            ' the loop moves to the next index and the row gets no reply.
                             If TimeoutAction = TimeoutActionType.RepeatCommand Then
                                 If InvioAnnullo Then
                                     Tentativi = 2
@@ -508,8 +508,8 @@ Partial Public Class SF20_NET
         Next
         ScriviLog(1, "Fine Elaborazione File", 0, 2)
 
-        ' Tentativi at 3 with InvioAnnullo still set means "+/" was answered 00. ScontrinoAnnullato is set here but not cleared by
-        ' this method.
+        ' Tentativi at 3 with InvioAnnullo still set means "+/" was answered 00. ScontrinoAnnullato
+        ' is set here but not cleared by this method.
         If Tentativi = 3 And InvioAnnullo Then
             ScontrinoAnnullato = True
         End If

@@ -207,6 +207,7 @@ Public Class OrdineTests
         Dim bacon = Function(f As frmKProduct) Tile(Of ucProdotti)(f.flPanelVarianti, Function(c) c.ID = id("variante"))
         Dim p As New Passi
         p.Quando(Of frmKOrdine)(Sub(f)
+                                    UI.AttendiChe(Function() Not f.tTimer.Enabled, 5000)
                                     Tocca(Tile(Of ucCategorieV2)(f.flpCategorie, Function(c) c.ID = id("cat")))
                                     Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = id("BURGER")))
                                 End Sub, 1200) _
@@ -291,6 +292,7 @@ Public Class OrdineTests
                                     Tocca(f.flpTavoli.Controls("btnTavolo_" & tav("T41")))
                                 End Sub) _
          .Quando(Of frmKOrdine)(Sub(f)
+                                    UI.AttendiChe(Function() Not f.tTimer.Enabled, 5000)
                                     Tocca(Tile(Of ucCategorie)(f.flpCategorie, Function(c) c.ID = id("cat")))
                                     Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = art("PIADINA ORD4")))
                                 End Sub, 1200) _
@@ -357,6 +359,7 @@ Public Class OrdineTests
                      "INSERT INTO Tavoli (id_sal, Codice, Stato, Asporto) SELECT max(id_sys), '0RD2', 'L', 1 FROM Sale")
         Dim p As New Passi, primo = UI.Messaggi.Count
         p.Quando(Of frmKOrdine)(Sub(f)
+                                    UI.AttendiChe(Function() Not f.tTimer.Enabled, 5000)
                                     Tocca(Tile(Of ucCategorieV2)(f.flpCategorie, Function(c) c.ID = id("cat")))
                                     Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = id("BURGER")))
                                 End Sub, 1200) _

@@ -12,7 +12,7 @@
 ' document; x/1/ daily read, x/7/ daily close Z, x/2/ x/4/ x/5/ financial, VAT, department reports; +/ cancels the
 ' open receipt; q/<n>/ drawer; T/ddMMyy/HHmmss/ clock; </…/ display message; [/…/<code>/ barcode line.
 ' Anything else (K/, @/, the XON/XOFF "<amt>H<type>T" clsMicrelec sends, …) answers 06 "Comando non supportato".
-' The refusal codes are entries of the library's table (SF20_NET.6.vb) whose post action is 2 (skip the row).
+' The refusal codes are entries of the library's table (SF20_NET.FrameEPostAction.vb) whose post action is 2 (skip the row).
 Imports System.Globalization
 Imports System.Net
 Imports System.Net.Sockets

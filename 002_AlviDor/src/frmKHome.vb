@@ -9,7 +9,7 @@ Public Class frmKHome
     Private m_LoadFirst As Boolean = False
     Private m_SlideIndex As Integer = 1
     Private m_FuoriServizio As Boolean = False
-    Private m_password As String = "kfood"
+    Private m_password As String = m_config_kiosk_password
     Private WithEvents oVideoPlayer As AxWMPLib.AxWindowsMediaPlayer
 
 #End Region

@@ -578,7 +578,7 @@ Public Class frmKPayStripe
 
         '--CHIAVE PER L'STRIPE TERMINAL --
         Dim Key As String
-        Key = "sk_live_YOUR_SECRET_KEY"
+        Key = m_config_pay_stripe_key
 
         Me.Cursor = Cursors.WaitCursor
 

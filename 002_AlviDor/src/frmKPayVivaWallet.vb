@@ -36,8 +36,8 @@ Public Class frmKPayVivaWallet
         pIndicator.ProgressColor = m_config_app_backcolor
         lblImportoDaPagare.Text = "€ " & FormatNumber(m_ValoreDaPagare)
         lblDisplayPos.Text = lblImportoDaPagare.Text
-        m_vivawallet_user = "YOUR_VIVAWALLET_CLIENT_ID"
-        m_vivawallet_password = "YOUR_VIVAWALLET_CLIENT_SECRET"
+        m_vivawallet_user = m_config_pay_vivawallet_client_id
+        m_vivawallet_password = m_config_pay_vivawallet_client_secret
         m_vivawallet_pay_terminal_id = m_config_pay_vivawallet_terminal_id
         m_vivawallet_pay_terminal_merchant_id = m_config_pay_vivawallet_merchant_id
         ' "DEMO" as merchant id switches all four endpoints and the credentials to the demo

@@ -36,7 +36,7 @@ Public Class frmMSQLConfig
         Dim strPassw As String = String.Empty
         ' InputBox returns an empty string on Cancel, so cancelling is handled like a wrong
         ' password and leaves the settings unchanged.
-        If InputBox("Inserire Password", "") <> "sqlserverpw" Then
+        If InputBox("Inserire Password", "") <> m_config_sql_config_password Then
             Exit Sub
         End If
 

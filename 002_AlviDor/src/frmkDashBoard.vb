@@ -1,6 +1,6 @@
 Public Class frmkDashBoard
     Public bolChange As Boolean = False
-    Dim m_password As String = "nfood"
+    Dim m_password As String = m_config_dashboard_password
 
     Sub New()
 

@@ -83,8 +83,11 @@ Module mdlMain
     Public m_config_pay_vivawallet As Boolean = False
     Public m_config_pay_vivawallet_terminal_id As String = String.Empty
     Public m_config_pay_vivawallet_merchant_id As String = String.Empty
+    Public m_config_pay_vivawallet_client_id As String = "YOUR_VIVAWALLET_CLIENT_ID"
+    Public m_config_pay_vivawallet_client_secret As String = "YOUR_VIVAWALLET_CLIENT_SECRET"
     Public m_config_pay_ralverix As Boolean = False
     Public m_config_pay_stripe As Boolean = False
+    Public m_config_pay_stripe_key As String = "sk_live_YOUR_SECRET_KEY"
     Public m_config_pay_fidelity_card As Boolean = False
 
 
@@ -140,6 +143,9 @@ Module mdlMain
     Public m_config_allergeni As Boolean = False
     Public m_config_banner_top As Boolean = True
     Public m_config_speack As Boolean = False
+    Public m_config_kiosk_password As String = "kfood"
+    Public m_config_dashboard_password As String = "nfood"
+    Public m_config_sql_config_password As String = "sqlserverpw"
 #End Region
 #Region "Oggetti Form"
     Public m_accessibilita As Boolean = False
@@ -529,11 +535,14 @@ Module mdlMain
             m_config_pay_vivawallet = CBool(m_DataTable.Rows(0)("pay_vivawallet").ToString())
             m_config_pay_vivawallet_terminal_id = m_DataTable.Rows(0)("pay_vivawallet_terminal_id").ToString()
             m_config_pay_vivawallet_merchant_id = m_DataTable.Rows(0)("pay_vivawallet_terminal_merchant_id").ToString()
+            m_config_pay_vivawallet_client_id = m_DataTable.Rows(0)("pay_vivawallet_client_id").ToString()
+            m_config_pay_vivawallet_client_secret = m_DataTable.Rows(0)("pay_vivawallet_client_secret").ToString()
             m_config_pay_mypos = CBool(m_DataTable.Rows(0)("pay_mypos").ToString())
             m_config_pay_mypos_com = m_DataTable.Rows(0)("pay_mypos_com").ToString()
             If m_config_pay_mypos_com = String.Empty Then m_config_pay_mypos_com = "COM5"
             m_config_pay_ralverix = CBool(m_DataTable.Rows(0)("pay_ralverix").ToString())
             m_config_pay_stripe = CBool(m_DataTable.Rows(0)("pay_stripe").ToString())
+            m_config_pay_stripe_key = m_DataTable.Rows(0)("pay_stripe_key").ToString()
             m_config_pay_fidelity_card = CBool(m_DataTable.Rows(0)("pay_fidelity_card").ToString())
             m_config_sconto_percentuale = CDec(m_DataTable.Rows(0)("percentage_discount").ToString())
             m_config_language = CBool(m_DataTable.Rows(0)("view_language").ToString())
@@ -544,6 +553,9 @@ Module mdlMain
             m_config_allergeni = CBool(m_DataTable.Rows(0)("view_allergeni").ToString())
             m_config_view_menu = CBool(m_DataTable.Rows(0)("view_menu").ToString())
             m_accessibilita = CBool(m_DataTable.Rows(0)("view_accessibilita").ToString())
+            m_config_kiosk_password = m_DataTable.Rows(0)("kiosk_password").ToString()
+            m_config_dashboard_password = m_DataTable.Rows(0)("dashboard_password").ToString()
+            m_config_sql_config_password = m_DataTable.Rows(0)("sql_config_password").ToString()
 
         End If
         m_config_screen_height = Screen.PrimaryScreen.Bounds.Height - 40

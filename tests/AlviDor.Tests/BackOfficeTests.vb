@@ -208,6 +208,19 @@ Public Class BackOfficeTests
                          ' Mono's shell execute hands no file to an opener here, so the program says why.
                          Assert.Contains("APP_CONFIG.XML", UI.UltimoMessaggio.ToUpper)
                      End Sub)
+        ' a password set in app_config.xml (dashboard_password)
+        m_config_dashboard_password = "forno"
+        Try
+            ConDashboard(Sub(d)
+                             Dim n = UI.Messaggi.Count
+                             Quando(Of frmTastiera)(Sub(t) Digita(t, "forno"))
+                             Clicca(d.btnConfigurazione)
+                             Controlla()
+                             Assert.Contains("APP_CONFIG.XML", UI.Messaggi.Skip(n).LastOrDefault?.ToUpper)
+                         End Sub)
+        Finally
+            m_config_dashboard_password = "nfood"
+        End Try
     End Sub
 
     <Fact>

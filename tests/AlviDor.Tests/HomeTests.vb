@@ -325,31 +325,36 @@ Public Class HomeTests
     Public Sub TreTocchiSullaVersioneEPasswordApronoIlBackOffice()
         Ambiente.Inizializza()
         Dim dashboard = 0
-        UI.Esegui(Sub()
-                      Dim h = ApriHome()
-                      Try
-                          For Each parola In {"kfood", "kfoo"}
-                              Quando(Of frmTastiera)(Sub(t)
-                                                         For Each c In parola
-                                                             t.pnlTasti.Controls.OfType(Of Button).First(Function(b) b.Text.ToLower = c).PerformClick()
-                                                         Next
-                                                         t.btnOk.PerformClick()
-                                                     End Sub)
-                              Dim d = Quando(Of frmkDashBoard)(Sub(f)
-                                                                   dashboard += 1
-                                                                   f.Close()
-                                                               End Sub)
-                              Clic(h.lblVersione)
-                              Clic(h.lblVersione)
-                              Assert.False(Application.OpenForms.OfType(Of frmTastiera).Any())
-                              Clic(h.lblVersione)
-                              d.Dispose()
-                          Next
-                      Finally
-                          ChiudiHome(h)
-                      End Try
-                  End Sub)
-        Assert.Equal(1, dashboard)
+        ' the built-in password, then one set in app_config.xml (kiosk_password)
+        For Each password In {"kfood", "forno"}
+            m_config_kiosk_password = password
+            UI.Esegui(Sub()
+                          Dim h = ApriHome()
+                          Try
+                              For Each parola In {password, password.Substring(0, 4)}
+                                  Quando(Of frmTastiera)(Sub(t)
+                                                             For Each c In parola
+                                                                 t.pnlTasti.Controls.OfType(Of Button).First(Function(b) b.Text.ToLower = c).PerformClick()
+                                                             Next
+                                                             t.btnOk.PerformClick()
+                                                         End Sub)
+                                  Dim d = Quando(Of frmkDashBoard)(Sub(f)
+                                                                       dashboard += 1
+                                                                       f.Close()
+                                                                   End Sub)
+                                  Clic(h.lblVersione)
+                                  Clic(h.lblVersione)
+                                  Assert.False(Application.OpenForms.OfType(Of frmTastiera).Any())
+                                  Clic(h.lblVersione)
+                                  d.Dispose()
+                              Next
+                          Finally
+                              ChiudiHome(h)
+                          End Try
+                      End Sub)
+        Next
+        m_config_kiosk_password = "kfood"
+        Assert.Equal(2, dashboard)
     End Sub
 
 #Region "Aiuti"

@@ -30,9 +30,9 @@ Public Class frmKPayCashLogy
 
 #Region "LAYOUT"
     Private Sub frmPayment_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        ' Alt+F12 runs the demo completion in any mode, which calls InitSalva without adding a
+        ' Alt+F12 runs the demo completion in demo mode only, which calls InitSalva without adding a
         ' payment row.
-        If e.Alt And e.KeyCode = Keys.F12 Then
+        If m_config_app_demo AndAlso e.Alt And e.KeyCode = Keys.F12 Then
             DemoChiudeTransazione()
         End If
         If e.KeyCode = Keys.Escape Then

@@ -249,7 +249,7 @@ Public Class frmKPayDitron
         Dim userPass As String = m_ditron_user + ":" + m_ditron_password
 
         ' With no token nothing is sent, and the function returns True, so callers close the
-        ' form. With a token it returns True without reading the reply.
+        ' form. With a token it returns True only when the machine answers SUCCESS.
         Dim sSuccess As Boolean = True
         ' annullo solo se ho inviato 
         If m_ditron_current_token = String.Empty Then
@@ -261,6 +261,7 @@ Public Class frmKPayDitron
             ' Cancelling uses DELETE on the same endpoint that created the payment.
             responseString = mdlMain.postDataStringV2(m_ditron_url & "/pay", parameters, "DELETE", String.Empty, userPass)
             Dim ditronResultInvio As ditron_result_invio = Newtonsoft.Json.JsonConvert.DeserializeObject(Of ditron_result_invio)(responseString)
+            sSuccess = ditronResultInvio IsNot Nothing AndAlso String.Equals(ditronResultInvio.resDescription, "SUCCESS", StringComparison.OrdinalIgnoreCase)
 
             m_ditron_log = responseString & vbCrLf
         End If
@@ -328,11 +329,11 @@ Public Class frmKPayDitron
             lblLogPagamento.ForeColor = Color.Red
             lblLogPagamento.Text = "ATTENZIONE PAGAMENTO ANNULLATO" : lblLogPagamento.Refresh()
             System.Threading.Thread.Sleep(2500)
-            ' The form closes with Cancel only if the cancel call returns True.
-            If ditronAnnullaScontrino(m_ditron_current_token) = True Then
-                m_Annulla = True
-                DialogResult = Windows.Forms.DialogResult.Cancel
-            End If
+            ' The machine has ended the payment itself, so the form closes with Cancel whatever the
+            ' cancel call answers.
+            ditronAnnullaScontrino(m_ditron_current_token)
+            m_Annulla = True
+            DialogResult = Windows.Forms.DialogResult.Cancel
             Exit Sub
         End If
 

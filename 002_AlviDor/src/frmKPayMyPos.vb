@@ -14,7 +14,7 @@ Public Class frmKPayMyPos
         End If
 
         'Controllo se premuto il tasto ALT + F12 nello stesso momento
-        If e.Alt = True And e.KeyCode = Keys.F12 Then
+        If m_config_app_demo And e.Alt = True And e.KeyCode = Keys.F12 Then
             lblLog.Text = "°°° VERSIONE DEMO PAGAMENTO OK °°°"
             lblLog.BackColor = Color.Green
             lblLog.ForeColor = Color.White

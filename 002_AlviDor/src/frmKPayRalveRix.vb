@@ -17,7 +17,7 @@ Public Class frmKPayRalveRix
 
         End If
 
-        If e.Alt And e.KeyCode = Keys.F12 Then
+        If m_config_app_demo And e.Alt And e.KeyCode = Keys.F12 Then
 
             lblLog.Text = "°°° VERSIONE DEMO PAGAMENTO OK °°°"
             lblLog.BackColor = Color.Green

@@ -50,8 +50,8 @@ Public Class frmKPayVNE
 
     Private Sub frmKPayVNE_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
-        ' Alt+F12 runs the demo completion in any mode, without asking the cash machine.
-        If e.Alt And e.KeyCode = Keys.F12 Then
+        ' Alt+F12 runs the demo completion without asking the cash machine, in demo mode only.
+        If m_config_app_demo AndAlso e.Alt And e.KeyCode = Keys.F12 Then
             DemoChiudeTransazione()
         End If
 
@@ -115,8 +115,7 @@ Public Class frmKPayVNE
         sMessaggio = getTextLanguage("pay_vuoi_annullare", sMessaggio)
         If MsgBoxExt(sMessaggio, False, False, False, Nothing, False, False) = Windows.Forms.DialogResult.OK Then
             If Me.DialogResult = Windows.Forms.DialogResult.OK Then Exit Sub
-            ' The form closes only when the cancel call returns True. The shown
-            ' vneAnnullaScontrino always returns True.
+            ' The form closes only when the machine accepts the cancel.
             If vneAnnullaScontrino(m_vne_current_id) Then
                 ' Stops the demo timer from completing a cancelled payment.
                 m_Annulla = True
@@ -241,8 +240,9 @@ Public Class frmKPayVNE
         '"req_status":1}
 
         Dim oResult = JsonConvert.DeserializeObject(Of vne_result_invio)(result)
-        ' If the id is empty, no polling starts and the form waits for the customer to cancel.
-        If oResult.req_status = 1 Then
+        ' If the id is empty, no polling starts and the form waits for the customer to cancel. An
+        ' empty answer (machine not reached) is an error.
+        If oResult IsNot Nothing AndAlso oResult.req_status = 1 Then
             m_vne_current_id = oResult.id
             ' Polling needs the id, because every status request is keyed by it.
             If oResult.id <> String.Empty Then
@@ -258,7 +258,8 @@ Public Class frmKPayVNE
     End Function
 
     ''' <summary>
-    ''' Returns True whatever the machine answers.
+    ''' Returns True when the machine accepts the request (req_status 1), or when there is no
+    ''' transaction id (demo mode), so nothing was started on the machine.
     ''' </summary>
     Public Function vneAnnullaScontrino(ByVal sId As String, Optional ByVal tipo As Integer = 2) As Boolean
         Dim dati As New Dictionary(Of String, String)
@@ -271,6 +272,8 @@ Public Class frmKPayVNE
         dati.Add("tipo_annullamento", tipo)
         dati.Add("opName", m_vne_user)
         result = postDataString(m_vne_url, dati, True, "", "")
+        Dim oResult = JsonConvert.DeserializeObject(Of vne_result_invio)(result)
+        bolRet = sId = String.Empty OrElse (oResult IsNot Nothing AndAlso oResult.req_status = 1)
 
         m_vne_log = result & vbCrLf
         vneAnnullaScontrino = bolRet

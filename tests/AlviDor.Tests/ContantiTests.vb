@@ -208,6 +208,8 @@ Public Class ContantiTests
             Dim esito = Paga(NomeForm(macchina), Sub() Quando(NomeForm(macchina), Function(c) Testo(c, "lblImportoPagato").Contains("5,00"),
                                                           Sub(c)
                                                               inAttesa = Testo(c, "lblLogPagamento")
+                                                              ' Alt+F12 completes a payment in demo mode only
+                                                              Chiama(c, "OnKeyDown", New KeyEventArgs(Keys.Alt Or Keys.F12))
                                                               Clicca(c.Controls.Find("btnBack", True)(0))
                                                           End Sub))
             Assert.NotEqual(DialogResult.OK, esito)
@@ -216,6 +218,30 @@ Public Class ContantiTests
             Assert.StartsWith("stato annullato dovuto 8.00 inserito 5.00", Stato(macchina, "stato annullato"))
             Assert.Equal(ordini, Ultimo("Tavoli_Ordini"))
             Assert.Equal(documenti, Ultimo("Documenti"))
+        Finally
+            Ripristina()
+        End Try
+    End Sub
+
+    ''' <summary>The customer puts in the rest as he goes back: the machine refuses the cancel, so the payment ends
+    ''' as paid and the order is saved.</summary>
+    <Theory>
+    <InlineData("VNE")>
+    <InlineData("DITRON")>
+    Public Sub AnnullamentoRifiutatoDallaMacchinaConcludeIlPagamento(macchina As String)
+        Dim articolo = "BRUSCHETTA " & macchina
+        Try
+            Prepara(macchina, articolo, 4D, 2, "100.00")
+            Dim ordini = Ultimo("Tavoli_Ordini")
+            Dim versamento = Cliente(macchina, "5.00")
+            Dim esito = Paga(NomeForm(macchina), Sub() Quando(NomeForm(macchina), Function(c) Testo(c, "lblImportoPagato").Contains("5,00"),
+                                                          Sub(c)
+                                                              Controllo(macchina, "inserisci?importo=3.00")
+                                                              Clicca(c.Controls.Find("btnBack", True)(0))
+                                                          End Sub))
+            Assert.Equal(DialogResult.OK, esito)
+            Assert.True(versamento.Wait(1000))
+            Assert.Equal(2, CInt(Valore("SELECT quantita FROM Tavoli_Ordini_Articoli WHERE id_ord>" & ordini & " AND articolo='" & articolo & "'")))
         Finally
             Ripristina()
         End Try

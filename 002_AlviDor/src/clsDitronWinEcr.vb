@@ -31,7 +31,8 @@ Public Class clsDitronWinEcr
     ''' Commands pile up in sEcrCommand, one per CRLF-terminated line, and reach the driver only on
     ''' a call with bolSendECR True. That call waits (up to 5 s) until WinEcr has taken the previous
     ''' scontrino.txt, writes the whole batch to it and then empties the buffer. A call that only
-    ''' queues returns False, and a send returns True.
+    ''' queues returns False, and a send returns True once the file is written (False after four
+    ''' failed writes).
     ''' </summary>
     Function SendCommand(sCommand As String, Optional bolSendECR As Boolean = False) As Boolean
 
@@ -91,7 +92,8 @@ Public Class clsDitronWinEcr
 
         Cursor.Current = Cursors.Default
 
-        Return True
+        ' After four failed writes the batch did not reach the register.
+        Return nIndex < 5
 
     End Function
 
@@ -230,6 +232,7 @@ Public Class clsDitronWinEcr
             Else
 
                 MsgBox("Attenzione, data non valida!", MsgBoxStyle.Exclamation)
+                CashChangeData = False
 
             End If
 
@@ -557,7 +560,7 @@ Public Class clsDitronWinEcr
                     nTotalPayment_DT = m_total_row_fiscal
 
                     SendCommand("CHIUS T=" & nCodicePagamento, False)
-                    SendCommand("CHIUS", True)
+                    bolStampaScontrino = SendCommand("CHIUS", True)
 
                 Else
 
@@ -567,7 +570,7 @@ Public Class clsDitronWinEcr
 
                     'Invio pagamento/chiusura all'RT
                     SendCommand("CHIUS T=" & nCodicePagamento & ", IMP=" & sImporto, False)
-                    SendCommand("CHIUS", True)
+                    bolStampaScontrino = SendCommand("CHIUS", True)
 
                 End If
 
@@ -607,7 +610,7 @@ Public Class clsDitronWinEcr
 
                 ' The payment lines above are only queued. This final CHIUS sends them in one
                 ' batch together with the queued sale lines.
-                SendCommand("CHIUS", True)
+                bolStampaScontrino = SendCommand("CHIUS", True)
 
             End If
 

@@ -211,10 +211,16 @@ Partial Public Class frmArticoli
             nArt = Nothing
 
 
-            ' These run only when the item row itself saved without error.
+            ' These run only when the item row itself saved without error. A row value that fails to
+            ' convert stops that grid's save, and is reported here as a failed save.
             m_righe_salvate = True
+            Err.Clear()
             SalvaMenuGiorno()
             SalvaDistintaBase()
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Critical)
+                m_righe_salvate = False
+            End If
             SalvaImmagine()
 
             If Not m_righe_salvate Then Exit Sub

@@ -491,7 +491,10 @@ Partial Public Class frmArticoli
 
         'Chiedo conferma salvataggio
         nResult = MsgBoxExt("Attenzione, vuoi eliminare la riga selezionata?", False, False, False, Nothing, False, False)
-        If nResult <> MsgBoxResult.Ok Then Exit Sub
+        If nResult <> MsgBoxResult.Ok Then
+            e.Cancel = True
+            Exit Sub
+        End If
 
         ' id_sys 0 marks a row never saved, so there is no record to delete. A stored row is
         ' deleted at once, not when the item is saved.
@@ -515,11 +518,12 @@ Partial Public Class frmArticoli
 
         On Error Resume Next
 
-        ' With the daily menu off, the stored row is not deleted from the database.
+        ' With the daily menu off, the row is kept, in the grid and in the database.
         If cmbMenuGiorno.SelectedIndex = 0 Then
             sMsg = "Attenzione, attivare la funzionalità Menù del giorno!"
             frmMsgBox.lblText.Text = sMsg
             frmMsgBox.ShowDialog()
+            e.Cancel = True
             Exit Sub
         End If
 
@@ -598,7 +602,7 @@ Partial Public Class frmArticoli
         'Gestione immagine modifica articolo.
         If e.ColumnIndex = dgMenuGiorno.Columns("MenuImgEdit").Index Then
 
-            If dgMenuGiorno("MenuId_art", e.RowIndex).Value Is Nothing Then Exit Sub
+            If e.RowIndex = -1 OrElse dgMenuGiorno("MenuId_art", e.RowIndex).Value Is Nothing Then Exit Sub
 
             ' An unsaved menu row (MenuId_sys 0) is saved through SalvaMenuGiorno before the
             ' article is opened.

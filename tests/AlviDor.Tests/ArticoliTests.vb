@@ -223,6 +223,8 @@ Public Class ArticoliTests
                         Dim nomi = Cella(f.dgMenuGiorno, "MenuArticolo").Where(Function(x) x <> "").ToList()
                         ' the menu itself, picked with the others, is left out
                         Assert.Equal({"PRIMO AR6", "SECONDO AR6"}, nomi.ToArray())
+                        ' a click on the header of the edit column opens nothing
+                        Chiama(f, "dgMenuGiorno_CellClick", f.dgMenuGiorno, New DataGridViewCellEventArgs(f.dgMenuGiorno.Columns("MenuImgEdit").Index, -1))
                         Dim primo = nomi.IndexOf("PRIMO AR6")
                         f.dgMenuGiorno.CurrentCell = f.dgMenuGiorno("MenuArticolo", primo)
                         f.btnMenuRowDown.PerformClick()
@@ -247,8 +249,13 @@ Public Class ArticoliTests
                      "INSERT INTO Categorie_Varianti (id_art, id_cat, tipo, descrizione, prezzo, prezzo_meno) VALUES (" & menu & ", 0, '+', 'EXTRA AR13', 1, 0)")
         ConArticoli(Sub(f)
                         Apri(f, "MENU AR13")
-                        Dim n = UI.Messaggi.Count
                         f.tabArticolo.SelectedTab = f.tabDistintaBase
+                        ' answered No, the row stays
+                        UI.Risposta = DialogResult.Cancel
+                        Canc(f.dgDistintaBase, 0)
+                        UI.Risposta = DialogResult.OK
+                        Assert.Equal(2, Cella(f.dgDistintaBase, "id_art").Where(Function(x) x <> "").Count())
+                        Dim n = UI.Messaggi.Count
                         Canc(f.dgDistintaBase, Cella(f.dgDistintaBase, "id_art").IndexOf(c1.ToString))
                         ' the cost of the row left: 3 x 0.40
                         UI.AttendiChe(Function() f.txtFoodCost.Text = FormatCurrency(1.2, 5), 2000)
@@ -256,6 +263,11 @@ Public Class ArticoliTests
                         Assert.Single(UI.Messaggi.Skip(n), Function(m) m.ToUpper.Contains("ELIMINARE LA RIGA"))
                         Canc(f.dgVarianti, 0)
                         f.tabArticolo.SelectedTab = f.tabMenuDelGiorno
+                        ' with the daily menu off the row stays
+                        f.cmbMenuGiorno.SelectedIndex = 0
+                        Canc(f.dgMenuGiorno, 0)
+                        Assert.Equal(c1.ToString, f.dgMenuGiorno("MenuId_art", 0).Value.ToString)
+                        f.cmbMenuGiorno.SelectedIndex = 1
                         Canc(f.dgMenuGiorno, 0)
                         Assert.Equal(c2, CInt(Valore("SELECT id_art FROM Articoli_Legami_Scarico WHERE id_rif=" & menu)))
                         Assert.Equal(0, CInt(Valore("SELECT count(*) FROM Categorie_Varianti WHERE id_art=" & menu)))

@@ -1018,11 +1018,11 @@ Public Class frmKPayPrint
         ' Overrides the designer's 5000 ms.
         tTimerClose.Interval = 2000
 
-        ' When this returns False neither branch runs, so there is no automatic close and no close
-        ' button.
+        ' The QR code is shown only when InitSalvaOrdine sent the digital receipt. When the save
+        ' fails, its error has been shown and the form closes as after a printed receipt.
         If InitSalvaOrdine() = True Then
 
-            If m_config_reg_digital = False Or m_PagaInCassa Then
+            If m_config_reg_digital = False Or m_PagaInCassa Or m_SalvaScontrino = False Then
                 tTimerClose.Enabled = True
             Else
 
@@ -1039,6 +1039,8 @@ Public Class frmKPayPrint
                 btnClose.Visible = True
             End If
 
+        Else
+            tTimerClose.Enabled = True
         End If
     End Sub
 

@@ -335,7 +335,8 @@ Public Class frmHome
         ' Idle seconds come from the tick of the last input. With 90,400 ms idle, CType rounds to
         ' 90, so a 90 s limit is not yet exceeded. The cart limit applies whenever m_TableOrder
         ' has rows.
-        If CType(((Environment.TickCount - lastInputInfo.tickCount) / 1000), Integer) > iTimeOut Then
+        ' Both tick counts wrap after 49.7 days, so the difference is taken modulo 2^32.
+        If CType((((CLng(Environment.TickCount) - lastInputInfo.tickCount) And &HFFFFFFFFL) / 1000), Integer) > iTimeOut Then
             ' Every open form except frmHome is closed, which brings the kiosk back to this
             ' screen. The check runs every 2.5 s.
             For Each ofrmApp As Form In Application.OpenForms.Cast(Of Form).ToList()

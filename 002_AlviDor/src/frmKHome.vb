@@ -369,7 +369,8 @@ Public Class frmKHome
         Dim TimeSeconds As Integer = m_SecondiLogoutMini
         If m_TableOrder.Rows.Count > 0 Then TimeSeconds = m_SecondiLogoutCarello
 
-        If CInt((Environment.TickCount - lastInputInfo.tickCount) / 1000) > TimeSeconds Then
+        ' Both tick counts wrap after 49.7 days, so the difference is taken modulo 2^32.
+        If CInt(((CLng(Environment.TickCount) - lastInputInfo.tickCount) And &HFFFFFFFFL) / 1000) > TimeSeconds Then
             For Each item As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If item.Name <> Me.Name Then
                     item.Close()

@@ -21,6 +21,8 @@ Public Class frmKMenuArticoli
     Public m_ResultIngredientiIds As String = String.Empty
     Public m_ResultIngredientiDescrizioni As String = String.Empty
     Public m_ResultIngredientiImporto As Decimal = 0
+    ' The tile whose variants and ingredients the m_Result fields hold.
+    Private m_ResultIdArt As Long = 0
     Public m_ScelteMax As Integer = 1
     Public m_PosizioneGroup As Integer = 0
 
@@ -260,6 +262,7 @@ Public Class frmKMenuArticoli
             m_ResultVariantiIds = frm.m_ResultVariantiIds
             m_ResultVariantiDescrizioni = frm.m_ResultVariantiDescrizioni
             m_ResultVariantiImporto = frm.m_ResultVariantiImporto
+            m_ResultIdArt = sender.ID
             Call btnConferma_Click(Nothing, Nothing)
         End If
     End Sub
@@ -304,31 +307,38 @@ Public Class frmKMenuArticoli
         For xt As Integer = 0 To flPanel.Controls.Count - 1
             Dim m_ucProduct As ucProdotti = flPanel.Controls(xt)
             If m_ucProduct.Selected = True Then
+                ' Variants and ingredients chosen in frmKProduct go to the tile that was edited only.
+                Dim bolEdit As Boolean = m_ucProduct.ID = m_ResultIdArt
+                Dim sVariantiIds As String = If(bolEdit, m_ResultVariantiIds, String.Empty)
+                Dim sVariantiDescrizioni As String = If(bolEdit, m_ResultVariantiDescrizioni, String.Empty)
+                Dim nVariantiImporto As Decimal = If(bolEdit, m_ResultVariantiImporto, 0D)
+                Dim sIngredientiIds As String = If(bolEdit, m_ResultIngredientiIds, String.Empty)
+                Dim sIngredientiDescrizioni As String = If(bolEdit, m_ResultIngredientiDescrizioni, String.Empty)
+                Dim nIngredientiImporto As Decimal = If(bolEdit, m_ResultIngredientiImporto, 0D)
                 ' With no earlier rows for this group the row is appended; otherwise it is
                 ' inserted at m_PosizioneGroup so the group keeps its place in the order.
                 If m_index = -1 Then
                     ' The values must follow the table's column order, the same one named in the
                     ' branch below.
-                    m_TableArticoliGruppo.Rows.Add(m_key_gruppo, m_Id_Art, m_ucProduct.ID, m_ucProduct.Articolo, m_ucProduct.Prezzo + m_ResultVariantiImporto, m_ucProduct.Quantita, m_ucProduct.Prezzo + m_ResultVariantiImporto, m_ResultVariantiIds, m_ResultVariantiDescrizioni, m_ResultVariantiImporto, True, m_ResultIngredientiIds, m_ResultIngredientiDescrizioni, m_ResultIngredientiImporto, m_PosizioneGroup, m_GuidMenu)
+                    m_TableArticoliGruppo.Rows.Add(m_key_gruppo, m_Id_Art, m_ucProduct.ID, m_ucProduct.Articolo, m_ucProduct.Prezzo + nVariantiImporto, m_ucProduct.Quantita, m_ucProduct.Prezzo + nVariantiImporto, sVariantiIds, sVariantiDescrizioni, nVariantiImporto, True, sIngredientiIds, sIngredientiDescrizioni, nIngredientiImporto, m_PosizioneGroup, m_GuidMenu)
                 Else
                     Dim m_NewRow As DataRow = m_TableArticoliGruppo.NewRow
                     m_NewRow("gruppo") = m_key_gruppo
                     m_NewRow("id_rif") = m_Id_Art
                     m_NewRow("id_art") = m_ucProduct.ID
                     m_NewRow("prodotto") = m_ucProduct.Articolo
-                    ' The same variant and ingredient results go to every selected tile, and
                     ' "importo" equals the unit price, e.g. 2.50 plus 0.50 of variants gives 3.00
                     ' for both, whatever the quantity.
-                    m_NewRow("prezzo") = m_ucProduct.Prezzo + m_ResultVariantiImporto
+                    m_NewRow("prezzo") = m_ucProduct.Prezzo + nVariantiImporto
                     m_NewRow("quantita") = m_ucProduct.Quantita
-                    m_NewRow("importo") = m_ucProduct.Prezzo + m_ResultVariantiImporto
-                    m_NewRow("varianti_ids") = m_ResultVariantiIds
-                    m_NewRow("varianti_descrizioni") = m_ResultVariantiDescrizioni
-                    m_NewRow("varianti_importo") = m_ResultVariantiImporto
+                    m_NewRow("importo") = m_ucProduct.Prezzo + nVariantiImporto
+                    m_NewRow("varianti_ids") = sVariantiIds
+                    m_NewRow("varianti_descrizioni") = sVariantiDescrizioni
+                    m_NewRow("varianti_importo") = nVariantiImporto
                     m_NewRow("menu_giorno") = True
-                    m_NewRow("ingredienti_ids") = m_ResultIngredientiIds
-                    m_NewRow("ingredienti_descrizioni") = m_ResultIngredientiDescrizioni
-                    m_NewRow("ingredienti_importo") = m_ResultIngredientiImporto
+                    m_NewRow("ingredienti_ids") = sIngredientiIds
+                    m_NewRow("ingredienti_descrizioni") = sIngredientiDescrizioni
+                    m_NewRow("ingredienti_importo") = nIngredientiImporto
                     m_NewRow("posizione") = m_PosizioneGroup
                     m_NewRow("guid_menu") = m_GuidMenu
                     m_TableArticoliGruppo.Rows.InsertAt(m_NewRow, m_PosizioneGroup)

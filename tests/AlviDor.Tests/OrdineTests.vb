@@ -269,6 +269,59 @@ Public Class OrdineTests
         Assert.Equal({"BURGER ORD5|1|8.50", "BURGER ORD5|2|8.50", "SENZA CIPOLLA ORD5|2|0.00", "MENU ORD5|1|10.00"}, righe.Take(4).ToArray())
     End Sub
 
+    ''' <summary>A menu group of two choices (water and a burger): the burger's bacon, chosen in its editor, goes to
+    ''' the burger only.</summary>
+    <Fact>
+    Public Sub MenuDueScelteVariantiSoloDellArticoloModificato()
+        Ambiente.Inizializza()
+        UI.Esegui(Sub() OpenConnection())
+        Dim id = Catalogo("ORD7")
+        Ambiente.Sql("UPDATE Articoli_Menu_Giorno SET SceltaMin=2 WHERE id_rif=" & id("MENU") & " AND Gruppo='BIBITA'",
+                     "INSERT INTO Articoli_Menu_Giorno (id_rif, id_art, Gruppo, Posizione, PrezzoMenu, Facoltativo, SceltaMin) VALUES (" & id("MENU") & ", " & id("BURGER") & ", 'BIBITA', 2, 0, 0, 2)")
+        Dim scelta = Function(f As frmKMenuArticoli, art As String) Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id(art))
+        Dim acqua As String = Nothing, burger As String = Nothing
+        Dim p As New Passi
+        p.Quando(Of frmKOrdine)(Sub(f)
+                                    UI.AttendiChe(Function() Not f.tTimer.Enabled, 5000)
+                                    Tocca(Tile(Of ucCategorieV2)(f.flpCategorie, Function(c) c.ID = id("cat")))
+                                    Tocca(Tile(Of ucProdotti)(f.flpArticoli, Function(c) c.ID = id("BURGER")))
+                                End Sub, 1200) _
+         .Quando(Of frmKMenuSceltaProposta)(Sub(f) Tocca(Tile(Of ucProdotti)(f.flPanel, Function(c) c.ID = id("MENU")))) _
+         .Quando(Of frmKProduct)(Sub(f) Tocca(f.btnAggiungiCarello)) _
+         .Quando(Of frmKMenuArticoli)(Sub(f) Tocca(scelta(f, "BURGER").btnModifica)) _
+         .Quando(Of frmKProduct)(Sub(f)
+                                     Tocca(Tile(Of ucProdotti)(f.flPanelVarianti, Function(c) c.ID = id("variante")))
+                                     Tocca(f.btnAggiungiCarello)
+                                 End Sub) _
+         .Quando(Of frmKMenuArticoli)(Sub(f)
+                                          Tocca(scelta(f, "ACQUA").btnQntAdd)
+                                          Tocca(scelta(f, "BURGER").btnQntAdd)
+                                      End Sub) _
+         .Quando(Of frmKMenu)(Sub(f)
+                                  acqua = m_TableArticoliGruppo.Select("id_art='" & id("ACQUA") & "'")(0)("varianti_ids").ToString
+                                  burger = m_TableArticoliGruppo.Select("id_art='" & id("BURGER") & "' AND gruppo='BIBITA'")(0)("varianti_ids").ToString
+                                  Tocca(f.btnClose)
+                              End Sub) _
+         .Quando(Of frmKOrdine)(Sub(f) Tocca(f.btnHome))
+        Dim home As frmKHome = Nothing
+        Try
+            m_config_category_icon_left = True : m_config_view_menu = True : m_SecondiLogoutMini = 0
+            UI.Risposta = DialogResult.OK
+            UI.Esegui(Sub()
+                          home = New frmKHome
+                          home.Show()
+                          p.Avvia()
+                          Tocca(home.btnStart)
+                      End Sub)
+        Finally
+            m_config_category_icon_left = False : m_config_view_menu = False : m_SecondiLogoutMini = 120
+            Chiudi(home)
+        End Try
+        Assert.True(p.Errore Is Nothing, p.Errore)
+        Assert.Equal("", acqua)
+        Assert.Contains(id("variante").ToString, burger)
+    End Sub
+
     ''' <summary>Eat here at a table chosen in frmKTavoli: a condiment item (frmKMenuCondimenti) edited again in
     ''' the checkout, and an item whose price is asked on the keypad (frmTastieraNumerica).</summary>
     <Fact>

@@ -16,8 +16,8 @@ Partial Public Class SF20_NET
     ''' <summary>
     ''' Sends every row of Ticket over UDP: an ENQ handshake, then the command, then an ACK for the
     ''' status reply and a decision on it. Returns True when the rows run out or a paper-end cancel
-    ''' was answered 00. Returns False after two ENQ timeouts, three command timeouts in a row,
-    ''' PostAction 9 or any exception.
+    ''' was answered 00. Returns False after two ENQ timeouts, three command timeouts in a row, more
+    ''' NAK answers to a row than MaxRetryENQ or MaxRetryCMD, PostAction 9 or any exception.
     ''' </summary>
     Private Function InviaComandiUDP() As Boolean
 
@@ -40,6 +40,7 @@ Partial Public Class SF20_NET
 
         TempoD = 0
         Dim GiriEnq As Integer = 0
+        Dim GiriNakEnq, GiriNakCmd As Integer
 
         sendBytesEnqX(0) = &H5 ' Enquiry Request
         sendBytesEnq(0) = &H6       ' ACK
@@ -64,6 +65,7 @@ Partial Public Class SF20_NET
 
             ' The ENQ timeout count starts again for every row.
             GiriEnq = 0
+            GiriNakEnq = 0 : GiriNakCmd = 0
 
             ' Tentativi is 0 normally, 1 after paper end with a receipt open and cancelling
             ' enabled, 2 once a later check answered 00 so the cancel is due, and 3 once "+/" has
@@ -125,9 +127,9 @@ Partial Public Class SF20_NET
                     RXUdpClient.Connect(TCPAddress, CInt(TCPPort))
                     Do
 
-                        ' ENQ is resent without limit while the printer answers NAK or anything
-                        ' but a single ACK byte. Only timeouts are counted, and the second one for
-                        ' this row aborts the run.
+                        ' ENQ is resent while the printer answers NAK or anything but a single ACK
+                        ' byte, up to MaxRetryENQ times for this row. Timeouts are counted apart,
+                        ' and the second one for this row aborts the run.
                         TempoD = 0
                         XEnq = False
 
@@ -191,6 +193,12 @@ Partial Public Class SF20_NET
                         If RispostaUDP = "NAK" Or RispostaUDP = "ERR" Then
 
                             ScriviLog(2, "Risposta NAK o ERR su invio ENQ", 0, 0)
+                            GiriNakEnq = GiriNakEnq + 1
+                            If GiriNakEnq > MaxRetryENQ Then
+                                ScriviLog(2, "Abbandono per NAK o ERR su invio ENQ", 0, 2)
+                                InviaComandiUDP = False
+                                Exit Function
+                            End If
                             Thread.Sleep(50)
 
                         Else
@@ -274,7 +282,7 @@ Partial Public Class SF20_NET
 
                                 ElseIf RXbufferUDP.Substring(0, 1) = Chr(21) Then
                                     ' NAK ends both waits, and the outer Do resends the same
-                                    ' command with no limit on repeats.
+                                    ' command, up to MaxRetryCMD times for this row.
                                     RispostaUDP = "NAK"
                                     WaitRispostaUDP = False
                                     WaitRispostaComandoUDP = False
@@ -299,6 +307,12 @@ Partial Public Class SF20_NET
                         If RispostaUDP = "NAK" Or RispostaUDP = "ERR" Then
                             RispostaUDP = ""
                             ScriviLog(2, "Risposta NAK o ERR su invio comando", 0, 0)
+                            GiriNakCmd = GiriNakCmd + 1
+                            If GiriNakCmd > MaxRetryCMD Then
+                                ScriviLog(2, "Abbandono per NAK o ERR su invio comando", 0, 2)
+                                InviaComandiUDP = False
+                                Exit Function
+                            End If
                             Thread.Sleep(50)
                         Else
                             Exit Do
@@ -547,6 +561,7 @@ Partial Public Class SF20_NET
 
         TempoD = 0
         Dim GiriEnq As Integer = 0
+        Dim GiriNakEnq, GiriNakCmd As Integer
 
         sendBytesEnq(0) = &H5 ' Enquiry Request
         sendBytesAck(0) = &H6       ' ACK
@@ -564,6 +579,7 @@ Partial Public Class SF20_NET
         For XX = 0 To Ticket.Items.Count - 1
 
             GiriEnq = 0
+            GiriNakEnq = 0 : GiriNakCmd = 0
 
             If Tentativi = 2 Then
                 XX = XX - 1
@@ -678,6 +694,12 @@ Partial Public Class SF20_NET
                         If RispostaRS232 = "NAK" Or RispostaRS232 = "ERR" Then
 
                             ScriviLog(2, "Risposta NAK o ERR su invio ENQ", 0, 0)
+                            GiriNakEnq = GiriNakEnq + 1
+                            If GiriNakEnq > MaxRetryENQ Then
+                                ScriviLog(2, "Abbandono per NAK o ERR su invio ENQ", 0, 2)
+                                InviaComandiRS232 = False
+                                Exit Function
+                            End If
                             Thread.Sleep(50)
 
                         Else
@@ -778,6 +800,12 @@ Partial Public Class SF20_NET
                         If RispostaRS232 = "NAK" Or RispostaRS232 = "ERR" Then
                             RispostaRS232 = ""
                             ScriviLog(2, "Risposta NAK o ERR su invio comando", 0, 0)
+                            GiriNakCmd = GiriNakCmd + 1
+                            If GiriNakCmd > MaxRetryCMD Then
+                                ScriviLog(2, "Abbandono per NAK o ERR su invio comando", 0, 2)
+                                InviaComandiRS232 = False
+                                Exit Function
+                            End If
                             Thread.Sleep(50)
                         Else
                             Exit Do

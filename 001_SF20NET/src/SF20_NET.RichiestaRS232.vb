@@ -43,6 +43,7 @@ Partial Public Class SF20_NET
         Valore = ""
         PosDec = 0
         Dim nTimeoutENQ As Integer = 0
+        Dim nNakENQ, nNakComando As Integer
         MaxIndice = 0
         bCAN(0) = 24
         bACK(0) = 6
@@ -97,6 +98,7 @@ Partial Public Class SF20_NET
         ' nTimeoutENQ.
         For Cnt = 0 To MaxIndice
             nTimeoutENQ = 0
+            nNakENQ = 0 : nNakComando = 0
             If Cnt = 0 Then
                 Comando = "a/"
                 MsgLog = "Elaboro comando <a/> - richiesta Modello e Serial Number"
@@ -179,10 +181,16 @@ Partial Public Class SF20_NET
                                 End If
                             End If
                         Loop
-                        ' NAK or ERR replies to ENQ repeat the handshake with no limit. Only
-                        ' timeouts are counted.
+                        ' NAK or ERR replies to ENQ repeat the handshake, up to MaxRetryENQ times
+                        ' for the command. Timeouts are counted apart.
                         If RispostaRS232 = "NAK" Or RispostaRS232 = "ERR" Then
                             ScriviLog(2, "Risposta NAK o ERR a ENQ! Ritorno a Invio CAN e ENQ", 0, 0)
+                            nNakENQ += 1
+                            If nNakENQ > MaxRetryENQ Then
+                                Esito = False
+                                ReplyExt = "Massimo numero tentativi di invio ENQ."
+                                Exit For
+                            End If
                             Thread.Sleep(50)
                         Else
                             If Not Timeout Then
@@ -267,6 +275,12 @@ Partial Public Class SF20_NET
                         End If
                         ScriviLog(2, "Risposta NAK o ERR a Comando! Ritorno a Invio Comando", 0, 0)
                         RispostaRS232 = ""
+                        nNakComando += 1
+                        If nNakComando > MaxRetryCMD Then
+                            Esito = False
+                            ReplyExt = "Massimo numero tentativi di invio Comando."
+                            Exit For
+                        End If
                     Loop
                     If Timeout Then
                         Timeout = False

@@ -19,8 +19,9 @@ Partial Public Class SF20_NET
 
     ''' <summary>
     ''' Reads the printer's starting data. With nsele = 2 it also reads the VAT code of departments
-    ''' 1 to 20; any other value stops after the VAT rates. Returns False on timeout or on a printer
-    ''' state that ends the request, with the reason in ReplyExt.
+    ''' 1 to 20; any other value stops after the VAT rates. Returns False on timeout, on more NAK
+    ''' answers than MaxRetryENQ or MaxRetryCMD, or on a printer state that ends the request, with the
+    ''' reason in ReplyExt.
     ''' </summary>
     Private Function InviaRichiestaUDP(ByVal nsele As Integer) As Boolean
         Dim cmd As String = ""
@@ -31,6 +32,7 @@ Partial Public Class SF20_NET
         Dim fres As Boolean = True
         Dim wData As String = ""
         Dim cAck As Integer : cAck = 0
+        Dim cNakEnq, cNakCmd As Integer
         Dim ris As String : ris = ""
         Dim indx As Integer : indx = 0
         Dim errVal As String : errVal = ""
@@ -105,6 +107,7 @@ Partial Public Class SF20_NET
         For select_index As Integer = 0 To index
 
             cAck = 0
+            cNakEnq = 0 : cNakCmd = 0
 
             If select_index = 0 Then
                 'ricavo modello e numero di serie della stampante
@@ -217,10 +220,17 @@ Ripeti:
 
                     End While
 
-                    ' NAK or ERR answers to ENQ go back to Ripeti after 50 ms. These retries are
-                    ' not counted in cAck.
+                    ' NAK or ERR answers to ENQ go back to Ripeti after 50 ms, up to MaxRetryENQ
+                    ' times in a step. These retries are not counted in cAck.
                     If RispostaUDP = "NAK" Or RispostaUDP = "ERR" Then
 
+                        cNakEnq += 1
+                        If cNakEnq > MaxRetryENQ Then
+                            ScriviLog(2, "Abbandono InviaRichiestaUDP per NAK o ERR a ENQ", 0, 0)
+                            fres = False
+                            ReplyExt = "Massimo numero tentativi di invio ENQ."
+                            Exit For
+                        End If
                         ScriviLog(2, "Risposta NAK o ERR a ENQ! Ritorno a Invio ENQ", 0, 0)
                         Threading.Thread.Sleep(50)
                         GoTo Ripeti
@@ -326,10 +336,17 @@ RipetiCom:
 
                         End While
 
-                        ' A NAK to the command resends it with no count limit. The ENQ is not
-                        ' repeated.
+                        ' A NAK to the command resends it, up to MaxRetryCMD times in a step. The
+                        ' ENQ is not repeated.
                         If RispostaUDP = "NAK" Or RispostaUDP = "ERR" Then
 
+                            cNakCmd += 1
+                            If cNakCmd > MaxRetryCMD Then
+                                ScriviLog(2, "Abbandono InviaRichiestaUDP per NAK o ERR a Comando", 0, 0)
+                                fres = False
+                                ReplyExt = "Massimo numero tentativi di invio Comando."
+                                Exit For
+                            End If
                             ScriviLog(2, "Risposta NAK o ERR a Comando! Ritorno a Invio Comando", 0, 0)
                             RispostaUDP = ""
                             GoTo RipetiCom

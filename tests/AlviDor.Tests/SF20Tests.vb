@@ -46,6 +46,23 @@ Public Class SF20Tests
         Finally
             s.CloseCommunication()
         End Try
+        ' a printer that answers NAK to everything: the request gives up after MaxRetryENQ tries
+        Using stampante As New Net.Sockets.UdpClient(New Net.IPEndPoint(Net.IPAddress.Parse("127.0.0.9"), 9101))
+            Threading.Tasks.Task.Run(Sub()
+                                         Try
+                                             Do
+                                                 Dim da As New Net.IPEndPoint(Net.IPAddress.Any, 0)
+                                                 stampante.Receive(da)
+                                                 stampante.Send({21}, 1, da)
+                                             Loop
+                                         Catch ex As Exception
+                                         End Try
+                                     End Sub)
+            Dim init = Threading.Tasks.Task.Run(Function() s.InitCommunication(""))
+            Assert.True(init.Wait(20000))
+            Assert.False(init.Result)
+            s.CloseCommunication()
+        End Using
     End Sub
 
     <Fact>

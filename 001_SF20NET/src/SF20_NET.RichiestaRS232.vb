@@ -187,6 +187,7 @@ Partial Public Class SF20_NET
                             ScriviLog(2, "Risposta NAK o ERR a ENQ! Ritorno a Invio CAN e ENQ", 0, 0)
                             nNakENQ += 1
                             If nNakENQ > MaxRetryENQ Then
+                                ScriviLog(2, "Abbandono InviaRichiestaRS232 per NAK o ERR a ENQ", 0, 0)
                                 Esito = False
                                 ReplyExt = "Massimo numero tentativi di invio ENQ."
                                 Exit For
@@ -277,6 +278,7 @@ Partial Public Class SF20_NET
                         RispostaRS232 = ""
                         nNakComando += 1
                         If nNakComando > MaxRetryCMD Then
+                            ScriviLog(2, "Abbandono InviaRichiestaRS232 per NAK o ERR a Comando", 0, 0)
                             Esito = False
                             ReplyExt = "Massimo numero tentativi di invio Comando."
                             Exit For
